@@ -1,0 +1,6 @@
+''' <summary>
+''' Has no members.
+''' </summary>
+Public Class clsLANTAZOUpdate
+
+End Class
