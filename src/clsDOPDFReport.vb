@@ -1109,8 +1109,8 @@ NextItem:
                         Case "U1PRICE"
                             ' 6/17/2011 add check for preference of printing whatever price is available or only NEM's
                             Try
-                                If pobjItem.dt(0)("U1Price").ToString = "Y" Then
-                                    mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U1Price").ToString), "0.00")
+                                If pobjItem.dt.Rows(0)("U1Price").ToString = "Y" Then
+                                    mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U1Price").ToString), "0.00")
                                 Else
                                     mobjLabelData.dt.Rows(lintRow)("Example") = " "
                                 End If
@@ -1119,8 +1119,8 @@ NextItem:
                             End Try
                         Case "U2PRICE"
                             Try
-                                If pobjItem.dt(0)("U2Price").ToString = "Y" Then
-                                    mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U2Price").ToString), "0.00")
+                                If pobjItem.dt.Rows(0)("U2Price").ToString = "Y" Then
+                                    mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U2Price").ToString), "0.00")
                                 Else
                                     mobjLabelData.dt.Rows(lintRow)("Example") = " "
                                 End If
@@ -1129,8 +1129,8 @@ NextItem:
                             End Try
                         Case "U3PRICE"
                             Try
-                                If pobjItem.dt(0)("U3Price").ToString = "Y" Then
-                                    mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U3Price").ToString), "0.00")
+                                If pobjItem.dt.Rows(0)("U3Price").ToString = "Y" Then
+                                    mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U3Price").ToString), "0.00")
                                 Else
                                     mobjLabelData.dt.Rows(lintRow)("Example") = " "
                                 End If
@@ -1139,8 +1139,8 @@ NextItem:
                             End Try
                         Case "U4PRICE"
                             Try
-                                If pobjItem.dt(0)("U4Price").ToString = "Y" Then
-                                    mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U4Price").ToString), "0.00")
+                                If pobjItem.dt.Rows(0)("U4Price").ToString = "Y" Then
+                                    mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U4Price").ToString), "0.00")
                                 Else
                                     mobjLabelData.dt.Rows(lintRow)("Example") = " "
                                 End If
@@ -1151,17 +1151,17 @@ NextItem:
                         ' an empty string, while a read failure prints a single space.
                         Case "PRICE"
                             Try
-                                Select Case pobjItem.dt(0)("StdSell").ToString
+                                Select Case pobjItem.dt.Rows(0)("StdSell").ToString
                                     Case "1"
                                         ' Val stops at the first character it cannot read. "3.5"
                                         ' prints as "3.50", and non-numeric text prints as "0.00".
-                                        mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U1Price").ToString), "0.00")
+                                        mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U1Price").ToString), "0.00")
                                     Case "2"
-                                        mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U2Price").ToString), "0.00")
+                                        mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U2Price").ToString), "0.00")
                                     Case "3"
-                                        mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U3Price").ToString), "0.00")
+                                        mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U3Price").ToString), "0.00")
                                     Case "4"
-                                        mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U4Price").ToString), "0.00")
+                                        mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U4Price").ToString), "0.00")
                                     Case Else
                                         mobjLabelData.dt.Rows(lintRow)("Example") = ""
                                 End Select
@@ -1172,13 +1172,13 @@ NextItem:
                         ' MSRP and RETAIL both read U1Retail, so they always print the same value.
                         Case "MSRP"
                             Try
-                                mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U1Retail").ToString), "0.00")
+                                mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U1Retail").ToString), "0.00")
                             Catch excpt As Exception
                                 mobjLabelData.dt.Rows(lintRow)("Example") = " "
                             End Try
                         Case "RETAIL"
                             Try
-                                mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt(0)("U1Retail").ToString), "0.00")
+                                mobjLabelData.dt.Rows(lintRow)("Example") = Format(Val(pobjItem.dt.Rows(0)("U1Retail").ToString), "0.00")
                             Catch excpt As Exception
                                 mobjLabelData.dt.Rows(lintRow)("Example") = " "
                             End Try

@@ -27,7 +27,7 @@ Public Class clsLANTAZOItemSearch
     ''' Every read stores the arguments and reloads the table. A failed load leaves its message in
     ''' mstrError and returns whatever table is currently held.
     ''' </summary>
-    Public ReadOnly Property dtHistory(ByVal pstrFilterBy As String, ByVal pstrSortBy As String, ByVal pblnSortDesc As Boolean) As DataTable
+    Default Public ReadOnly Property dtHistory(ByVal pstrFilterBy As String, ByVal pstrSortBy As String, ByVal pblnSortDesc As Boolean) As DataTable
         Get
             If mdtHistory Is Nothing Then
                 mdtHistory = New DataTable

@@ -260,6 +260,22 @@ Partial Public Class clsLANTAZOSettings
             strRCVDataPathFile = mstrLocalExportPath & "\" & strRCVDataFilename
         End Get
     End Property
+    ''' The RCV files are written into the export folder.
+    Public ReadOnly Property strRCVPath() As String
+        Get
+            Return mstrLocalExportPath
+        End Get
+    End Property
+    ''' Seconds to wait for the SF1 file to be converted.
+    Private mstrSF1Delay As String = "5"
+    Public Property strSF1Delay() As String
+        Get
+            Return mstrSF1Delay
+        End Get
+        Set(ByVal value As String)
+            mstrSF1Delay = value
+        End Set
+    End Property
 
     Public ReadOnly Property strRCVINIFilename() As String
         Get

@@ -44,7 +44,7 @@ Partial Public Class clsLANTAZOSettings
             If Not blnStatus Then Throw New Exception(mstrError)
             blnStatus = SetRegistryValueWithEncryption("HostCnnTimeout", mstrHostCnnTimeout, mstrError)
             If Not blnStatus Then Throw New Exception(mstrError)
-            blnStatus = SetRegistryValueWithEncryption("HostCALRODORFolder", mstrHostCALRODORFolder, mstrError)
+            blnStatus = SetRegistryValueWithEncryption("HostDACFolder", mstrHostDACFolder, mstrError)
             If Not blnStatus Then Throw New Exception(mstrError)
             blnStatus = SetRegistryValueWithEncryption("HostUsername", mstrHostUsername, mstrError)
             If Not blnStatus Then Throw New Exception(mstrError)
@@ -87,7 +87,7 @@ Partial Public Class clsLANTAZOSettings
             blnStatus = SetRegistryValueWithEncryption("DistributorName", mstrDistributorName, mstrError)
             If Not blnStatus Then Throw New Exception(mstrError)
 
-            blnStatus = SetRegistryValueWithEncryption("ZipCALRODORFiles", mblnZipCALRODORFiles, mstrError)
+            blnStatus = SetRegistryValueWithEncryption("ZipDACFiles", mblnZipDACFiles, mstrError)
             If Not blnStatus Then Throw New Exception(mstrError)
             blnStatus = SetRegistryValueWithEncryption("ZipDOFiles", mblnZipDOFiles, mstrError)
             If Not blnStatus Then Throw New Exception(mstrError)
@@ -659,12 +659,12 @@ Partial Public Class clsLANTAZOSettings
             mblnAllowUnit4 = Value
         End Set
     End Property
-    Public Property blnCALRODORConnect() As Boolean
+    Public Property blnDACConnect() As Boolean
         Get
-            Return mblnCALRODORConnect
+            Return mblnDACConnect
         End Get
         Set(ByVal Value As Boolean)
-            mblnCALRODORConnect = Value
+            mblnDACConnect = Value
         End Set
     End Property
     Public Property strDCSite() As String
@@ -691,12 +691,12 @@ Partial Public Class clsLANTAZOSettings
             mstrDCPass = Value
         End Set
     End Property
-    Public Property blnCALRODOROffice() As Boolean
+    Public Property blnDACOffice() As Boolean
         Get
-            Return mblnCALRODOROffice
+            Return mblnDACOffice
         End Get
         Set(ByVal Value As Boolean)
-            mblnCALRODOROffice = Value
+            mblnDACOffice = Value
         End Set
     End Property
     Public Property blnCompanyWeb() As Boolean
@@ -755,12 +755,12 @@ Partial Public Class clsLANTAZOSettings
             mblnVoidsReport = Value
         End Set
     End Property
-    Public Property blnCALRODORClasses() As Boolean
+    Public Property blnDACClasses() As Boolean
         Get
-            Return mblnCALRODORClasses
+            Return mblnDACClasses
         End Get
         Set(ByVal Value As Boolean)
-            mblnCALRODORClasses = Value
+            mblnDACClasses = Value
         End Set
     End Property
     Public Property strCatsToExclude() As String

@@ -18,7 +18,7 @@ Public Class clsPDFLabels
     Private mstrFilename As String = "xPDFLabel.xml"
 
     Private mintSelectedLabel As Integer = 0
-    Private mobjSelectedLabel As clsPDFLabel
+    Private mobjSelectedLabel As clsPDFLabel2
 #End Region
 
 #Region "Properties"
@@ -57,7 +57,7 @@ Public Class clsPDFLabels
         Set(value As Integer)
             mintSelectedLabel = value
             If mobjSelectedLabel Is Nothing Then
-                mobjSelectedLabel = New clsPDFLabel
+                mobjSelectedLabel = New clsPDFLabel2
             End If
             ' Loads by strFilename, not by the index, so set strFilename before setting this
             ' property.
@@ -68,15 +68,15 @@ Public Class clsPDFLabels
         End Set
     End Property
 
-    Public Property objSelectedLabel As clsPDFLabel
+    Public Property objSelectedLabel As clsPDFLabel2
         Get
             ' Creates an empty label on demand, so this never returns Nothing.
             If mobjSelectedLabel Is Nothing Then
-                mobjSelectedLabel = New clsPDFLabel
+                mobjSelectedLabel = New clsPDFLabel2
             End If
             Return mobjSelectedLabel
         End Get
-        Set(value As clsPDFLabel)
+        Set(value As clsPDFLabel2)
             mobjSelectedLabel = value
         End Set
     End Property

@@ -14,6 +14,13 @@ Public Class clsPDFReport2
         inteMSI
         inteCount
     End Enum
+    ''' The same codes as clsPDFDataItem2's line types.
+    Public Enum enumLineType
+        inteText = 0
+        inteLogo = 1
+        inteLine = 2
+        inteBox = 3
+    End Enum
     Private mstrError As String = ""
     Private mobjDoc As C1.C1Pdf.C1PdfDocument
     Private mobjFont As System.Drawing.Font

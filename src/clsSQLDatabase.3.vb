@@ -432,7 +432,7 @@ Partial Public Class clsSQLDatabase
 
         Dim strBold As String = "N"
         Dim strSide As String = "L"
-        Dim intFontSize As LabelMajorFontType = 0
+        Dim intFontSize As Integer = 0
 
         strFontName = "Arial"
         stringFontColor = "Black"

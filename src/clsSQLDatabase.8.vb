@@ -285,6 +285,15 @@ Partial Public Class clsSQLDatabase
             Return tobjConn2
         End Get
     End Property
+    ''' Opens the cached objConn unless it is already open, so the calls nest.
+    Public Function OpenConnection() As Boolean
+        If objConn.State <> ConnectionState.Open Then objConn.Open()
+        Return True
+    End Function
+    Public Function CloseConnection() As Boolean
+        objConn.Close()
+        Return True
+    End Function
 
 
     ' DoesTableExist = Does a given table exist ?

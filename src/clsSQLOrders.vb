@@ -525,7 +525,7 @@ Public Class clsSQLOrders
         End Try
         Return blnReturn
     End Function
-    Private Function CreateHOGrid() As Boolean
+    Public Function LoadHistoryOrders() As Boolean
         Dim strSQL As String = ""
         Try
             Call ResetDT()

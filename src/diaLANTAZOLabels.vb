@@ -730,7 +730,7 @@ Public Class diaLANTAZOLabels
 
             If blnResult = False Then
                 Dim strItem As String
-                strItem = mobjItem2.FindViaCALRODORLogic(txtItem.Text, "None")
+                strItem = mobjItem2.FindViaDACLogic(txtItem.Text, "None")
                 If mobjItem2.strItem.Trim.Length > 0 Then
                     ' A description of "Not in File" is treated as not found.
                     If mobjItem2.strItem = "Not in File" Then

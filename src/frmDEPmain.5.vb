@@ -71,7 +71,7 @@ Partial Public Class frmDEPmain
 
 
             'See if the downlaod delivery orders screen should appear
-            If (objSettings.blnCALRODOROffice = True) Then
+            If (objSettings.blnDACOffice = True) Then
 
                 btnDOUpdate.Visible = True
                 lblDOHdr.Visible = True
@@ -95,7 +95,7 @@ Partial Public Class frmDEPmain
             End If
 
             'Highlight the text color if too old.
-            If objSettings.blnCALRODOROffice = True Then
+            If objSettings.blnDACOffice = True Then
                 If aStale Then
                     ' The auto-load runs before the labels are coloured, and the colour still
                     ' reflects the staleness read before the load.
@@ -296,14 +296,14 @@ updateWindow:
         End Try
     End Sub
 
-    Private Sub strMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = vbBlack)
+    Private Sub strMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
         Dim aColor As System.Drawing.Color
 
         aColor = System.Drawing.Color.Black
 
         ' An empty message clears the label without adding anything to the notes.
         lblInst.Text = pstrMessage
-        ' Any value above zero marks the message as an error. The default vbBlack is zero.
+        ' Any value above zero marks the message as an error. The default is zero.
         If pintColor > 0 Then
             aColor = System.Drawing.Color.Red
             If pstrMessage.Trim.Length > 0 Then
@@ -321,7 +321,7 @@ updateWindow:
             End If
         End If
     End Sub
-    Private Sub strMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = vbBlack)
+    Private Sub strMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
         Dim aColor As System.Drawing.Color
 
         aColor = System.Drawing.Color.Black
@@ -435,7 +435,7 @@ updateWindow:
             lblPbar.Visible = True
             lblInst.Text = "Download started..."
             aStatus = myFTP.LastReply
-            aStatus = aStatus.Replace(objSettings.strHostCALRODORFolder.ToUpper, "")
+            aStatus = aStatus.Replace(objSettings.strHostDACFolder.ToUpper, "")
             pbar.Visible = True
         Else
             lblInst.Text = aStatus

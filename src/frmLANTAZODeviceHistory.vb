@@ -148,7 +148,7 @@ Public Class frmLANTAZODeviceHistory
         Try
             lblFilter.Text = frmParent.cboCategories.Text.Trim
 
-            dg.DataSource = mobjDeviceHistory.Item(mintFilterBy, mstrFilterBy, 0, "")
+            dg.DataSource = mobjDeviceHistory.dtHistory(mintFilterBy, mstrFilterBy, 0, "")
             dg.AutoResizeColumns()
 
             Try

@@ -68,7 +68,7 @@ Public Class frmLANTAZOItemSearch
                 Throw New Exception("Restrict the search by entering a partial description, item# or scancode.")
             End If
 
-            dg.DataSource = mobjItemSearch.Filter(mstrFilterBy, mstrSortBy, mblnSortDesc)
+            dg.DataSource = mobjItemSearch.dtHistory(mstrFilterBy, mstrSortBy, mblnSortDesc)
             dg.AutoResizeColumns()
 
             With dg

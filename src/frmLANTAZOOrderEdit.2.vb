@@ -112,7 +112,7 @@ Partial Public Class frmLANTAZOOrderEdit
 
             ' The office tab is kept only when the office setting is on. Otherwise it is taken out
             ' of the tab control rather than hidden.
-            If modLANTAZOGlobals.objSettings.blnCALRODOROffice Then
+            If modLANTAZOGlobals.objSettings.blnDACOffice Then
             Else
                 Me.TabControl1.TabPages.Remove(TabPage3)
             End If
@@ -121,7 +121,7 @@ Partial Public Class frmLANTAZOOrderEdit
             ' only when all four are off, so each enabled setting returns before the removal
             ' below.
             If modLANTAZOGlobals.objSettings.blnCompanyEmail Then Exit Sub
-            If modLANTAZOGlobals.objSettings.blnCALRODORConnect Then Exit Sub
+            If modLANTAZOGlobals.objSettings.blnDACConnect Then Exit Sub
             If modLANTAZOGlobals.objSettings.blnCompanyWeb Then Exit Sub
             If modLANTAZOGlobals.objSettings.blnInfobate Then Exit Sub
             Me.TabControl1.TabPages.Remove(TabPage2)

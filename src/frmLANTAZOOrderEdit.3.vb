@@ -67,7 +67,7 @@ Partial Public Class frmLANTAZOOrderEdit
             Try : btnLabels.Visible = objSettings.blnLabelPrinting : Catch ex As Exception : btnLabels.Visible = False : mstrError = ex.Message : End Try
 
             Try
-                grpDC.Visible = objSettings.blnCALRODORConnect
+                grpDC.Visible = objSettings.blnDACConnect
                 lblDCSite.Text = strDCSite
                 lblDCUser.Text = strDCUser
             Catch ex As Exception
@@ -96,7 +96,7 @@ Partial Public Class frmLANTAZOOrderEdit
                 mstrError = ex.Message
             End Try
             Try
-                btnDORefresh.Enabled = objSettings.blnCALRODOROffice
+                btnDORefresh.Enabled = objSettings.blnDACOffice
                 LoadDOGrid()
             Catch ex As Exception
                 btnDORefresh.Enabled = False

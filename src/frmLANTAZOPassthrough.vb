@@ -75,7 +75,7 @@ Public Class frmLANTAZOPassthrough
             mlngCommPort = Val(objSettings.strColDevPort)
 
 
-            Me.lblCustomer.Text = objSettings.objDatabase.dtCusts(1).Item(1) & "-" & objSettings.objDatabase.dtCusts(1).Item(2)
+            Me.lblCustomer.Text = objSettings.objDatabase.dtCusts.Rows(1).Item(1) & "-" & objSettings.objDatabase.dtCusts.Rows(1).Item(2)
 
             Return True
         Catch ex As Exception

@@ -646,4 +646,30 @@ Module modLANTAZOGlobals
 #End Region
     Public strBatteryMessage As String = ""
     Public blnAutoSaveOrders As Boolean = False
+    ''' Message kinds handed to strMessage's pintColor, where a value above zero marks an error.
+    Public Enum MsgType
+        Info = 0
+        Information = 0
+        [Error] = 1
+    End Enum
+    Public Function LoadRegistryValueWithEncryption(ByRef pstrVN As String, ByRef pstrVD As String, ByRef pstrDD As String, ByRef pstrError As String) As Boolean
+        Return objSettings.LoadRegistryValue(pstrVN, pstrVD, pstrDD, pstrError)
+    End Function
+    Public Function SetRegistryValueWithEncryption(ByRef pstrVN As String, ByRef pstrVD As String, ByRef pstrError As String) As Boolean
+        Return objSettings.SetRegistryValueWithEncryption(pstrVN, pstrVD, pstrError)
+    End Function
+    ''' Extracts every entry of the zip file into the folder, overwriting what is there.
+    Public Function unzipFile(ByVal pstrZipPathFile As String, ByVal pstrFolder As String) As Boolean
+        Try
+            Using objZip As System.IO.Compression.ZipArchive = System.IO.Compression.ZipFile.OpenRead(pstrZipPathFile)
+                For Each objEntry As System.IO.Compression.ZipArchiveEntry In objZip.Entries
+                    If objEntry.Name.Length > 0 Then System.IO.Compression.ZipFileExtensions.ExtractToFile(objEntry, System.IO.Path.Combine(pstrFolder, objEntry.FullName), True)
+                Next
+            End Using
+            Return True
+        Catch ex As Exception
+            gstrError = ex.Message
+            Return False
+        End Try
+    End Function
 End Module

@@ -1,0 +1,8 @@
+''' <summary>
+''' Opened from the order screen's history tab for the current order.
+''' </summary>
+Public Class frmLANTAZOProductSearch
+    Inherits System.Windows.Forms.Form
+
+    Public frmParent As frmLANTAZOOrderEdit
+End Class
