@@ -6,7 +6,7 @@ Public Class clsDEBatches
     Private mstrError As String = ""
     Private mstrMessage As String = ""
     Private mstrFilename As String = "99999901.LBL"
-    Private mstrLocalFile As String = objSettings.strLocalImportPath & "\" & mstrFilename
+    Private mstrLocalFile As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & mstrFilename
     Private mdt As DataTable
     Private mdrFilteredRows() As DataRow
     Private mobjSelItems As clsLANTAZOSelItems

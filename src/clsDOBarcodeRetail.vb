@@ -72,7 +72,7 @@ Public Class clsDOBarcodeRetail
         ' the Try, so an empty table or a missing column throws to the caller instead of returning
         ' "F".
         Dim strExample As String = pobjLabData.dt.Rows(0)("Example")
-        Dim strCurFilename As String = objSettings.strTempPath & "\" & strExample & ".gif"
+        Dim strCurFilename As String = objSettings.strTempPath & IO.Path.DirectorySeparatorChar & strExample & ".gif"
 
         Try
             Dim inteStartX As Integer
@@ -205,7 +205,7 @@ Public Class clsDOBarcodeRetail
         Dim strCurFiletoPDF As String
 
         Dim strExample As String = pobjLabData.dtData.Rows(0)("colExample")
-        strCurFilename = objSettings.strTempPath & "\" & strExample & ".gif"
+        strCurFilename = objSettings.strTempPath & IO.Path.DirectorySeparatorChar & strExample & ".gif"
 
         Try
             Dim inteStartX As Integer
@@ -329,8 +329,8 @@ Public Class clsDOBarcodeRetail
                             ByVal pblnReplaceExistingBC As Boolean) As String
         Dim strExample As String = pobjLabData.dt.Rows(0)("Example")
         Dim strRevFilename As String = "I" & strExample
-        Dim strRevCurFilename As String = objSettings.strTempPath & "\" & strRevFilename & ".gif"
-        Dim strCurFilename As String = objSettings.strTempPath & "\" & strExample & ".gif"
+        Dim strRevCurFilename As String = objSettings.strTempPath & IO.Path.DirectorySeparatorChar & strRevFilename & ".gif"
+        Dim strCurFilename As String = objSettings.strTempPath & IO.Path.DirectorySeparatorChar & strExample & ".gif"
         Dim strCurFiletoPDF As String
 
         Try
@@ -368,7 +368,7 @@ Public Class clsDOBarcodeRetail
             For Each objRow As DataRow In pobjLabData.dt.Rows
                 If objRow("BarcodeType") <> "None" Then
                     'Print Barcode File
-                    strCurFilename = objSettings.strTempPath & "\" & objRow("BarcodeType") & strExample & ".gif"
+                    strCurFilename = objSettings.strTempPath & IO.Path.DirectorySeparatorChar & objRow("BarcodeType") & strExample & ".gif"
                     strCurFilename = getBarcodeFile(strCurFilename, pobjSheet, objRow)
 
                     inteW = objRow("FontSize")

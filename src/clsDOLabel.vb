@@ -369,8 +369,8 @@ Public Class clsDOLabel
         Try
 
             'Adds Default Path if needed
-            If pstrPathFilename.Substring(0, 2) = "DO" Then pstrPathFilename = objSettings.strLabelSheetPath & "\" & pstrPathFilename
-            If pstrPathFilename.IndexOf("\") < 0 Then pstrPathFilename = objSettings.strLabelSheetPath & "\" & pstrPathFilename
+            If pstrPathFilename.Substring(0, 2) = "DO" Then pstrPathFilename = objSettings.strLabelSheetPath & IO.Path.DirectorySeparatorChar & pstrPathFilename
+            If pstrPathFilename.IndexOf(IO.Path.DirectorySeparatorChar) < 0 Then pstrPathFilename = objSettings.strLabelSheetPath & IO.Path.DirectorySeparatorChar & pstrPathFilename
 
             'load from XML file
             Dim srcTree As New XDocument
@@ -459,9 +459,9 @@ Public Class clsDOLabel
 
             'Adds Default Path if needed      ... rather add to configuration table as Default path, but then makes file harder to find or share
             If pstrPathFile.Substring(0, 2) = "DO" Then
-                pstrPathFile = objSettings.strLabelSheetPath & "\" & pstrPathFile
-            ElseIf pstrPathFile.IndexOf("\") < 0 Then
-                pstrPathFile = objSettings.strLabelSheetPath & "\" & pstrPathFile
+                pstrPathFile = objSettings.strLabelSheetPath & IO.Path.DirectorySeparatorChar & pstrPathFile
+            ElseIf pstrPathFile.IndexOf(IO.Path.DirectorySeparatorChar) < 0 Then
+                pstrPathFile = objSettings.strLabelSheetPath & IO.Path.DirectorySeparatorChar & pstrPathFile
             End If
 
 
@@ -514,7 +514,7 @@ Public Class clsDOLabel
 
             ' The row Name comes from mstrDialog, the Dialog element of the XML, not from strName.
             ' The sheet folder prefix is removed, so a name built by the "DO" rule is stored bare.
-            sqlComm.Parameters.AddWithValue("@Name", mstrDialog.Replace(objSettings.strLabelSheetPath & "\", ""))
+            sqlComm.Parameters.AddWithValue("@Name", mstrDialog.Replace(objSettings.strLabelSheetPath & IO.Path.DirectorySeparatorChar, ""))
             ' A Nothing description is stored as an empty string.
             sqlComm.Parameters.AddWithValue("@Description", If(strDescription, ""))
             ' Each token is swapped for the value's string form. No token is the start of another,
@@ -550,7 +550,7 @@ Public Class clsDOLabel
 
     Public Function ShowPage() As String
         'Builds Image of the Page with Labels as a preview
-        Dim strFileName As String = objSettings.strLabelSheetPath & "\Page.gif"   '05AUG16
+        Dim strFileName As String = objSettings.strLabelSheetPath & IO.Path.DirectorySeparatorChar & "Page.gif"   '05AUG16
         Dim pgImg As System.Drawing.Bitmap
         Dim g As Drawing.Graphics
         Dim p As Drawing.Pen

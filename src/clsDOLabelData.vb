@@ -140,7 +140,7 @@ Public Class clsDOLabelData
 
             Dim tstrFile As String = pstrFile
 
-            tstrFile = objSettings.strLabelVersionsPath & "\" & tstrFile
+            tstrFile = objSettings.strLabelVersionsPath & IO.Path.DirectorySeparatorChar & tstrFile
 
             Dim tXML As XDocument = New XDocument
             Try

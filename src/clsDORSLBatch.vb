@@ -13,7 +13,7 @@ Public Class clsDORSLBatch
     ''' strTempPath does not affect this instance.
     ''' </summary>
     Dim mstrPath As String = objSettings.strTempPath
-    Dim mstrPDFFileName As String = objSettings.strTempPath & "\DACLabelsRetail.pdf"
+    Dim mstrPDFFileName As String = objSettings.strTempPath & IO.Path.DirectorySeparatorChar & "DACLabelsRetail.pdf"
     Dim mobjPDF As New clsDOPDFReport
     Dim mobjLabel As clsDOLabel
     Dim mobjLabelData As clsDOLabelData
@@ -277,7 +277,7 @@ Public Class clsDORSLBatch
             strFilename = strFilename.Replace("\", "")
             strFilename = strFilename.Replace(".", "")
             strFilename = strFilename.Replace(" ", "")
-            strFilename = mstrPath & "\x" & strFilename & ".xml"
+            strFilename = mstrPath & IO.Path.DirectorySeparatorChar & "x" & strFilename & ".xml"
             Try
                 mXMLSettings = XDocument.Load(strFilename)
                 Return True

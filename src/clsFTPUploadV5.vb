@@ -443,7 +443,7 @@ Public Class clsFTPUploadV5
         Try
             Dim alreadySyncd As Integer = 0
             Dim strFile As String = objSettings.strScanFile
-            Dim strPath As String = objSettings.strLocalImportPath & "\" & strFile
+            Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             alreadySyncd = pftp.GetFile(strFile, strPath)
             If alreadySyncd Then
                 pstrMessage += strFile & " file downloaded. "
@@ -463,7 +463,7 @@ Public Class clsFTPUploadV5
         Try
             Dim alreadySyncd As Integer = 0
             Dim strFile As String = objSettings.strItemFile
-            Dim strPath As String = objSettings.strLocalImportPath & "\" & strFile
+            Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             alreadySyncd = pftp.GetFile(strFile, strPath)
             If alreadySyncd Then
                 pstrMessage += strFile & " file downloaded. "
@@ -483,7 +483,7 @@ Public Class clsFTPUploadV5
         Try
             Dim alreadySyncd As Integer = 0
             Dim strFile As String = objSettings.strClassFile
-            Dim strPath As String = objSettings.strLocalImportPath & "\" & strFile
+            Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             alreadySyncd = pftp.GetFile(strFile, strPath)
             ' Integer is compared with Boolean here. True converts to -1, so a successful GetFile
             ' (-1) satisfies the test. Unlike the other DAT helpers, a failed class download
@@ -513,9 +513,9 @@ Public Class clsFTPUploadV5
         Try
             Dim alreadySyncd As Integer = 0
             Dim strFile As String = objSettings.strPriceFilename
-            Dim strPath As String = objSettings.strLocalImportPath & "\" & strFile
+            Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             Dim strZipFile As String = strFile.Replace(".PRC", ".ZIP")
-            Dim strZipPathFile As String = objSettings.strLocalImportPath & "\" & strZipFile
+            Dim strZipPathFile As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strZipFile
             If objSettings.blnZipDACFiles Then
                 alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
                 If alreadySyncd Then
@@ -550,9 +550,9 @@ Public Class clsFTPUploadV5
         Try
             Dim alreadySyncd As Integer = 0
             Dim strFile As String = objSettings.strAltPriceFilename
-            Dim strPath As String = objSettings.strLocalImportPath & "\" & strFile
+            Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             Dim strZipFile As String = strFile.Replace(".PRC", ".ZIP")
-            Dim strZipPathFile As String = objSettings.strLocalImportPath & "\" & strZipFile
+            Dim strZipPathFile As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strZipFile
             ' A blank alternate price name returns False, and DownloadDATFiles then logs it as a
             ' failed download.
             If objSettings.strAltPriceFilename.Trim.Length = 0 Then
@@ -674,12 +674,12 @@ Public Class clsFTPUploadV5
             End If
             Dim alreadySyncd As Integer = 0
             Dim strFile As String = objSettings.strDOOGFilename
-            Dim strPath As String = objSettings.strDACOfficePath & "\" & strFile
+            Dim strPath As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strFile
             ' Replace is case-sensitive, so only an upper-case ".PDF" maps to ".ZIP" (X.PDF
             ' becomes X.ZIP). A lower-case name stays unchanged, and the ZIP attempt then targets
             ' the plain file name.
             Dim strZipFile As String = objSettings.strDOOGFilename.Replace(".PDF", ".ZIP")
-            Dim strZipPathFile As String = objSettings.strDACOfficePath & "\" & strZipFile
+            Dim strZipPathFile As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strZipFile
             If objSettings.blnZipDOFiles Then
                 alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
                 If alreadySyncd Then
@@ -789,7 +789,7 @@ goa:
             Dim alreadySyncd As Integer = 0
 
             Dim strZipFile As String = objSettings.strDOHotListFilename.Replace(".CSV", ".ZIP")
-            Dim strZipPathFile As String = objSettings.strDACOfficePath & "\" & strZipFile
+            Dim strZipPathFile As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
                 alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
@@ -930,7 +930,7 @@ goa:
 
             alreadySyncd = 0
             strZipFile = objSettings.strDOSRFilename.Replace(".DOR", ".ZIP")
-            strZipPathFile = objSettings.strDOSRPath & "\" & strZipFile
+            strZipPathFile = objSettings.strDOSRPath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
                 alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
@@ -1006,7 +1006,7 @@ goa:
 
             alreadySyncd = 0
             strZipFile = objSettings.strDOAltSRFilename.Replace(".DOR", ".ZIP")
-            strZipPathFile = objSettings.strDOAltSRPath & "\" & strZipFile
+            strZipPathFile = objSettings.strDOAltSRPath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
                 alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
@@ -1125,7 +1125,7 @@ goa:
             Dim alreadySyncd As Integer = 0
 
             Dim strZipFile As String = objSettings.strDOVoidsFilename.Replace(".CSV", ".ZIP")
-            Dim strZipPathFile As String = objSettings.strDACOfficePath & "\" & strZipFile
+            Dim strZipPathFile As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
                 alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
@@ -1217,16 +1217,16 @@ goa:
             Select Case objSettings.intModeIndex
                 Case 0  'sr
                     blnFTP = mftp.ChangeRemoteDir("S" & pstrSRNum.Trim.ToUpper)
-                    strLocalPath = objSettings.strDACOfficePath & "\S" & pstrSRNum.Trim
+                    strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "S" & pstrSRNum.Trim
                 Case 1  'cust
                     blnFTP = mftp.ChangeRemoteDir("C" & objSettings.strCustNo.Trim.ToUpper)
-                    strLocalPath = objSettings.strDACOfficePath & "\C" & objSettings.strCustNo.Trim
+                    strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "C" & objSettings.strCustNo.Trim
                 Case 2
                     blnFTP = mftp.ChangeRemoteDir("C" & objSettings.strCustNo.Trim.ToUpper)
-                    strLocalPath = objSettings.strDACOfficePath & "\C" & objSettings.strCustNo.Trim
+                    strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "C" & objSettings.strCustNo.Trim
                 Case Else
                     blnFTP = mftp.ChangeRemoteDir("S" & pstrSRNum.Trim.ToUpper)
-                    strLocalPath = objSettings.strDACOfficePath & "\S" & pstrSRNum.Trim
+                    strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "S" & pstrSRNum.Trim
             End Select
             If Not System.IO.Directory.Exists(strLocalPath) Then
                 System.IO.Directory.CreateDirectory(strLocalPath)
@@ -1280,7 +1280,7 @@ goa:
 
             alreadySyncd = 0
             Dim strZipFile As String = strFile.Replace(".DOR", ".ZIP")
-            strPathFile = pstrLocalPath & "\" & strZipFile
+            strPathFile = pstrLocalPath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
                 alreadySyncd = pftp.GetFile(strZipFile, strPathFile)
@@ -1334,7 +1334,7 @@ goa:
             ' The customer number is trimmed and left-padded with zeros to six characters. " 123"
             ' becomes C000123.OSH, and "1234567" stays C1234567.OSH.
             strFile = "C" & pstrCustomer.Trim.PadLeft(6, "0"c) & ".OSH"
-            strPathFile = objSettings.strDACOfficePath & "\" & strFile
+            strPathFile = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strFile
             alreadySyncd = pftp.GetFile(strFile, strPathFile)
             If alreadySyncd Then
                 pstrMessage += "Order History downloaded: " & alreadySyncd & vbCrLf

@@ -285,7 +285,7 @@ Public Class clsLANTAZOCustHistory
             ' prefix and extension.
             strCustomer = pstrPathFile
             strCustomer = strCustomer.Replace(objSettings.strDOSRPath, "")
-            strCustomer = strCustomer.Replace("\C", "")
+            strCustomer = strCustomer.Replace(IO.Path.DirectorySeparatorChar & "C", "")
             strCustomer = strCustomer.Replace(".OSH", "")
 
             Using dbConn As New SQLiteConnection(objSettings.objDatabase.strConn)
@@ -507,7 +507,7 @@ Public Class clsLANTAZOCustHistory
             linterests = False
             strCustomer = pstrPathFile
             strCustomer = strCustomer.Replace(objSettings.strDOSRPath, "")
-            strCustomer = strCustomer.Replace("\C", "")
+            strCustomer = strCustomer.Replace(IO.Path.DirectorySeparatorChar & "C", "")
             strCustomer = strCustomer.Replace(".OSH", "")
 
             Using dbConn As New SQLiteConnection(objSettings.objDatabase.strConn)
@@ -730,7 +730,7 @@ Public Class clsLANTAZOCustHistory
             ' The same path rule applies here, but against strDOAltSRPath. That path also must not
             ' end in a backslash.
             strCustomer = strCustomer.Replace(objSettings.strDOAltSRPath, "")
-            strCustomer = strCustomer.Replace("\C", "")
+            strCustomer = strCustomer.Replace(IO.Path.DirectorySeparatorChar & "C", "")
             strCustomer = strCustomer.Replace(".OSH", "")
 
             Using dbConn As New SQLiteConnection(objSettings.objDatabase.strConn)

@@ -196,7 +196,7 @@ Public Class clsLANTAZOOrder
             '
             'Set the full path and file name as required
             strPath = objSettings.strLocalSavePath
-            strFile = strPath & "\" & pstrFilename
+            strFile = strPath & IO.Path.DirectorySeparatorChar & pstrFilename
 
             If Not Directory.Exists(strPath) Then
                 'create the directory
@@ -238,7 +238,7 @@ Public Class clsLANTAZOOrder
             '
             'Set the full path and file name as required
             strPath = objSettings.strLocalExportPath
-            strFile = strPath & "\" & pstrFilename
+            strFile = strPath & IO.Path.DirectorySeparatorChar & pstrFilename
 
             If Not Directory.Exists(strPath) Then
                 'create the directory
@@ -1558,7 +1558,7 @@ Public Class clsLANTAZOOrder
             strPath = objSettings.strOrderSheetPath
             ' The file is written to the order-sheet folder under mstrNewFileName, and any
             ' existing file with that name is deleted first.
-            strFile = strPath & "\" & mstrNewFileName
+            strFile = strPath & IO.Path.DirectorySeparatorChar & mstrNewFileName
             strLine = ""
 
             If Not Directory.Exists(strPath) Then

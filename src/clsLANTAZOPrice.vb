@@ -147,7 +147,7 @@ Public Class clsLANTAZOPrice
             Dim strImportFile As String = ""
             Dim dtLastModified As Date = dteNull
 
-            strImportFile = objSettings.strLocalImportPath & "\" & strCustomerFile
+            strImportFile = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strCustomerFile
             Dim objFI As System.IO.FileInfo
             objFI = New System.IO.FileInfo(strImportFile)
 

@@ -161,7 +161,7 @@ Partial Public Class clsLANTAZOSettings
         Dim strError As String = ""
         Try
             ' With no backslash this is -1, Substring throws, and the method returns False.
-            Dim i As Integer = pstrPathFilename.LastIndexOf("\")
+            Dim i As Integer = pstrPathFilename.LastIndexOf(IO.Path.DirectorySeparatorChar)
             Dim strPath As String = pstrPathFilename.Substring(0, i)
 
             ' A failure to create the folder is swallowed, so the method still returns True.

@@ -54,37 +54,37 @@ Partial Public Class clsLANTAZOSettings
             ' These builders add the backslash themselves, so a stored folder ending in one gives
             ' a doubled separator. The extension settings must carry their own leading dot:
             ' "C:\Import", "ITEMS" and ".TXT" give "C:\Import\ITEMS.TXT".
-            strItemPathFile = strLocalImportPath & "\" & strImportItemFile & strImportItemFileExt
+            strItemPathFile = strLocalImportPath & IO.Path.DirectorySeparatorChar & strImportItemFile & strImportItemFileExt
         End Get
     End Property
 
     Public ReadOnly Property strClassPathFile As String
         Get
-            strClassPathFile = strLocalImportPath & "\" & strImportClassFile & strImportClassFileExt
+            strClassPathFile = strLocalImportPath & IO.Path.DirectorySeparatorChar & strImportClassFile & strImportClassFileExt
         End Get
     End Property
 
     Public ReadOnly Property strCustomerPathFile As String
         Get
-            strCustomerPathFile = strLocalImportPath & "\" & strImportCustFile & strImportCustFileExt
+            strCustomerPathFile = strLocalImportPath & IO.Path.DirectorySeparatorChar & strImportCustFile & strImportCustFileExt
         End Get
     End Property
 
     Public ReadOnly Property strScanPathFile As String
         Get
-            strScanPathFile = strLocalImportPath & "\" & strImportScanFile & strImportScanFileExt
+            strScanPathFile = strLocalImportPath & IO.Path.DirectorySeparatorChar & strImportScanFile & strImportScanFileExt
         End Get
     End Property
 
     Public ReadOnly Property strPricePathFile As String
         Get
             ' Reading strPriceFilename here can change intModeIndex as a side effect.
-            strPricePathFile = strLocalImportPath & "\" & strPriceFilename
+            strPricePathFile = strLocalImportPath & IO.Path.DirectorySeparatorChar & strPriceFilename
         End Get
     End Property
     Public ReadOnly Property strAltPricePathFile As String
         Get
-            strAltPricePathFile = strLocalImportPath & "\" & strAltPriceFilename
+            strAltPricePathFile = strLocalImportPath & IO.Path.DirectorySeparatorChar & strAltPriceFilename
         End Get
     End Property
 
@@ -92,7 +92,7 @@ Partial Public Class clsLANTAZOSettings
         Get
             ' The test file is built under the export folder, while the item, customer, scan and
             ' price files come from the import folder.
-            strTestPathFile = strLocalExportPath & "\" & mstrTestFile
+            strTestPathFile = strLocalExportPath & IO.Path.DirectorySeparatorChar & mstrTestFile
         End Get
     End Property
 
@@ -121,7 +121,7 @@ Partial Public Class clsLANTAZOSettings
     End Property
     Public ReadOnly Property strDOOGPathFile() As String
         Get
-            strDOOGPathFile = strDACOfficePath & "\" & strDOOGFilename
+            strDOOGPathFile = strDACOfficePath & IO.Path.DirectorySeparatorChar & strDOOGFilename
         End Get
     End Property
     Public ReadOnly Property strDOHotListFilename() As String
@@ -131,7 +131,7 @@ Partial Public Class clsLANTAZOSettings
     End Property
     Public ReadOnly Property strDOHotListPathFile() As String
         Get
-            strDOHotListPathFile = strDACOfficePath & "\" & strDOHotListFilename
+            strDOHotListPathFile = strDACOfficePath & IO.Path.DirectorySeparatorChar & strDOHotListFilename
         End Get
     End Property
     Public ReadOnly Property strDOVoidsFilename() As String
@@ -141,7 +141,7 @@ Partial Public Class clsLANTAZOSettings
     End Property
     Public ReadOnly Property strDOVoidsPathFile() As String
         Get
-            strDOVoidsPathFile = strDACOfficePath & "\" & strDOVoidsFilename
+            strDOVoidsPathFile = strDACOfficePath & IO.Path.DirectorySeparatorChar & strDOVoidsFilename
         End Get
     End Property
 
@@ -165,9 +165,9 @@ Partial Public Class clsLANTAZOSettings
                     ' Numbers are trimmed for the office folder and the .DOR name, so rep " 12 "
                     ' gives the folder "S12" under strDACOfficePath and the file "S12.DOR" inside
                     ' it.
-                    strDOSRPath = strDACOfficePath & "\S" & strSlsmnNo.Trim
+                    strDOSRPath = strDACOfficePath & IO.Path.DirectorySeparatorChar & "S" & strSlsmnNo.Trim
                 Case Else
-                    strDOSRPath = strDACOfficePath & "\C" & strCustNo.Trim
+                    strDOSRPath = strDACOfficePath & IO.Path.DirectorySeparatorChar & "C" & strCustNo.Trim
             End Select
         End Get
     End Property
@@ -186,7 +186,7 @@ Partial Public Class clsLANTAZOSettings
     End Property
     Public ReadOnly Property strDOSRPathFilename() As String
         Get
-            strDOSRPathFilename = strDOSRPath & "\" & strDOSRFilename
+            strDOSRPathFilename = strDOSRPath & IO.Path.DirectorySeparatorChar & strDOSRFilename
         End Get
     End Property
 
@@ -257,7 +257,7 @@ Partial Public Class clsLANTAZOSettings
         Get
             ' Reading this runs strRCVDataFilename, which may change intModeIndex before the name
             ' is built.
-            strRCVDataPathFile = mstrLocalExportPath & "\" & strRCVDataFilename
+            strRCVDataPathFile = mstrLocalExportPath & IO.Path.DirectorySeparatorChar & strRCVDataFilename
         End Get
     End Property
     ''' The RCV files are written into the export folder.
@@ -322,7 +322,7 @@ Partial Public Class clsLANTAZOSettings
         Get
             Select Case intModeIndex
                 Case 0  'salesrep
-                    strDOAltSRPath = strDACOfficePath & "\S" & strAltSRNos.Trim
+                    strDOAltSRPath = strDACOfficePath & IO.Path.DirectorySeparatorChar & "S" & strAltSRNos.Trim
                 Case Else
                     strDOAltSRPath = ""
             End Select
@@ -343,7 +343,7 @@ Partial Public Class clsLANTAZOSettings
     End Property
     Public ReadOnly Property strDOAltSRPathFilename() As String
         Get
-            strDOAltSRPathFilename = strDOAltSRPath & "\" & strDOAltSRFilename
+            strDOAltSRPathFilename = strDOAltSRPath & IO.Path.DirectorySeparatorChar & strDOAltSRFilename
         End Get
     End Property
 
@@ -369,7 +369,7 @@ Partial Public Class clsLANTAZOSettings
         Get
             ' The folder comes from objSettings.strDACPath, not from this instance, so these INI
             ' paths follow whatever objSettings holds.
-            strRCVINIPathFile = objSettings.strDACPath & "\" & strRCVINIFilename
+            strRCVINIPathFile = objSettings.strDACPath & IO.Path.DirectorySeparatorChar & strRCVINIFilename
         End Get
     End Property
     Public ReadOnly Property strRCVDefaultINIFilename() As String
@@ -390,7 +390,7 @@ Partial Public Class clsLANTAZOSettings
         Get
             ' The default INI name depends only on the mode: "Salesrep.INI" for mode 0,
             ' "Customer.INI" otherwise. It sits in the same folder as the per-device INI.
-            strRCVDefaultINIPathFile = objSettings.strDACPath & "\" & strRCVDefaultINIFilename
+            strRCVDefaultINIPathFile = objSettings.strDACPath & IO.Path.DirectorySeparatorChar & strRCVDefaultINIFilename
         End Get
     End Property
 

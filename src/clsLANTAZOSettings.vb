@@ -403,7 +403,7 @@ Partial Public Class clsLANTAZOSettings
     End Function
 
     'properties
-    Private mstrDACPath As String = "C:\DAC"
+    Private mstrDACPath As String = If(IO.Path.DirectorySeparatorChar = "\"c, "C:\DAC", IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "DAC"))
     Private mstrInstallPath As String = gstrInstallPath
     ''' <summary>
     ''' This reads the strDACPath property during initialization. It works only because mstrDACPath
@@ -415,24 +415,24 @@ Partial Public Class clsLANTAZOSettings
     ''' Every path below is built from mstrDACPath when the object is constructed, because field
     ''' initializers run top to bottom. With the default root, this one is "C:\DAC\LabelSheets".
     ''' </summary>
-    Private mstrLabelSheetPath As String = mstrDACPath & "\LabelSheets"
-    Private mstrLabelVersionsPath As String = mstrDACPath & "\LabelVersions"
-    Private mstrLabelAutoBatchesPath As String = mstrDACPath & "\LabelAutoBatches"
-    Private mstrLabelAutoBatchesSavePath As String = mstrDACPath & "\LabelSaveBatches"
-    Private mstrLibraryPath As String = mstrDACPath & "\Library"
-    Private mstrSettingsPath As String = mstrDACPath & "\Settings"
-    Private mstrTempPath As String = mstrDACPath & "\Temp"
-    Private mstrOrderSheetPath As String = mstrDACPath & "\OrderSheets"
-    Private mstrAudioPath As String = mstrDACPath & "\Audio"
-    Private mstrLocalImportPath As String = mstrDACPath & "\FilesToImport"
-    Private mstrLocalExportPath As String = mstrDACPath & "\OrdersToExport"
-    Private mstrLocalSavePath As String = mstrDACPath & "\SavedOrders"
+    Private mstrLabelSheetPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "LabelSheets"
+    Private mstrLabelVersionsPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "LabelVersions"
+    Private mstrLabelAutoBatchesPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "LabelAutoBatches"
+    Private mstrLabelAutoBatchesSavePath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "LabelSaveBatches"
+    Private mstrLibraryPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "Library"
+    Private mstrSettingsPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "Settings"
+    Private mstrTempPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "Temp"
+    Private mstrOrderSheetPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "OrderSheets"
+    Private mstrAudioPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "Audio"
+    Private mstrLocalImportPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "FilesToImport"
+    Private mstrLocalExportPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "OrdersToExport"
+    Private mstrLocalSavePath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "SavedOrders"
     ''' <summary>
     ''' By default this is the same folder as mstrTempPath, but the two are separate fields and can
     ''' differ.
     ''' </summary>
-    Private mstrLocalTempPath As String = mstrDACPath & "\Temp"
-    Private mstrRetailLabelsPath As String = mstrDACPath & "\RetailLabels"
+    Private mstrLocalTempPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "Temp"
+    Private mstrRetailLabelsPath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "RetailLabels"
     Private mstrImportItemFile As String = "ITEMS"
     Private mstrImportItemFileExt As String = ".DAT"
     Private mstrImportClassFile As String = "CLASSES"
@@ -448,16 +448,16 @@ Partial Public Class clsLANTAZOSettings
     ''' This needs mstrLocalExportPath to be declared earlier. By default it gives
     ''' "C:\DAC\OrdersToExport\Test.DAT", and Device.DAT below follows the same rule.
     ''' </summary>
-    Private mstrTestPathFile As String = mstrLocalExportPath & "\" & mstrTestFile
-    Private mstrDACOfficePath As String = mstrDACPath & "\DACOffice"
+    Private mstrTestPathFile As String = mstrLocalExportPath & IO.Path.DirectorySeparatorChar & mstrTestFile
+    Private mstrDACOfficePath As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "DACOffice"
     Private mstrDeviceFile As String = "Device.DAT"
-    Private mstrDevicePathFile As String = mstrLocalExportPath & "\" & mstrDeviceFile
+    Private mstrDevicePathFile As String = mstrLocalExportPath & IO.Path.DirectorySeparatorChar & mstrDeviceFile
     Private mstrDBFilename As String = "DEData.db"
     ''' <summary>
     ''' The database file sits in the import folder, "C:\DAC\FilesToImport\DEData.db" by default, so
     ''' it moves with mstrLocalImportPath.
     ''' </summary>
-    Private mstrDBPathFile As String = mstrLocalImportPath & "\" & mstrDBFilename
+    Private mstrDBPathFile As String = mstrLocalImportPath & IO.Path.DirectorySeparatorChar & mstrDBFilename
     Private mblnNewVersion As Boolean = False
     Private mblnWriteToLog As Boolean = False
     Private mblnTestCnnOnStart As Boolean = False
@@ -627,9 +627,9 @@ Partial Public Class clsLANTAZOSettings
     Private mstrLibFile2 As String = ""
     Private mstrLibDoc3 As String = ""
     Private mstrLibFile3 As String = ""
-    Private mstrPathFileLoadText As Object = "C:\DAC\DEItems.txt"
-    Private mstrPathFileLoadCSV As Object = "C:\DAC\DEItems.csv"
-    Private mstrPathFileLoadOPL9728CSV As Object = "C:\DAC\DATA.TXT"
+    Private mstrPathFileLoadText As Object = mstrDACPath & IO.Path.DirectorySeparatorChar & "DEItems.txt"
+    Private mstrPathFileLoadCSV As Object = mstrDACPath & IO.Path.DirectorySeparatorChar & "DEItems.csv"
+    Private mstrPathFileLoadOPL9728CSV As Object = mstrDACPath & IO.Path.DirectorySeparatorChar & "DATA.TXT"
     Private mstrPathFileLoadCS3070 As Object = "I:\Scanned Barcodes\Barcodes.txt"
     Private mstrMultItemAdd As Object = "True"
     ''' <summary>
@@ -656,9 +656,9 @@ Partial Public Class clsLANTAZOSettings
     ''' backslash lets names be appended directly.
     ''' </summary>
     Private gstrHKEY As Object = "HKEY_CURRENT_USER\SOFTWARE\SELTAVO\DACExpress\"
-    Private mstrPDFOrder As String = mstrDACPath & "\DACExpressOrder.pdf"
-    Private mstrPDFFilename As String = mstrDACPath & "\DACExpressQtyScans.pdf"
-    Private mstrPDFLabel As String = mstrDACPath & "\Item.pdf"
+    Private mstrPDFOrder As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "DACExpressOrder.pdf"
+    Private mstrPDFFilename As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "DACExpressQtyScans.pdf"
+    Private mstrPDFLabel As String = mstrDACPath & IO.Path.DirectorySeparatorChar & "Item.pdf"
     ''' <summary>
     ''' Unlike the helpers above, which are created on first read, these two PDF objects are built
     ''' with every settings object.

@@ -336,7 +336,7 @@ Public Class clsPDFLabel2
     ''' written. Failure shows only in strError, which is also set when the retry below succeeds.
     ''' </summary>
     Public Function ShowPage() As String
-        Dim strPathPage As String = objSettings.strRetailLabelsPath & "\Page.gif"
+        Dim strPathPage As String = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "Page.gif"
         Try
             Dim intX As Integer = 0
             Dim intY As Integer = 0
@@ -469,7 +469,7 @@ Public Class clsPDFLabel2
             ' Names starting with DO are taken as relative to the retail labels folder. A name
             ' shorter than two characters, or Nothing, throws here and Load returns False.
             If pstrPathFilename.Substring(0, 2) = "DO" Then
-                pstrPathFilename = objSettings.strRetailLabelsPath & "\" & pstrPathFilename
+                pstrPathFilename = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & pstrPathFilename
             End If
 
             docXML = New XDocument()
@@ -566,7 +566,7 @@ Public Class clsPDFLabel2
         Try
             'Save to the regular location if not specified
             If pstrPathFile.Substring(0, 2) = "DO" Then
-                pstrPathFile = objSettings.strRetailLabelsPath & "\" & pstrPathFile
+                pstrPathFile = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & pstrPathFile
             End If
             docXML = New XDocument(New XDeclaration("1.0", Nothing, Nothing), Nothing)
 

@@ -402,7 +402,7 @@ Partial Public Class clsPDFLabelSheet2
     ''' written.
     ''' </summary>
     Public Function ShowPage() As String
-        Dim strImgFile As String = objSettings.strRetailLabelsPath & "\Page.gif"
+        Dim strImgFile As String = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "Page.gif"
 
         Dim bmpPage As Bitmap
         Dim grPage As Graphics

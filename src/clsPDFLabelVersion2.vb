@@ -133,7 +133,7 @@ Public Class clsPDFLabelVersion2
 
         ' One fixed output name is overwritten on every call unless the save fallback below
         ' renames it.
-        Dim strTempGraphic As String = objSettings.strRetailLabelsPath & "\RSLVersion.gif"
+        Dim strTempGraphic As String = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "RSLVersion.gif"
         Try
             Dim objBrush As SolidBrush
             Dim objBackground As Bitmap
@@ -195,7 +195,7 @@ Public Class clsPDFLabelVersion2
                         strBarCodeVal = ConvertToCDREAN8Barcode(strBC)
                         ' The file name is keyed on the barcode value, so each label for the same
                         ' item writes the same file.
-                        strBCFile = objSettings.strRetailLabelsPath & "\xCDREAN8-" & strBarCodeVal & ".gif"
+                        strBCFile = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "xCDREAN8-" & strBarCodeVal & ".gif"
                         intBarcodeWidth = rowData("Width")
                         intBarcodeHeight = rowData("Height")
 
@@ -207,7 +207,7 @@ Public Class clsPDFLabelVersion2
                     Case "Item#-3OF9"
                         ' Unlike the other barcodes, the raw item number is used both for the file
                         ' name and as the barcode value; Draw3OF9barcode trims it.
-                        strBCFile = objSettings.strRetailLabelsPath & "\x3OF9-" & strBC & ".gif"
+                        strBCFile = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "x3OF9-" & strBC & ".gif"
                         intBarcodeWidth = rowData("Width")
                         intBarcodeHeight = rowData("Height")
 
@@ -216,7 +216,7 @@ Public Class clsPDFLabelVersion2
 
                     Case "Item#-MSIPlessey"
                         strBarCodeVal = ConvertToMSIBarcode(strBC)
-                        strBCFile = objSettings.strRetailLabelsPath & "\xMSI-" & strBarCodeVal & ".gif"
+                        strBCFile = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "xMSI-" & strBarCodeVal & ".gif"
                         intBarcodeWidth = rowData("Width")
                         intBarcodeHeight = rowData("Height")
 
@@ -225,7 +225,7 @@ Public Class clsPDFLabelVersion2
 
                     Case "UPC#-UPCA"
                         strText = DetermineRetailUPCNumber(1, pdrRetailData)
-                        strBCFile = objSettings.strRetailLabelsPath & "\xUPCA-" & strText & ".gif"
+                        strBCFile = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "xUPCA-" & strText & ".gif"
                         intBarcodeWidth = rowData("Width")
                         intBarcodeHeight = rowData("Height")
 
@@ -244,7 +244,7 @@ Public Class clsPDFLabelVersion2
                         If strText.Trim.Length = 0 Then
                             strText = DetermineRetailUPCNumber(0, pdrRetailData)
                         End If
-                        strBCFile = objSettings.strRetailLabelsPath & "\xUPCA-" & strText & ".gif"
+                        strBCFile = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "xUPCA-" & strText & ".gif"
                         intBarcodeWidth = rowData("Width")
                         intBarcodeHeight = rowData("Height")
 
@@ -385,7 +385,7 @@ Public Class clsPDFLabelVersion2
                                         ' including one starting with two backslashes, is put
                                         ' under strRetailLabelsPath.
                                         If strVal.IndexOf(":") <= 0 Then
-                                            pstrLogoPath = objSettings.strRetailLabelsPath & "\" & strVal
+                                            pstrLogoPath = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & strVal
                                         End If
                                         Try
                                             ' A graphic that cannot be loaded is skipped, and the

@@ -61,7 +61,7 @@ Public Class clsPDFLabels
             End If
             ' Loads by strFilename, not by the index, so set strFilename before setting this
             ' property.
-            mobjSelectedLabel.Load(mstrDefaultPath & "\" & mstrFilename)
+            mobjSelectedLabel.Load(mstrDefaultPath & IO.Path.DirectorySeparatorChar & mstrFilename)
             ' Raised after Load on every set, even when the index is unchanged, so handlers see
             ' the newly loaded layout.
             RaiseEvent SelectedLabel()

@@ -59,7 +59,7 @@ Public Class clsPDFLabels2
             End If
             ' The index is only stored. The file loaded is the one named by strFilename, which
             ' must be set first.
-            mobjSelectedLabel.Load(mstrDefaultPath & "\" & mstrFilename)
+            mobjSelectedLabel.Load(mstrDefaultPath & IO.Path.DirectorySeparatorChar & mstrFilename)
             ' Fires after every set, including a repeat of the same index.
             RaiseEvent SelectedLabel()
         End Set

@@ -52,7 +52,7 @@ Public Class clsPDFRetailLabels2
     ''' the object is created.
     ''' </summary>
     Private mstrDefaultPath As String = objSettings.strRetailLabelsPath
-    Private mstrDefaultTemplateFile As String = "\" & mstrDialog & ".xml"
+    Private mstrDefaultTemplateFile As String = IO.Path.DirectorySeparatorChar & mstrDialog & ".xml"
     Private mstrFileName As String = mstrDefaultPath & mstrDefaultTemplateFile
 
     Public Sub New()
@@ -355,7 +355,7 @@ Public Class clsPDFRetailLabels2
 
 #Region "PDF Settings"
     Private mobjPDF As New clsPDFReport2
-    Private mstrPDFFileName As String = mstrDefaultPath & "\" & mstrDialog & ".pdf"
+    Private mstrPDFFileName As String = mstrDefaultPath & IO.Path.DirectorySeparatorChar & mstrDialog & ".pdf"
     Private mstrPrevBatch As String = ""
     Private mblnPDFView8511 As Boolean = True
     Private mblnPrintHeader As Boolean = True
@@ -874,7 +874,7 @@ Public Class clsPDFRetailLabels2
                             lstrText = prow("UPC1").ToString.Trim
                             ' The image file is named after UPC1, for example the Images folder
                             ' under strDACPath plus "012345678905.jpg".
-                            lstrText = objSettings.strDACPath & "\Images\" & lstrText & ".jpg"
+                            lstrText = objSettings.strDACPath & IO.Path.DirectorySeparatorChar & "Images" & IO.Path.DirectorySeparatorChar & lstrText & ".jpg"
                             mobjPDF.PrintGraphicFromFileNew(lstrText, lsngX, lsngY, lsngWidth, lsngHeight)
                             lstrText = ""
 
@@ -895,7 +895,7 @@ Public Class clsPDFRetailLabels2
                                     ' labels folder. For example, "Graphic:shelf.png" loads
                                     ' shelf.png from that folder.
                                     lstrText = lstrText.Substring(8, lstrText.Length - 8)
-                                    lstrText = objSettings.strRetailLabelsPath & "\" & lstrText
+                                    lstrText = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & lstrText
                                     mobjPDF.PrintGraphicFromFileNew(lstrText, lsngX, lsngY, lsngWidth, lsngHeight)
                                 End If
 

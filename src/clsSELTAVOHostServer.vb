@@ -239,7 +239,7 @@ Public Class clsSELTAVOHostServer
                 Directory.CreateDirectory(objSettings.strLocalExportPath)
             End If
 
-            If File.Exists(objSettings.strLocalExportPath & "\" & objSettings.strRCVDataFilename) Then
+            If File.Exists(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVDataFilename) Then
                 mstrMessage = "Device Code test successful"
             Else
                 ' TestFTPDownload clears and rewrites mstrMessage and mstrError, so the messages
@@ -251,7 +251,7 @@ Public Class clsSELTAVOHostServer
                 ' Reached only when the host has no device file for this code. The new record is
                 ' written locally and is uploaded only by the caller (TestRCVConnection).
                 strInfo = objSettings.CreateDeviceRecord()
-                File.WriteAllText(objSettings.strLocalExportPath & "\" & objSettings.strRCVDataFilename, strInfo)
+                File.WriteAllText(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVDataFilename, strInfo)
                 mstrMessage = "Device Code test successful"
             End If
             Return True
@@ -295,7 +295,7 @@ Public Class clsSELTAVOHostServer
                     ' This deletes the copy under strLocalExportPath. WriteActivateMessageToDAT
                     ' wrote strRCVDataPathFile. The return value of WriteActivateMessageToDAT is
                     ' not checked, so activation reports success even if writing the note failed.
-                    File.Delete(objSettings.strLocalExportPath & "\" & objSettings.strRCVDataFilename)
+                    File.Delete(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVDataFilename)
                     Return True
                 Else
                     Return False
@@ -307,7 +307,7 @@ Public Class clsSELTAVOHostServer
                     objSettings.intModeIndex = 1
                     If DownloadDeviceFile() Then
                         WriteActivateMessageToDAT()
-                        File.Delete(objSettings.strLocalExportPath & "\" & objSettings.strRCVDataFilename)
+                        File.Delete(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVDataFilename)
                         Return True
                     Else
                         Return False
@@ -316,7 +316,7 @@ Public Class clsSELTAVOHostServer
                     objSettings.intModeIndex = 0
                     If DownloadDeviceFile() Then
                         WriteActivateMessageToDAT()
-                        File.Delete(objSettings.strLocalExportPath & "\" & objSettings.strRCVDataFilename)
+                        File.Delete(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVDataFilename)
                         Return True
                     Else
                         Return False
@@ -567,7 +567,7 @@ Public Class clsSELTAVOHostServer
             strInfo += "on " & Now() & vbCrLf
             strInfo += ".....by " & Application.LocalUserAppDataPath & vbCrLf
 
-            File.AppendAllText(objSettings.strLocalExportPath & "\" & objSettings.strRCVDataFilename, strInfo)
+            File.AppendAllText(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVDataFilename, strInfo)
 
             If Not UploadDeviceFile() Then
                 objEvents.WriteToLog(343, "Test file could not be sent. " & mstrError, EventLogEntryType.Warning)
@@ -608,7 +608,7 @@ Public Class clsSELTAVOHostServer
             strInfo += "on " & Now() & vbCrLf
             strInfo += ".....by " & Application.LocalUserAppDataPath & vbCrLf
 
-            File.AppendAllText(objSettings.strLocalExportPath & "\" & objSettings.strRCVDataFilename, strInfo)
+            File.AppendAllText(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVDataFilename, strInfo)
 
             If Not UploadDeviceFile() Then
                 objEvents.WriteToLog(343, "Orders could not be sent. " & mstrError, EventLogEntryType.Warning)
@@ -869,7 +869,7 @@ Public Class clsSELTAVOHostServer
         Try
             mstrMessage = ""
             mstrError = ""
-            Dim strPathFile As String = objSettings.strLocalImportPath & "\" & objSettings.strImportItemFile & objSettings.strImportItemFileExt
+            Dim strPathFile As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & objSettings.strImportItemFile & objSettings.strImportItemFileExt
             Dim strFilename As String = objSettings.strImportItemFile & objSettings.strImportItemFileExt
             If mobjFTP.DownloadDATFiles(False, True, False, False, False, False) Then
                 mstrMessage = "Downloaded Item file. "
@@ -918,7 +918,7 @@ Public Class clsSELTAVOHostServer
         Try
             mstrMessage = ""
             mstrError = ""
-            Dim strPathFile As String = objSettings.strLocalImportPath & "\" & objSettings.strImportItemFile & objSettings.strImportItemFileExt
+            Dim strPathFile As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & objSettings.strImportItemFile & objSettings.strImportItemFileExt
             Dim strFilename As String = objSettings.strImportItemFile & objSettings.strImportItemFileExt
             mstrMessage = "Downloaded Item file. "
 
@@ -1054,7 +1054,7 @@ Public Class clsSELTAVOHostServer
             ' Replace is case-sensitive: "PRICE.PRC" becomes "PRICE.ZIP", but a name ending ".prc"
             ' is left unchanged and the zip path will not match.
             strFilename = strFilename.Replace(".PRC", ".ZIP")
-            strPathFile = objSettings.strLocalImportPath & "\" & strFilename
+            strPathFile = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFilename
             ' Zipped path: download, unzip into the import folder, then delete the zip. If any of
             ' these steps fails, blnPass stays False and the plain download below runs.
             If blnZipped Then
@@ -1184,7 +1184,7 @@ Public Class clsSELTAVOHostServer
             Dim blnZipped As Boolean = objSettings.blnZipDACFiles
             Dim strFilename As String = objSettings.strAltPriceFilename
             strFilename = strFilename.Replace(".PRC", ".ZIP")
-            Dim strPathFile As String = objSettings.strLocalImportPath & "\" & strFilename
+            Dim strPathFile As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFilename
             If blnZipped Then
                 If mobjFTP.DownloadDATFiles(False, False, False, False, False, True) Then
                     If unzipFile(strPathFile, objSettings.strLocalImportPath) Then
@@ -1281,7 +1281,7 @@ Public Class clsSELTAVOHostServer
         Dim blnOutOfDate As Boolean = True
 
         Try
-            strPathFile = objSettings.strLocalImportPath & "\" & strFile
+            strPathFile = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             Dim fiDATFile As FileInfo = New FileInfo(strPathFile)
             If fiDATFile.Exists Then
                 dteLast = fiDATFile.LastWriteTime.Date
@@ -1527,13 +1527,13 @@ Public Class clsSELTAVOHostServer
                 Directory.CreateDirectory(objSettings.strLocalExportPath)
             End If
 
-            If File.Exists(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename) Then
+            If File.Exists(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename) Then
                 mstrMessage += "File exists so delete it. "
-                File.Delete(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename)
+                File.Delete(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename)
             End If
 
             strInfo = ""
-            File.WriteAllText(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename, strInfo)
+            File.WriteAllText(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename, strInfo)
             mstrMessage += "Create an empty file. "
             Return True
         Catch ex As Exception
@@ -1555,7 +1555,7 @@ Public Class clsSELTAVOHostServer
         Try
             mstrMessage = ""
             mstrError = ""
-            strPathFile = objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename
+            strPathFile = objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename
             strFile = objSettings.strRCVFilename
             If mobjFTP.TestUpload(strPathFile, strFile, "IN", mstrError, mstrMessage, False) Then
                 mstrMessage = "Uploaded file. "
@@ -1617,7 +1617,7 @@ Public Class clsSELTAVOHostServer
 
                 ' do we need to go through sub directories ???????
                 For Each fiOrder In dirExport.GetFiles("S*.ORD")
-                    currentFile = objSettings.strLocalSavePath & "\" & fiOrder.Name
+                    currentFile = objSettings.strLocalSavePath & IO.Path.DirectorySeparatorChar & fiOrder.Name
                     ' FileInfo.MoveTo throws if the destination exists, so an older saved copy
                     ' with the same name is deleted first and overwritten in effect.
                     If System.IO.File.Exists(currentFile) Then System.IO.File.Delete(currentFile)

@@ -316,7 +316,7 @@ Partial Public Class clsSQLDatabase
             ' C:\Office\HL1234.CSV becomes \HL1234.CSV, then 1234.CSV, then 1234. Replace is
             ' case-sensitive, so only an upper-case HL prefix and .CSV extension are stripped.
             strTableID = pstrPathFile.Replace(objSettings.strDACOfficePath, "")
-            strTableID = strTableID.Replace("\HL", "")
+            strTableID = strTableID.Replace(IO.Path.DirectorySeparatorChar & "HL", "")
             strTableID = strTableID.Replace(".CSV", "")
             strSQLTemp = "INSERT INTO HotListItems (ID, Whse, CatNo, SCNo, PCNo, Brand, PHNo, ItemNo, Item) VALUES (:ID,:W,:Cat,:SC,:PC,:B,:PH,:IN,:IM); "
             strSQLCommand = strSQLTemp
@@ -421,7 +421,7 @@ Partial Public Class clsSQLDatabase
             Dim lintRecordsAffected As Integer = 0
             Dim strTableID As String = ""
             strTableID = pstrPathFile.Replace(objSettings.strDACOfficePath, "")
-            strTableID = strTableID.Replace("\HL", "")
+            strTableID = strTableID.Replace(IO.Path.DirectorySeparatorChar & "HL", "")
             strTableID = strTableID.Replace(".CSV", "")
             Using cnn As SQLiteConnection = New SQLiteConnection(mstrConn)
                 cnn.Open()

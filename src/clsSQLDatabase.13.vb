@@ -565,7 +565,7 @@ Partial Public Class clsSQLDatabase
 
         Try
             ' While KeepFiles.txt exists in strDACPath, no file is ever deleted.
-            If IO.File.Exists(objSettings.strDACPath & "\KeepFiles.txt") Then
+            If IO.File.Exists(objSettings.strDACPath & IO.Path.DirectorySeparatorChar & "KeepFiles.txt") Then
                 AddToLog("This file should not be deleted: " & pstrPathFile)
                 Return False
             End If

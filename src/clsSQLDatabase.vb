@@ -130,6 +130,8 @@ Partial Public Class clsSQLDatabase
             AddToLog("clsSQLDatabase: New")
             ' Counts constructed instances in the shared settings. Cleanup does not decrement it.
             objSettings.intDatabaseInstance += 1
+            ' Every instance works on the database the settings name.
+            mstrConn = strConn
             If mdtSettings Is Nothing Then
                 AddToLog("...create new mdtSettings.")
                 mdtSettings = New DataTable
@@ -256,7 +258,7 @@ Partial Public Class clsSQLDatabase
             Dim strFilename, strLivePathFile As String
             ' The sample file must sit beside the executable under the configured database file
             ' name.
-            Dim strSamplePathFile As String = Application.StartupPath & "\" & strDBFilename
+            Dim strSamplePathFile As String = Application.StartupPath & IO.Path.DirectorySeparatorChar & strDBFilename
             If Not File.Exists(strSamplePathFile) Then
                 AddToLog("... " + strSamplePathFile)
                 Throw New Exception("Sample database doesn't exist")

@@ -1293,7 +1293,7 @@ Public Class clsSQLOrder
                 ' If writing the file fails, the error is collected in strProblems and
                 ' strOrdersToSend stays empty. Then nothing is sent and nothing is marked, and the
                 ' function still returns True after showing the problem.
-                If Not SaveToRCVFile(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename) Then
+                If Not SaveToRCVFile(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename) Then
 
                     strProblems &= "***Error Order: " & mintOrderID & " (" & strError & ")" & vbNewLine
 
@@ -1356,14 +1356,14 @@ Public Class clsSQLOrder
             End If
 
             'delete the local RCV file if it exists
-            If System.IO.File.Exists(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename) Then
+            If System.IO.File.Exists(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename) Then
                 mstrMessage += "File exists so delete it. "
-                System.IO.File.Delete(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename)
+                System.IO.File.Delete(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename)
             End If
 
             ' create a blank file locally
             strSource = ""
-            System.IO.File.WriteAllText(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename, strSource)
+            System.IO.File.WriteAllText(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename, strSource)
             mstrMessage += "Create an empty file. "
 
             Return True

@@ -383,7 +383,7 @@ Public Class clsSQLOrders
                     ' Catch.
                     If objOrder.LoadOrder(CInt(mdt.Rows(i)("OrderID").ToString)) Then
                         If objOrder.LoadLines() Then
-                            If Not objOrder.SaveToRCVFile(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename) Then
+                            If Not objOrder.SaveToRCVFile(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename) Then
                                 ' Clearing Selected keeps an order that could not be written from
                                 ' being taken as sent. Its ID is not added to strLoaded, so it
                                 ' stays out of history.
@@ -445,13 +445,13 @@ Public Class clsSQLOrders
                 Directory.CreateDirectory(objSettings.strLocalExportPath)
             End If
             'Delete the local RCV file if it exists
-            If File.Exists(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename) Then
+            If File.Exists(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename) Then
                 mstrMessage += "File exists so delete it. "
-                File.Delete(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename)
+                File.Delete(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename)
             End If
             'Create a new empty RCV file so it is ready to write into.
             strDOPFile = ""
-            System.IO.File.WriteAllText(objSettings.strLocalExportPath & "\" & objSettings.strRCVFilename, strDOPFile)
+            System.IO.File.WriteAllText(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename, strDOPFile)
             mstrMessage += "Create an empty file. "
             Return True
         Catch ex As Exception

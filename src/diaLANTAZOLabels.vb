@@ -298,7 +298,7 @@ Public Class diaLANTAZOLabels
             strFileName = mstrDialog
             ' The settings file is the retail labels folder plus "\x" plus the dialog name; a
             ' folder C:\Labels gives C:\Labels\xLANTAZOLabels.xml.
-            strFileName = objSettings.strRetailLabelsPath & "\x" & strFileName & ".xml"
+            strFileName = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "x" & strFileName & ".xml"
             xmld = New Xml.Linq.XDocument
             Try
                 ' A missing or unreadable file returns False here, so LoadSettings falls back to
@@ -397,7 +397,7 @@ Public Class diaLANTAZOLabels
 
             End With
             strFileName = mstrDialog
-            strFileName = objSettings.strRetailLabelsPath & "\x" & strFileName & ".xml"
+            strFileName = objSettings.strRetailLabelsPath & IO.Path.DirectorySeparatorChar & "x" & strFileName & ".xml"
             ' Append is False, so each save replaces the whole file.
             My.Computer.FileSystem.WriteAllText(strFileName, xmld.ToString, False)
             Return True

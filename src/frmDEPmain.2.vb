@@ -552,7 +552,7 @@ Partial Public Class frmDEPmain
     Private Sub GettingStartedToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GettingStartedToolStripMenuItem.Click
         Try
             ' strInstallPath is joined without a separator, so it must end with a path separator.
-            Dim strHelpFile As String = objSettings.strInstallPath + "LANTAZOHelp\LANTAZOStart.pdf"
+            Dim strHelpFile As String = objSettings.strInstallPath + "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOStart.pdf"
 
             If File.Exists(strHelpFile) Then
                 ' Process.Start opens the PDF with whatever program Windows associates with that

@@ -233,7 +233,7 @@ Partial Public Class frmDEPmain
             strZipRemoteFile = strZipRemoteFile.Replace(".PRC", ".ZIP")
             ' The archive is saved in and extracted to strLocalImportPath, not the
             ' strPricePathFile location that the plain download writes to.
-            strZipLocalFile = objSettings.strLocalImportPath & "\" & strZipRemoteFile
+            strZipLocalFile = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strZipRemoteFile
             ftp.AutoGetSizeForProgress = True
 
             blnHost = ftp.GetFile(strZipRemoteFile, strZipLocalFile)
@@ -352,7 +352,7 @@ Partial Public Class frmDEPmain
             blnZip = objSettings.blnZipDACFiles
             strZipRemoteFile = objSettings.strPriceFilename
             strZipRemoteFile = strZipRemoteFile.Replace(".PRC", ".ZIP")
-            strZipLocalFile = objSettings.strLocalImportPath & "\" & strZipRemoteFile
+            strZipLocalFile = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strZipRemoteFile
             ftp.AutoGetSizeForProgress = True
 
             blnHost = ftp.GetFile(strRemote, strLocal)
@@ -585,7 +585,7 @@ Partial Public Class frmDEPmain
             strRemote = objSettings.strAltPriceFilename
             strZipRemoteFile = objSettings.strAltPriceFilename
             strZipRemoteFile = strZipRemoteFile.Replace(".PRC", ".ZIP")
-            strZipLocalFile = objSettings.strLocalImportPath & "\" & strZipRemoteFile
+            strZipLocalFile = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strZipRemoteFile
             ftp.AutoGetSizeForProgress = True
 
             blnHost = ftp.GetFile(strZipRemoteFile, strZipLocalFile)

@@ -794,7 +794,7 @@ Public Class frmLANTAZOCollection
         'Open the help file
         Try
             ' strInstallPath is joined without a separator, so it must end in a backslash.
-            Dim strFilePath As String = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOColDevice.pdf"
+            Dim strFilePath As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOColDevice.pdf"
 
             If (System.IO.File.Exists(strFilePath)) Then
                 System.Diagnostics.Process.Start(strFilePath)

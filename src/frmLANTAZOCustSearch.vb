@@ -428,7 +428,7 @@ Public Class frmLANTAZOCustSearch
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
         Try
             'open the pdf help file in a browser or adobe
-            Dim strLANTAZOHelp As String = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZOCustSearch.pdf"
+            Dim strLANTAZOHelp As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOCustSearch.pdf"
 
             If System.IO.File.Exists(strLANTAZOHelp) Then
                 ' Opens the PDF with whatever program Windows associates with .pdf.

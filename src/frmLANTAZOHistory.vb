@@ -494,7 +494,7 @@ Public Class frmLANTAZOHistory
         Try
             ' The file name is appended straight to strInstallPath, so that path must end with a
             ' backslash.
-            strHelpFile = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOViewHistory.pdf"
+            strHelpFile = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOViewHistory.pdf"
             If File.Exists(strHelpFile) Then
                 ' Opens the PDF with whatever program Windows associates with the file type.
                 Process.Start(strHelpFile)

@@ -591,7 +591,7 @@ Exitproc:
     Private Sub btnHelp_Click(sender As System.Object, e As System.EventArgs) Handles btnHelp.Click
         Try
             ' strInstallPath is joined without a separator, so it must end with one.
-            Dim strFile As String = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOHotList.pdf"
+            Dim strFile As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOHotList.pdf"
             If System.IO.File.Exists(strFile) = True Then
                 System.Diagnostics.Process.Start(strFile)
 

@@ -559,7 +559,7 @@ Public Class frmLANTAZOInitialSettings
         Dim pstrProgram As String
         Try
             ' No separator is added, so strInstallPath must end with a backslash.
-            pstrProgram = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOStart.pdf"
+            pstrProgram = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOStart.pdf"
             If File.Exists(pstrProgram) Then
                 System.Diagnostics.Process.Start(pstrProgram)
             Else

@@ -793,7 +793,7 @@ Public Class frmLANTAZOItemSearch
         Try
             ' strInstallPath must end with a path separator, because the folder name is appended
             ' directly.
-            Dim strFileName As String = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOItemSearch.pdf"
+            Dim strFileName As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOItemSearch.pdf"
             If File.Exists(strFileName) Then
                 ' The PDF opens in whatever program Windows has associated with the file type.
                 System.Diagnostics.Process.Start(strFileName)

@@ -1680,7 +1680,7 @@ Public Class frmLANTAZOItemSearch2
         Try
             ' strInstallPath has to end with a path separator, since nothing is inserted before
             ' "LANTAZOHelp\".
-            Dim strHelpPath As String = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZOItemSearch.pdf"
+            Dim strHelpPath As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOItemSearch.pdf"
 
             If File.Exists(strHelpPath) Then
                 ' Process.Start opens the PDF with the program Windows associates with the file

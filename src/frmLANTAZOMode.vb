@@ -691,7 +691,7 @@ Public Class frmLANTAZOMode
         Try
             ' strInstallPath must end with a backslash, because the help folder is appended
             ' directly to it.
-            Dim strPath As String = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOModeSettings.pdf"
+            Dim strPath As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOModeSettings.pdf"
             If System.IO.File.Exists(strPath) Then
                 ' The shell opens the PDF with whatever program is associated with that file type.
                 System.Diagnostics.Process.Start(strPath)

@@ -8,29 +8,29 @@ Partial Public Class frmLANTAZOOrderEdit
 
     Private Sub btnHelp_Click(sender As Object, e As EventArgs)
         Try
-            Dim strFileName As String = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZONewOrderHdr.pdf"
+            Dim strFileName As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZONewOrderHdr.pdf"
             Select Case objSettings.objSelOrder.intType
                 Case 0 'Order
                     ' An order with no lines yet shows the header help. Once a line exists, it
                     ' shows the line-entry help instead.
                     If (Me.dgLines.Rows.Count = 0) Then
-                        strFileName = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZONewOrderHdr.pdf"
+                        strFileName = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZONewOrderHdr.pdf"
                     Else
-                        strFileName = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZONewOrderLines.pdf"
+                        strFileName = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZONewOrderLines.pdf"
                     End If
 
                 Case 1 'Credit
-                    strFileName = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZONewCredit.pdf"
+                    strFileName = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZONewCredit.pdf"
                 Case 2 'Retail Invoice
-                    strFileName = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZONewRetailInv.pdf"
+                    strFileName = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZONewRetailInv.pdf"
                 Case 3 'Labels
-                    strFileName = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZONewLabels.pdf"
+                    strFileName = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZONewLabels.pdf"
                 Case 4 'Auto Labels
-                    strFileName = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZONewAutoLabels.pdf"
+                    strFileName = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZONewAutoLabels.pdf"
                 Case 5 'Pre-booking
-                    strFileName = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZONewPrebook.pdf"
+                    strFileName = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZONewPrebook.pdf"
                 Case Else
-                    strFileName = objSettings.strInstallPath & "LANTAZOHelp\" & "LANTAZONewOrderHdr.pdf"
+                    strFileName = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZONewOrderHdr.pdf"
             End Select
 
 

@@ -87,7 +87,7 @@ Partial Public Class frmLANTAZOOrderEdit
                         ' level 1.
                         If Not LoadHotListScreen() Then Throw New Exception("Hot list could not be loaded")
                     Case Else
-                        System.Diagnostics.Process.Start(objSettings.strDACOfficePath & "\" & strFilename)
+                        System.Diagnostics.Process.Start(objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strFilename)
                 End Select
             Catch Win32Exception As System.ComponentModel.Win32Exception
                 MessageBox.Show(Win32Exception.Message)

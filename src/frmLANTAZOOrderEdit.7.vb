@@ -391,7 +391,7 @@ Partial Public Class frmLANTAZOOrderEdit
         Try
             lngResult = -1
 
-            strFilePath = "C:\CALRODOR"
+            strFilePath = objSettings.strDACPath
 
             strFileName = "DEItems.txt"
 
@@ -432,7 +432,7 @@ Partial Public Class frmLANTAZOOrderEdit
         Try
             lngResult = -1
 
-            strFilePath = "C:\CALRODOR"
+            strFilePath = objSettings.strDACPath
 
             strFileName = "DEItems.csv"
 

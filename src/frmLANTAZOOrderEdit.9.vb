@@ -587,7 +587,7 @@ Partial Public Class frmLANTAZOOrderEdit
     Public Sub PlayBeep()
         Try
             ' strInstallPath is joined directly to "Audio\", so it must end with a path separator.
-            wmPlayer.URL = objSettings.strInstallPath & "Audio\beep.mp3"
+            wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "beep.mp3"
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -604,38 +604,38 @@ Partial Public Class frmLANTAZOOrderEdit
             If chkAudio.Checked Then
                 Select Case LTrim(pstrSound)
                     Case "QtyUpdated"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\QtyUpdated.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "QtyUpdated.m4a"
                     Case "1"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\1.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "1.m4a"
                     Case "2"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\2.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "2.m4a"
                     Case "3"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\3.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "3.m4a"
                     Case "4"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\4.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "4.m4a"
                     Case "5"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\5.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "5.m4a"
                     Case "6"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\6.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "6.m4a"
                     Case "7"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\7.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "7.m4a"
                     Case "8"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\8.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "8.m4a"
                     Case "9"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\9.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "9.m4a"
                     Case "10"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\10.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "10.m4a"
                     Case "Click"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\KeyClick.mp3"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "KeyClick.mp3"
                     Case "Enter"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\GoodScan.wav"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "GoodScan.wav"
                     Case "Break"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\Break.wav"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "Break.wav"
                     ' Deleted reuses the Break sound.
                     Case "Deleted"
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\Break.wav"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "Break.wav"
                     Case Else
-                        wmPlayer.URL = objSettings.strInstallPath & "Audio\QtyUpdated.m4a"
+                        wmPlayer.URL = objSettings.strInstallPath & "Audio" & IO.Path.DirectorySeparatorChar & "QtyUpdated.m4a"
                 End Select
             End If
         Catch ex As Exception

@@ -614,7 +614,7 @@ Public Class frmLANTAZOOrderLine
         Try
             ' strInstallPath is joined without a separator, so it must end with one. Process.Start
             ' opens the file with its associated viewer.
-            Dim strHelpFile As String = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOLineEdit.pdf"
+            Dim strHelpFile As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOLineEdit.pdf"
             If System.IO.File.Exists(strHelpFile) = True Then
                 System.Diagnostics.Process.Start(strHelpFile)
             Else

@@ -164,7 +164,7 @@ Public Class frmLANTAZOPassthrough
             Dim strPath As String = ""
 
             For i As Integer = 1 To 9
-                strPath = objSettings.strLocalExportPath & "\Q" & i.ToString & ".gif"
+                strPath = objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & "Q" & i.ToString & ".gif"
                 ' The path that getQtyBarcodeFile returns replaces the suggested one, and the
                 ' image is loaded from it.
                 strPath = objSettings.objPDF.getQtyBarcodeFile("Q" & i.ToString, strPath)
@@ -179,7 +179,7 @@ Public Class frmLANTAZOPassthrough
             fltTopMargin += 60
             'tens
             For i As Integer = 10 To 90 Step 10
-                strPath = objSettings.strLocalExportPath & "\Q" & i.ToString & ".gif"
+                strPath = objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & "Q" & i.ToString & ".gif"
                 strPath = objSettings.objPDF.getQtyBarcodeFile("Q" & i.ToString, strPath)
                 fltTopMargin += 30
                 objImage = Drawing.Image.FromFile(strPath)
@@ -192,7 +192,7 @@ Public Class frmLANTAZOPassthrough
             ' allowed unit then lands at 322 + 60 + 30 = 412.
             fltTopMargin = 52
             For i As Integer = 100 To 900 Step 100
-                strPath = objSettings.strLocalExportPath & "\Q" & i.ToString & ".gif"
+                strPath = objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & "Q" & i.ToString & ".gif"
                 strPath = objSettings.objPDF.getQtyBarcodeFile("Q" & i.ToString, strPath)
                 fltTopMargin += 30
                 objImage = Drawing.Image.FromFile(strPath)
@@ -214,7 +214,7 @@ Public Class frmLANTAZOPassthrough
                     Case 4
                         If Not objSettings.blnAllowUnit4 Then Continue For
                 End Select
-                strPath = objSettings.strLocalExportPath & "\U" & i.ToString & ".gif"
+                strPath = objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & "U" & i.ToString & ".gif"
                 strPath = objSettings.objPDF.getQtyBarcodeFile("U" & i.ToString, strPath)
                 fltTopMargin += 30
                 objImage = Drawing.Image.FromFile(strPath)
@@ -271,7 +271,7 @@ Public Class frmLANTAZOPassthrough
             Dim strPath As String = ""
 
             For i As Integer = 1 To 9
-                strPath = objSettings.strLocalExportPath & "\" & i.ToString & ".gif"
+                strPath = objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & i.ToString & ".gif"
                 strPath = objSettings.objPDF.getQtyBarcodeFile(i.ToString, strPath)
                 fltTopMargin += 30
                 objImage = Drawing.Image.FromFile(strPath)
@@ -281,7 +281,7 @@ Public Class frmLANTAZOPassthrough
             fltTopMargin += 60
             'tens
             For i As Integer = 10 To 90 Step 10
-                strPath = objSettings.strLocalExportPath & "\" & i.ToString & ".gif"
+                strPath = objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & i.ToString & ".gif"
                 strPath = objSettings.objPDF.getQtyBarcodeFile(i.ToString, strPath)
                 fltTopMargin += 30
                 objImage = Drawing.Image.FromFile(strPath)
@@ -292,7 +292,7 @@ Public Class frmLANTAZOPassthrough
             fltLeftMargin = 350
             fltTopMargin = 52
             For i As Integer = 100 To 900 Step 100
-                strPath = objSettings.strLocalExportPath & "\" & i.ToString & ".gif"
+                strPath = objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & i.ToString & ".gif"
                 strPath = objSettings.objPDF.getQtyBarcodeFile(i.ToString, strPath)
                 fltTopMargin += 30
                 objImage = Drawing.Image.FromFile(strPath)
@@ -314,7 +314,7 @@ Public Class frmLANTAZOPassthrough
                 End Select
                 ' Unit codes here use the same file name and text as quantities 1 to 4, so unit i
                 ' and quantity i print the same code.
-                strPath = objSettings.strLocalExportPath & "\" & i.ToString & ".gif"
+                strPath = objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & i.ToString & ".gif"
                 strPath = objSettings.objPDF.getQtyBarcodeFile(i.ToString, strPath)
                 fltTopMargin += 30
                 objImage = Drawing.Image.FromFile(strPath)
@@ -483,7 +483,7 @@ Public Class frmLANTAZOPassthrough
     Private Function ReceiveDataViaText() As Boolean
         Try
             Dim lngRCode As Long = -1
-            Dim strFilePath As String = "C:\CALRODOR"
+            Dim strFilePath As String = objSettings.strDACPath
             Dim strFileName As String = "DEItems.txt"
             strMessage("")
 
@@ -540,7 +540,7 @@ Public Class frmLANTAZOPassthrough
     Private Function ReceiveDataViaCSV() As Boolean
         Try
             Dim lngRCode As Long = -1
-            Dim strFilePath As String = "C:\CALRODOR"
+            Dim strFilePath As String = objSettings.strDACPath
             Dim strFileName As String = "DEItems.csv"
             strMessage("")
 
@@ -1018,7 +1018,7 @@ Public Class frmLANTAZOPassthrough
     Private Sub btnHelp_Click(sender As System.Object, e As System.EventArgs) Handles btnHelp.Click
         Try
             ' strInstallPath must end with a backslash, since none is added here.
-            Dim strFullPathName As String = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOPassthrough.pdf"
+            Dim strFullPathName As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOPassthrough.pdf"
             If IO.File.Exists(strFullPathName) Then
                 Process.Start(strFullPathName)
             Else

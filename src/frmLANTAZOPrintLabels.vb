@@ -266,7 +266,7 @@ Public Class frmLANTAZOPrintLabels
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
         Try
             ' strInstallPath is joined directly, so it must end with a path separator.
-            Dim strFileName As String = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOPrintLabels.pdf"
+            Dim strFileName As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOPrintLabels.pdf"
             If IO.File.Exists(strFileName) Then
                 Process.Start(strFileName)
             Else

@@ -369,7 +369,7 @@ Public Class frmLANTAZOTelxonImport
          'write out the field data to the order
          mstrNewFileName = CreateNewOrderFilename(pdr)
          strFileLocalPath = objSettings.strLocalExportPath
-         Dim strFullPath As String = strFileLocalPath & "\" & mstrNewFileName
+         Dim strFullPath As String = strFileLocalPath & IO.Path.DirectorySeparatorChar & mstrNewFileName
          strExportData = ""
 
          'Check to see if the Folder exists before writing to it. if it does not exist create the folder
@@ -693,7 +693,7 @@ Public Class frmLANTAZOTelxonImport
 
    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
       Try
-         Dim strHelpPath As String = objSettings.strInstallPath & "LANTAZOHelp\LANTAZOTelxonImport.pdf"
+         Dim strHelpPath As String = objSettings.strInstallPath & "LANTAZOHelp" & IO.Path.DirectorySeparatorChar & "LANTAZOTelxonImport.pdf"
 
          If File.Exists(strHelpPath) Then
             System.Diagnostics.Process.Start(strHelpPath)
