@@ -67,3 +67,27 @@ Public Module TestKit
         End Using
     End Function
 End Module
+
+Public Module TestHost
+    ''' The FTP server that tests/run starts on this machine, and the folder it serves.
+    Public ReadOnly Property strRoot As String = Environment.GetEnvironmentVariable("PELNOTO_FTP_ROOT")
+
+    ''' Points the host settings at the FTP server on this machine and begins behind the FTP
+    ''' component's licence check. Returns the host's DAC folder on disk, with IN, OUT, DEVICES,
+    ''' DACOFF and COPY made.
+    Public Function UseTestHost() As String
+        Chilkat.Ftp2.TestUnlocked = True
+        objSettings.strHostFTPSite = "127.0.0.1"
+        objSettings.blnHostUseInternal = False
+        objSettings.strHostFTPPort = Environment.GetEnvironmentVariable("PELNOTO_FTP_PORT")
+        objSettings.strHostUsername = "dac"
+        objSettings.strHostPassword = "dacpass"
+        objSettings.blnHostUsePassive = True
+        objSettings.strHostDACFolder = "/QDLS/DACExp"
+        Dim strDAC As String = Path.Combine(strRoot, "QDLS", "DACEXP")
+        For Each strSub In {"IN", "OUT", "DEVICES", "DACOFF", "COPY"}
+            Directory.CreateDirectory(Path.Combine(strDAC, strSub))
+        Next
+        Return strDAC
+    End Function
+End Module
