@@ -129,30 +129,33 @@ Public Class clsLANTAZOOrder
     End Sub
 
     ''' <summary>
-    ''' Copies the header fields into the shared selected order and saves it. It returns True
-    ''' whenever no exception occurs; a refused save is only logged. A blank or non-numeric order
-    ''' number makes CInt throw, so the method returns False.
+    ''' Saves the header fields and the selected items as a new order, which becomes the shared
+    ''' selected order. A refused save or line returns False.
     ''' </summary>
     Public Function SaveOrder(ByRef pobjItems As clsLANTAZOSelItems) As Boolean
 
         Try
             'Populate the datacapture fields from the documents properties
 
+            ' A fresh order has ID 0, so saving inserts it and gives it a new ID.
+            objSettings.objSelOrder = New clsSQLOrder
             objSettings.objSelOrder.intType = 0
 
-            ' CInt drops the leading zeros from the 6-digit order number, so "000042" becomes 42.
-            objSettings.objSelOrder.intOrderID = CInt(mstrOrderNumber)
             objSettings.objSelOrder.strCustNum = mstrCustNumber
             objSettings.objSelOrder.strSlsrep = mstrSlsmnNo
             objSettings.objSelOrder.strMessage = mstrMessage
             objSettings.objSelOrder.strRoute = mstrRoute
+            objSettings.objSelOrder.dblTotal = pobjItems.sngTotalOrder
             '
 
             If objSettings.objSelOrder.SaveOrder Then
                 AddToLog("saved order")
             Else
-                AddToLog("couldn't save order")
+                Throw New Exception(objSettings.objSelOrder.strError)
             End If
+            For i As Integer = 0 To pobjItems.intCount - 1
+                If Not objSettings.objSelOrder.objLines.AddItem(pobjItems.Item(i).strItemNum, Val(pobjItems.Item(i).strQty), pobjItems.Item(i).strUnit) Then Throw New Exception(objSettings.objSelOrder.objLines.strError)
+            Next
             '
             Return True
         Catch ex As Exception

@@ -164,10 +164,26 @@ Public Class clsLANTAZOPrice
 
         Return blnReturn
     End Function
+    ''' <summary>
+    ''' pstrCustCommaItem is "customer,item", as the callers build it. The Price row of that pair
+    ''' fills the line; with none, the line is empty and every price is 0.
+    ''' </summary>
     Public Function FindItem(ByVal pstrCustCommaItem As String) As clsLANTAZOPriceLine
         Try
-
-            Return New clsLANTAZOPriceLine()
+            Dim objLine As New clsLANTAZOPriceLine()
+            Dim strKey() As String = pstrCustCommaItem.Split(","c)
+            Using cn As New SQLite.SQLiteConnection(objSettings.objDatabase.strConn)
+                cn.Open()
+                Dim cmd As SQLite.SQLiteCommand = cn.CreateCommand
+                cmd.CommandText = "SELECT CustNum, ItemNum, SSU, U1Price, U2Price, U3Price, U4Price, U1Retail FROM Price WHERE CustNum = @CN AND ItemNum = @IN"
+                cmd.Parameters.AddWithValue("@CN", strKey(0).Trim)
+                cmd.Parameters.AddWithValue("@IN", strKey(1).Trim)
+                Dim dt As New DataTable
+                dt.Load(cmd.ExecuteReader)
+                If dt.Rows.Count > 0 Then objLine.Fill(dt.Rows(0))
+                cmd.Dispose()
+            End Using
+            Return objLine
 
         Catch ex As Exception
             mstrError = "***Find-" & ex.Message

@@ -498,13 +498,16 @@ Public Class clsSQLScanner
                                     'Code below replaces GetTextMatrix(mintLineNum, GRDITM_QTY) = CStr(Val(GetTextMatrix(mintLineNum, GRDITM_QTY)) + intQty)
                                     ' THe following code was added to correct the infinite scanning of something
                                     ' from the barcode to the item
-                                    If objSettings.objSelOrder.objLines.AddItem(strPrevItem, intQty, intSOUnit) = False Then
+                                    ' The quantity goes onto the previous item's line, in the unit that line has now.
+                                    If objSettings.objSelOrder.objLines.AddItem(strPrevItem, intQty, strPrevUnit) = False Then
                                         Throw New Exception(objSettings.objSelOrder.objLines.strError)
                                     End If
                                 End If
                             Case "U"
                                 intQty = Val(strScanItem.Substring(1, strScanItem.Trim.Length - 1))
-                                If strPrevItem.Trim.Length > 0 And intQty > 0 Then
+                                ' A unit scan applies to the matched item scanned before it, whose allowed
+                                ' units it checks; after an item not in the file there is none to check.
+                                If strPrevItem.Trim.Length > 0 And intQty > 0 And objItem IsNot Nothing Then
                                     Select Case intQty
                                         Case 1
                                             If objItem.strU1SS = "Y" Or objSettings.objSelOrder.intType = 1 Then
@@ -512,24 +515,28 @@ Public Class clsSQLScanner
                                                     Throw New Exception(objSettings.objSelOrder.objLines.strError)
 
                                                 End If
+                                                strPrevUnit = intQty.ToString
                                             End If
                                         Case 2
                                             If objItem.strU2SS = "Y" Then
                                                 If objSettings.objSelOrder.objLines.UpdateUnit(strPrevItem, strPrevUnit, intQty.ToString) = False Then
                                                     Throw New Exception(objSettings.objSelOrder.objLines.strError)
                                                 End If
+                                                strPrevUnit = intQty.ToString
                                             End If
                                         Case 3
                                             If objItem.strU3SS = "Y" Then
                                                 If objSettings.objSelOrder.objLines.UpdateUnit(strPrevItem, strPrevUnit, intQty.ToString) = False Then
                                                     Throw New Exception(objSettings.objSelOrder.objLines.strError)
                                                 End If
+                                                strPrevUnit = intQty.ToString
                                             End If
                                         Case 4
                                             If objItem.strU4SS = "Y" Then
                                                 If objSettings.objSelOrder.objLines.UpdateUnit(strPrevItem, strPrevUnit, intQty.ToString) = False Then
                                                     Throw New Exception(objSettings.objSelOrder.objLines.strError)
                                                 End If
+                                                strPrevUnit = intQty.ToString
                                             End If
                                     End Select
                                 End If
@@ -541,6 +548,7 @@ Public Class clsSQLScanner
                                 strPrevItem = strScanItem
                                 strPrevUnit = intSOUnit.ToString
                                 blnFirstQ = True
+                                objItem = Nothing
                         End Select
                         If UpdateScanLine(pintOrderID, mdtScanner.Rows(i)("LineNum")) = False Then
                             Throw New Exception(objSettings.objSelOrder.objLines.strError)
@@ -587,6 +595,7 @@ Public Class clsSQLScanner
                 End If
             Catch ex As Exception
                 strError = ex.Message
+                Return False
             End Try
 
             blnReturn = True

@@ -453,7 +453,7 @@ Public Class frmLANTAZOPassthrough
                 End If
                 Me.lblItemCnt.Text = mobjSelItems.intCount
                 Dim intTotalQty As Integer = 0
-                For i As Integer = 1 To mobjSelItems.intCount
+                For i As Integer = 0 To mobjSelItems.intCount - 1
                     If mobjSelItems.Item(i).strItemDesc = strNull Then
                         mobjSelItems.Item(i).strItemDesc = "Item Not In File"
                     End If
@@ -501,7 +501,7 @@ Public Class frmLANTAZOPassthrough
                     End If
                     Me.lblItemCnt.Text = mobjSelItems.intCount
                     Dim intTotalQty As Integer = 0
-                    For i As Integer = 1 To mobjSelItems.intCount
+                    For i As Integer = 0 To mobjSelItems.intCount - 1
                         If mobjSelItems.Item(i).strItemDesc = strNull Then
                             mobjSelItems.Item(i).strItemDesc = "Item Not In File"
                         End If
@@ -558,7 +558,7 @@ Public Class frmLANTAZOPassthrough
                     End If
                     Me.lblItemCnt.Text = mobjSelItems.intCount
                     Dim intTotalQty As Integer = 0
-                    For i As Integer = 1 To mobjSelItems.intCount
+                    For i As Integer = 0 To mobjSelItems.intCount - 1
                         If mobjSelItems.Item(i).strItemDesc = strNull Then
                             mobjSelItems.Item(i).strItemDesc = "Item Not In File"
                         End If
@@ -599,6 +599,8 @@ Public Class frmLANTAZOPassthrough
             ' ClearUI sets mobjSelItems to Nothing before every retrieve, so the list is rebuilt
             ' here and totals never carry over from an earlier batch.
             If mobjSelItems Is Nothing Then mobjSelItems = New clsLANTAZOSelItems
+            ' Lines are priced for the customer the order is saved for.
+            mobjSelItems.strCustNum = objSettings.strCustNo
             Dim objItem As New clsLANTAZOSelItem
             Dim blnQty As Boolean = False
             Dim blnQty2 As Boolean = False
@@ -629,10 +631,11 @@ Public Class frmLANTAZOPassthrough
                                     intQty = Val(strBarCode.Substring(1, strBarCode.Length - 1))
                                     blnQty2 = True
                                 Else
-                                    ' Later quantity scans for the same item add up. Q20 then Q4
-                                    ' makes intQty 24, which matches the example printed on the
-                                    ' scan sheet.
-                                    intQty += Val(strBarCode.Substring(1, strBarCode.Length - 1))
+                                    ' Later quantity scans for the same item add up, so Q20 then Q4
+                                    ' gives 24 as in the example printed on the scan sheet. The
+                                    ' line adds intQty less the 1 of the item scan, so that 1 is
+                                    ' added back here.
+                                    intQty = Val(strBarCode.Substring(1, strBarCode.Length - 1)) + 1
                                 End If
                             Else
                                 'No Item, was an error processing. Make it clear and go to the next one in the file.
@@ -667,18 +670,21 @@ Public Class frmLANTAZOPassthrough
                 ' after processing.
                 If FindItemInSelItems(strItemNum, "0", objItem) Then
                     blnQty = True
-                    For iSel As Integer = 1 To mobjSelItems.intCount
-                        If mobjSelItems.Item(iSel).strItemNum = objItem.strItemNum Then
+                    ' Item gives a copy of the row, counted from 0, so the new quantity is written
+                    ' back with ReplaceQty.
+                    For iSel As Integer = 0 To mobjSelItems.intCount - 1
+                        Dim objSel As clsLANTAZOSelItem = mobjSelItems.Item(iSel)
+                        If objSel.strItemNum = objItem.strItemNum Then
                             ' When item and unit both match, the quantity goes onto this existing
                             ' line and the search stops, so an item-unit pair keeps one line.
-                            If mobjSelItems.Item(iSel).strUnit = objItem.strUnit Then
+                            If objSel.strUnit = objItem.strUnit Then
                                 If Not blnQty2 Then
-                                    With mobjSelItems.Item(iSel)
+                                    With objSel
                                         .strQty = .strQty + intQty
                                     End With
                                 Else
-                                    If Val(mobjSelItems.Item(iSel).strQty) > 0 Then
-                                        With mobjSelItems.Item(iSel)
+                                    If Val(objSel.strQty) > 0 Then
+                                        With objSel
                                             ' The item scan already added its default quantity of
                                             ' 1, so the first quantity scan adds one less. For
                                             ' example, item then Q20 gives 1 + 19 = 20 on the
@@ -686,28 +692,30 @@ Public Class frmLANTAZOPassthrough
                                             .strQty = .strQty + (intQty - 1)
                                         End With
                                     Else
-                                        mobjSelItems.Item(iSel).strQty = intQty
+                                        objSel.strQty = intQty
                                     End If
                                 End If
+                                mobjSelItems.ReplaceQty(objSel.strItemNum, objSel.strUnit, objSel.strQty)
                                 Exit For
                             Else
                                 ' A line with unit "0" takes the quantity even when the units
                                 ' differ. Otherwise the search goes on to later lines of the same
                                 ' item.
-                                If mobjSelItems.Item(iSel).strUnit = "0" Then
+                                If objSel.strUnit = "0" Then
                                     If Not blnQty2 Then
-                                        With mobjSelItems.Item(iSel)
+                                        With objSel
                                             .strQty = .strQty + intQty
                                         End With
                                     Else
-                                        If Val(mobjSelItems.Item(iSel).strQty) > 0 Then
-                                            With mobjSelItems.Item(iSel)
+                                        If Val(objSel.strQty) > 0 Then
+                                            With objSel
                                                 .strQty = .strQty + (intQty - 1)
                                             End With
                                         Else
-                                            mobjSelItems.Item(iSel).strQty = intQty
+                                            objSel.strQty = intQty
                                         End If
                                     End If
+                                    mobjSelItems.ReplaceQty(objSel.strItemNum, objSel.strUnit, objSel.strQty)
                                     Exit For
 
                                 End If
@@ -723,7 +731,7 @@ Public Class frmLANTAZOPassthrough
             Dim intTotalQty As Integer = 0
             ' Blank descriptions and units are filled in before totalling, so saved lines always
             ' carry both. Val turns a non-numeric quantity into 0.
-            For i As Integer = 1 To mobjSelItems.intCount
+            For i As Integer = 0 To mobjSelItems.intCount - 1
                 If mobjSelItems.Item(i).strItemDesc = strNull Then
                     mobjSelItems.Item(i).strItemDesc = "Item Not In File"
                 End If
@@ -769,13 +777,31 @@ Public Class frmLANTAZOPassthrough
             Return False
         End Try
     End Function
+    ''' <summary>
+    ''' Matches the scan to an item by the UPC rules. The item-unit line is found in the selected
+    ''' items, or added with quantity 0 and priced for the customer, and handed back in pobjItem.
+    ''' A scan that matches no item adds nothing and returns False.
+    ''' </summary>
     Private Function FindItemInSelItems(pstrBarcode As String, pstrUnit As String, ByRef pobjItem As clsLANTAZOSelItem) As Boolean
         Try
             Dim strBarCode As String = pstrBarcode
             Dim strUnit As String = pstrUnit
             Dim objItem As New clsLANTAZOSelItem
             Dim intIndex As Integer = -1
-            Return False
+            Dim objSQLItem As New clsSQLItem
+            Dim strFound As String = objSQLItem.FindViaDACLogic(strBarCode)
+            If Not strFound.StartsWith(objSQLItem.strItemNum & "-") Then Return False
+            objItem = mobjSelItems.FindItemUnit(objSQLItem.strItemNum, strUnit)
+            If objItem.blnNewItem Then
+                objItem.strItemNum = objSQLItem.strItemNum
+                objItem.strItemDesc = objSQLItem.strItem
+                objItem.strUnit = strUnit
+                objItem.strQty = "0"
+                objItem.strPrice = "0"
+                objItem = mobjSelItems.Add(objItem)
+            End If
+            pobjItem = objItem
+            Return True
         Catch ex As Exception
             mstrError = ex.Message
             Return False

@@ -1,0 +1,154 @@
+''' <summary>
+''' Issue 10: scans reach orders (scanner class, pass-through), the collection device screen and the
+''' Telxon import. Each test starts from customer 000100's data, loaded by the program's own imports,
+''' and puts the mode and collection device settings back when done.
+''' </summary>
+Public Class ScannerTests
+    Implements IDisposable
+
+    Private mintMode As Integer = objSettings.intModeIndex
+    Private mstrCustNo As String = objSettings.strCustNo
+    Private mstrPort As String = objSettings.strColDevPort
+    Private mintScanType As Integer = objSettings.intScanType
+    Private mstrCS3070 As String = objSettings.strPathFileLoadCS3070
+
+    Public Sub New()
+        LoadScannerData()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        objSettings.intModeIndex = mintMode
+        objSettings.strCustNo = mstrCustNo
+        objSettings.strColDevPort = mstrPort
+        objSettings.intScanType = mintScanType
+        objSettings.strPathFileLoadCS3070 = mstrCS3070
+        objSettings.SaveCollectionDeviceSettings()
+    End Sub
+
+    ''' Customer mode for customer 000100: items 001413 (units 1 and 2 sellable, sold by unit 1) and
+    ''' 001414 (sold by unit 2, scan 012546620635), priced 2.50 a unit 1 and 12.00 a unit 2.
+    Private Sub LoadScannerData()
+        objSettings.intModeIndex = 1
+        objSettings.strCustNo = "000100"
+        Directory.CreateDirectory(objSettings.strLocalImportPath)
+        File.WriteAllLines(objSettings.strCustomerPathFile, {"CU000100" & "Corner Store".PadRight(35) & "1 Main St".PadRight(30) & "Springfield".PadRight(30) & "IL" & "1".PadRight(6) & "000012"})
+        File.WriteAllLines(objSettings.strItemPathFile, {ItemRecord("001413", "Snow Shovel", "1"), ItemRecord("001414", "Ice Melt", "2")})
+        File.WriteAllLines(objSettings.strScanPathFile, {"012546620635".PadRight(15) & "0014142" & "20240101" & "001" & "A"})
+        File.WriteAllLines(objSettings.strPricePathFile, {"000100,001413,1,2.50,30.00,0,0,3.99", "000100,001414,2,1.00,12.00,0,0,1.49"})
+        With objSettings.objDatabase
+            Assert.True(.ClearCustomers() AndAlso .LoadCustomersFromFile(objSettings.strCustomerPathFile))
+            Assert.True(.ClearItems() AndAlso .LoadItemsFromFile(objSettings.strItemPathFile))
+            Assert.True(.ClearScans() AndAlso .LoadScansFromFile(objSettings.strScanPathFile))
+            Assert.True(.ClearPrices() AndAlso .LoadPricesFromFile(objSettings.strPricePathFile))
+        End With
+    End Sub
+
+    Private Shared Function ItemRecord(ByVal pstrItem As String, ByVal pstrDesc As String, ByVal pstrStdSell As String) As String
+        Return "IB" & "1".PadRight(6) & pstrItem & pstrDesc.PadRight(35) & "EA CS BX PL " & "YYNN" & "    1   12    1    1" &
+            Space(60) & "Each".PadRight(10) & "N" & Space(6) & Space(28) & "A" & pstrStdSell & Space(8) & "10" & Space(24)
+    End Function
+
+    ''' Scans go through the scanner class as the order screen sends them: AddScan, FindItems, AddToOrder.
+    Private Shared Function ScanIntoNewOrder(ByVal ParamArray pstrScans() As String) As Integer
+        objSettings.objSelOrder = New clsSQLOrder
+        objSettings.objSelOrder.strCustNum = "000100"
+        Assert.True(objSettings.objSelOrder.SaveOrder())
+        Dim intOrderID As Integer = objSettings.objSelOrder.intOrderID
+        Dim objScanner As New clsSQLScanner
+        For intIndex As Integer = 0 To pstrScans.Length - 2 Step 2
+            Assert.True(objScanner.AddScan(intIndex \ 2 + 1, pstrScans(intIndex), pstrScans(intIndex + 1)))
+        Next
+        Assert.True(New clsSQLScanner().FindItems(intOrderID))
+        Dim objAdd As New clsSQLScanner
+        Assert.True(objAdd.AddToOrder(intOrderID, 0, 0), objAdd.strError)
+        Return intOrderID
+    End Function
+
+    Private Shared Function Line(ByVal pintOrderID As Integer, ByVal pstrItem As String) As String
+        Return CStr(DbScalar("SELECT Unit || ':' || Qty FROM OrderLines WHERE OrderID = " & pintOrderID & " AND ItemNum = '" & pstrItem & "'"))
+    End Function
+
+    ''' Job 1, scanner road: an item, its unit and quantity codes, then a UPC found in the scan file
+    ''' and its quantity become two order lines.
+    <Fact>
+    Public Sub ScansBecomeOrderLinesWithUnitAndQuantity()
+        Dim intOrderID As Integer = ScanIntoNewOrder("001413", "UPC-A", "U2", "Code 39", "Q5", "Code 39", "012546620635", "UPC-A", "Q3", "Code 39")
+
+        Assert.Equal("2:5", Line(intOrderID, "001413"))
+        Assert.Equal("0:3", Line(intOrderID, "001414"))
+        Assert.Equal(2L, CLng(DbScalar("SELECT count(*) FROM OrderLines WHERE OrderID = " & intOrderID)))
+    End Sub
+
+    ''' A unit code after an item that is not in the file has no item to check; it is skipped and
+    ''' the scans after it still reach the order.
+    <Fact>
+    Public Sub UnitCodeAfterUnknownItemIsSkipped()
+        Dim intOrderID As Integer = ScanIntoNewOrder("12345678901", "UPC-A", "U2", "Code 39", "001413", "UPC-A")
+
+        Assert.Equal("0:1", Line(intOrderID, "12345678901"))
+        Assert.Equal("0:1", Line(intOrderID, "001413"))
+    End Sub
+
+    ''' Job 2: Retrieve reads the CSV file, totals item and quantity scans into a priced order,
+    ''' saves it and deletes the file.
+    <Fact>
+    Public Sub PassthroughRetrieveSavesCsvScansAsOrder()
+        objSettings.intScanType = 2
+        Assert.True(objSettings.SaveCollectionDeviceSettings())
+        Directory.CreateDirectory(objSettings.strDACPath)
+        File.WriteAllLines(objSettings.strPathFileLoadCSV, {"001413,UPC-A", "Q20,Code 39", "Q4,Code 39", "012546620635,UPC-A"})
+        Using ans As New ModalAnswerer(DialogResult.OK), frm As New frmLANTAZOPassthrough
+            frm.Show()
+            Application.DoEvents()
+            frm.chkSend.Checked = False
+            frm.chkTest.Checked = False
+            frm.chkClear.Checked = True
+            frm.btnRetrieve.PerformClick()
+            Application.DoEvents()
+
+            Assert.Empty(ans.Texts)
+            Assert.Equal("2", frm.lblItemCnt.Text)
+            Assert.Equal("25", frm.lblPieceCnt.Text)
+            Assert.StartsWith("CSV file was received and saved.", frm.lblMessage.Text)
+        End Using
+        Dim intOrderID As Integer = CInt(DbScalar("SELECT max(OrderID) FROM Orders"))
+        Assert.Equal("000100 Pass-through 72", CStr(DbScalar("SELECT CustNum || ' ' || Message || ' ' || Total FROM Orders WHERE OrderID = " & intOrderID)))
+        Assert.Equal("0:24", Line(intOrderID, "001413"))
+        Assert.Equal("0:1", Line(intOrderID, "001414"))
+        Assert.False(File.Exists(objSettings.strPathFileLoadCSV))
+    End Sub
+    ''' Job 2 from the device with Send and Clear: the scanner's codes are saved as an order, the
+    ''' order goes to the host and the device is emptied.
+    <Fact>
+    Public Sub PassthroughRetrieveFromDeviceSendsAndClears()
+        Dim strHost As String = UseTestHost()
+        File.WriteAllText(Path.Combine(strHost, "DEVICES", objSettings.strRCVDataFilename), "")
+        Dim strRCV As String = Path.Combine(strHost, "IN", objSettings.strRCVFilename)
+        objSettings.intScanType = 0
+        objSettings.strColDevPort = "1"
+        Assert.True(objSettings.SaveCollectionDeviceSettings())
+        modOpticon.LoadScans("00141307", "EAN-8", "Q3", "Code 39")
+        Try
+            Using ans As New ModalAnswerer(DialogResult.OK), frm As New frmLANTAZOPassthrough
+                frm.Show()
+                Application.DoEvents()
+                frm.chkSend.Checked = True
+                frm.chkTest.Checked = False
+                frm.chkClear.Checked = True
+                frm.btnRetrieve.PerformClick()
+                Application.DoEvents()
+
+                Assert.Empty(ans.Texts)
+                Assert.Equal("Scanner data was received and saved. Order has been sent and moved to history.", frm.lblMessage.Text)
+                Assert.Equal("3", frm.lblPieceCnt.Text)
+            End Using
+            Assert.True(File.Exists(strRCV))
+            Dim lngReturn As Long = -1
+            modOpticon.getBarcodes(1, lngReturn)
+            Assert.Equal(2L, lngReturn)
+        Finally
+            modOpticon.colScans = Nothing
+            Chilkat.Ftp2.TestUnlocked = False
+        End Try
+    End Sub
+End Class
