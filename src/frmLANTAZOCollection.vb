@@ -731,9 +731,9 @@ Public Class frmLANTAZOCollection
             If (btnCancel.Text = "E&xit") Then
                 Me.Close()
             Else
-                ' This only locks the controls. Edited values stay on screen and are not reloaded
-                ' from objSettings.
-                Call SetButtons(False)
+                ' The saved settings are read back, so the screen and objSettings drop the edits
+                ' (a Test puts them into objSettings), and the controls are locked again.
+                If (Not LoadUI()) Then Throw New Exception(mstrError)
             End If
 
         Catch ex As Exception

@@ -151,4 +151,86 @@ Public Class ScannerTests
             Chilkat.Ftp2.TestUnlocked = False
         End Try
     End Sub
+
+    ''' Job 3: with the screen in edit, Test and Clear of each scan type show what its device
+    ''' answered; the settings then saved are read back from the registry.
+    <Fact>
+    Public Sub CollectionDeviceTestsClearsAndSavesEachScanType()
+        Dim strCS3070 As String = Path.Combine(objSettings.strDACPath, "Barcodes.txt")
+        Directory.CreateDirectory(objSettings.strDACPath)
+        File.WriteAllLines(strCS3070, {"001413"})
+        modOpticon.LoadScans("00141307", "EAN-8")
+        clsSymbol.LoadScans("001413", "Q5")
+        clsTelxon.LoadData("#V1&C000345&I000123&Q5&!")
+        Try
+            Using ans As New ModalAnswerer(DialogResult.OK), frm As New frmLANTAZOCollection
+                frm.Show()
+                Application.DoEvents()
+                frm.btnEdit.PerformClick()
+                frm.txtCommPort.Text = "4"
+                Dim Shown = Function() String.Join("|", frm.lbxCommMessages.Items.Cast(Of Object))
+
+                frm.cboScanTypes.SelectedIndex = 0
+                frm.btnTest.PerformClick()
+                Assert.Contains("00141307  EAN-8", Shown())
+                frm.btnClear.PerformClick()
+                Assert.Equal("Data cleared successfully!", frm.lblMessage.Text)
+
+                frm.cboScanTypes.SelectedIndex = 3
+                frm.btnTest.PerformClick()
+                Assert.Contains("2 barcodes: 001413, Q5", Shown())
+                frm.btnClear.PerformClick()
+                Assert.Contains("Barcodes cleared.", Shown())
+
+                frm.cboScanTypes.SelectedIndex = 5
+                frm.btnTest.PerformClick()
+                Assert.Contains("#V1&C000345&I000123&Q5&", Shown())
+                frm.btnClear.PerformClick()
+                Assert.Contains("Port closed.", Shown())
+
+                frm.cboScanTypes.SelectedIndex = 7
+                frm.txtFilename.Text = strCS3070
+                frm.btnTest.PerformClick()
+                Assert.Contains("001413  |...data received.", Shown())
+                frm.btnClear.PerformClick()
+                Assert.Contains("...scanner cleared.", Shown())
+                Assert.False(File.Exists(strCS3070))
+
+                frm.btnSave.PerformClick()
+                Assert.Equal("Settings saved.", frm.lblMessage.Text)
+                Assert.True(frm.btnEdit.Enabled)
+                Assert.Empty(ans.Texts)
+            End Using
+            Dim lngReturn As Long = -1
+            modOpticon.getBarcodes(4, lngReturn)
+            Assert.Equal(2L, lngReturn)
+            objSettings.strColDevPort = "0"
+            objSettings.intScanType = 0
+            objSettings.strPathFileLoadCS3070 = ""
+            Assert.True(objSettings.LoadCollectionDeviceSettings())
+            Assert.Equal("4 7 " & strCS3070, objSettings.strColDevPort & " " & objSettings.intScanType & " " & objSettings.strPathFileLoadCS3070)
+        Finally
+            modOpticon.colScans = Nothing
+        End Try
+    End Sub
+
+    ''' Cancel drops unsaved edits, including those a Test put into the settings in use.
+    <Fact>
+    Public Sub CollectionDeviceCancelDropsUnsavedEdits()
+        objSettings.strColDevPort = "2"
+        objSettings.intScanType = 0
+        Assert.True(objSettings.SaveCollectionDeviceSettings())
+        Using ans As New ModalAnswerer(DialogResult.OK), frm As New frmLANTAZOCollection
+            frm.Show()
+            Application.DoEvents()
+            frm.btnEdit.PerformClick()
+            frm.txtCommPort.Text = "9"
+            frm.btnTest.PerformClick()
+            frm.btnCancel.PerformClick()
+
+            Assert.Equal("2", frm.txtCommPort.Text)
+            Assert.True(frm.btnEdit.Enabled)
+        End Using
+        Assert.Equal("2", objSettings.strColDevPort)
+    End Sub
 End Class
