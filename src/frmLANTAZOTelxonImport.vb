@@ -28,7 +28,7 @@ Public Class frmLANTAZOTelxonImport
    Private mstrQty As String = ""
    Private mstrNewFileName As String = ""
 
-   Private Sub frmLANTAZOTelxonImport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub frmLANTAZOTelxonImport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
       Try
          Dim clsControls As New clsSELTAVOControls(Me)
 

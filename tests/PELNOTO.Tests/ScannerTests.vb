@@ -233,4 +233,33 @@ Public Class ScannerTests
         End Using
         Assert.Equal("2", objSettings.strColDevPort)
     End Sub
+
+    ''' Job 4: opening the screen reads the device's text into the header and line grids, and
+    ''' Import writes the order file into the export folder.
+    <Fact>
+    Public Sub TelxonImportWritesOrderFile()
+        objSettings.strColDevPort = "2"
+        Dim strExport As String = objSettings.strLocalExportPath
+        Directory.CreateDirectory(strExport)
+        For Each strOld As String In Directory.GetFiles(strExport, "H*.ORD")
+            File.Delete(strOld)
+        Next
+        Dim strFile As String = "H000345" & CStr(objSettings.intLastOrderNumber + 1).PadLeft(6, "0"c) & "O99999999.ORD"
+        clsTelxon.LoadData("Connected^#V1&S000012&C000345&R01&MRUSH&I000123&Q5&I456789&Q12&!^")
+        Using ans As New ModalAnswerer(DialogResult.OK), frm As New frmLANTAZOTelxonImport
+            frm.Show()
+            Application.DoEvents()
+            frm.TabControl1.SelectedTab = frm.TabPage2
+            Application.DoEvents()
+            Assert.Equal(1, frm.dgOrdHdr.Rows.Count)
+            Assert.Equal(2, frm.dgOrdLines.Rows.Count)
+            frm.OK_Button.PerformClick()
+            Assert.Empty(ans.Texts)
+        End Using
+        Assert.Equal({strFile}, Directory.GetFiles(strExport, "H*.ORD").Select(Function(f) Path.GetFileName(f)).ToArray)
+        Assert.Equal({"W" & objSettings.strDefaultWarehouse,
+                      "H00001200000345  " & "RUSH".PadRight(23) & Space(6) & "01".PadRight(6) & Space(22) & "D",
+                      "I000123       0005 0000000  ",
+                      "I456789       0012 0000000  "}, File.ReadAllLines(Path.Combine(strExport, strFile)))
+    End Sub
 End Class
