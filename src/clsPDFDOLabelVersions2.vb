@@ -8,53 +8,13 @@ Public Class clsPDFDOLabelVersions2
     Inherits clsSQLDatabase
 #Region " Member Variables & Properties "
     ''' <summary>
-    ''' Holds only the last error and is never cleared on success. Read it only after a call returns
-    ''' False.
-    ''' </summary>
-    Private mstrError As String = ""
-    Private mstrMessage As String = ""
-    Private mstrLog As String = ""
-    Public Property strError() As String
-        Get
-            Return (mstrError)
-        End Get
-        Set(ByVal value As String)
-            mstrError = value
-        End Set
-    End Property
-    Public Property strMessage() As String
-        Get
-            Return (mstrMessage)
-        End Get
-        Set(ByVal value As String)
-            mstrMessage = value
-        End Set
-    End Property
-    Public Property strLog() As String
-        Get
-            Return (mstrLog)
-        End Get
-        Set(ByVal Value As String)
-            mstrLog = Value
-        End Set
-    End Property
-    Public Function ClearLog() As Boolean
-        Try
-            mstrLog = ""
-            Return True
-        Catch ex As Exception
-            mstrError = ex.Message
-            Return False
-        End Try
-    End Function
-    ''' <summary>
     ''' Each message is appended with a newline, and the log grows until ClearLog is called.
     ''' </summary>
     Private Sub AddToLog(ByVal pstrMessage)
         Try
-            mstrLog += pstrMessage & vbNewLine
+            strLog += pstrMessage & vbNewLine
         Catch ex As Exception
-            mstrError = ex.Message
+            strError = ex.Message
         End Try
     End Sub
     Sub New()
@@ -94,7 +54,7 @@ Public Class clsPDFDOLabelVersions2
             Try
                 Return (dtLabelVersions.Rows.Count)
             Catch ex As Exception
-                mstrError = ex.Message
+                strError = ex.Message
                 Return 0
             End Try
         End Get
@@ -138,8 +98,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : LoadLabelVersionsFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : LoadLabelVersionsFromDB " & strError)
             Return False
         End Try
     End Function
@@ -177,8 +137,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : LoadLabelVersionsFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : LoadLabelVersionsFromDB " & strError)
             Return False
         End Try
     End Function
@@ -197,8 +157,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : LoadLabelVersionTypes " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : LoadLabelVersionTypes " & strError)
             Return False
         End Try
     End Function
@@ -241,8 +201,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : LoadCustomersDTFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : LoadCustomersDTFromDB " & strError)
             Return False
         End Try
     End Function
@@ -281,8 +241,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : LoadCustomersDTFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : LoadCustomersDTFromDB " & strError)
             Return False
         End Try
     End Function
@@ -369,8 +329,8 @@ Public Class clsPDFDOLabelVersions2
             Return lblnRet
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : LoadVersionFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : LoadVersionFromDB " & strError)
             Return False
         End Try
     End Function
@@ -404,8 +364,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : LoadVersionFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : LoadVersionFromDB " & strError)
             Return False
         End Try
     End Function
@@ -440,8 +400,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : DeleteVersionFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : DeleteVersionFromDB " & strError)
             Return False
         End Try
     End Function
@@ -488,7 +448,7 @@ Public Class clsPDFDOLabelVersions2
                         ' uncommitted, which rolls it back.
                         tran.Commit()
                     Catch ex As Exception
-                        mstrError = ex.Message
+                        strError = ex.Message
                     End Try
                 End Using
                 tran.Dispose()
@@ -499,8 +459,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : DeleteVersionFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : DeleteVersionFromDB " & strError)
             Return False
         End Try
     End Function
@@ -540,7 +500,7 @@ Public Class clsPDFDOLabelVersions2
 
                         tran.Commit()
                     Catch ex As Exception
-                        mstrError = ex.Message
+                        strError = ex.Message
                     End Try
                 End Using
                 tran.Dispose()
@@ -551,8 +511,8 @@ Public Class clsPDFDOLabelVersions2
             Return lintNewVersionID
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : CreateVersionFromLegacyFile " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : CreateVersionFromLegacyFile " & strError)
             Return 0
         End Try
     End Function
@@ -606,8 +566,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : LoadVersionDataFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : LoadVersionDataFromDB " & strError)
             Return False
         End Try
     End Function
@@ -715,8 +675,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : ImportRetailItemsFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : ImportRetailItemsFromDB " & strError)
             Return False
         End Try
     End Function
@@ -813,8 +773,8 @@ Public Class clsPDFDOLabelVersions2
             Return True
 
         Catch ex As Exception
-            mstrError = ex.Message
-            AddToLog(" *** : ImportSOLinesFromDB " & mstrError)
+            strError = ex.Message
+            AddToLog(" *** : ImportSOLinesFromDB " & strError)
             Return False
         End Try
     End Function

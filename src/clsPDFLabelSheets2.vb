@@ -14,55 +14,6 @@ Imports C1.C1Pdf
 Public Class clsPDFLabelSheets2
     Inherits clsSQLDatabase
 
-    Private mstrError As String = ""
-    Public Property strError() As String
-        Get
-            strError = mstrError
-        End Get
-        Set(ByVal Value As String)
-            mstrError = Value
-        End Set
-    End Property
-
-    Private mstrMessage As String = ""
-    Public Property strMessage() As String
-        Get
-            strMessage = mstrMessage
-        End Get
-        Set(ByVal Value As String)
-            mstrMessage = Value
-        End Set
-    End Property
-
-    Private mstrLog As String = ""
-    Public Property strLog() As String
-        Get
-            strLog = mstrLog
-        End Get
-        Set(ByVal Value As String)
-            mstrLog = Value
-        End Set
-    End Property
-
-    '>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>
-    Public Function ClearLog() As Boolean
-        '>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>
-        'DESCRIPTION:   This procedure clears the Log
-        'PARAMETERS:    None
-        'RETURNS:       True - successful, false otherwise
-        '   ___________________________________________________
-
-        Try
-            ' Only the log is emptied. strError and strMessage keep their values.
-            mstrLog = ""
-            Return True
-        Catch ex As Exception
-            mstrError = ex.Message
-            Return False
-        End Try
-
-    End Function
-
     '>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>
     Private Sub AddToLog(ByVal pstrMessage)
         '>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>
@@ -74,9 +25,9 @@ Public Class clsPDFLabelSheets2
             ' Each message becomes one line of the log. The parameter has no declared type, so
             ' any value is joined in as text. A failure here is kept in strError instead of
             ' being raised.
-            mstrLog += pstrMessage & vbNewLine
+            strLog += pstrMessage & vbNewLine
         Catch ex As Exception
-            mstrError = ex.Message
+            strError = ex.Message
         End Try
 
     End Sub

@@ -197,6 +197,10 @@ Public Class diaLANTAZOLabels
             End If
             AddToLog("Customers: " & mcls.intCustomerCount)
 
+            If Not mcls.FillDisplayRetailCBO(cboDisplayRetail) Then
+                Throw New Exception(mcls.strError)
+            End If
+
             If Not mcls.FillUPCUnitCBO(cboUPCUnit) Then
                 Throw New Exception(mcls.strError)
             End If
@@ -783,7 +787,7 @@ Public Class diaLANTAZOLabels
             mcls.blnExcludeLogo = chkExcLogo.Checked
             mcls.blnExcludeRetail = chkExcRetail.Checked
             If Not mcls.ExportToPDF() Then
-                mstrMessage += "Could not export " & sender.focuseditem.text & ".  " & mcls.strError
+                mstrMessage += "Could not export the labels.  " & mcls.strError
                 Throw New Exception(mstrMessage)
             End If
 

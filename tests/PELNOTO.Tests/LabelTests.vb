@@ -1,0 +1,86 @@
+Public Class LabelTests
+    ''' Loads customer 204308, the items 001003 and 001004 with the customer's prices and a scan
+    ''' for 001003 through the program's import code, and saves an order of both items as the
+    ''' selected order. Returns the order's ID.
+    Private Shared Function LoadLabelData() As Integer
+        Dim db = objSettings.objDatabase
+        Directory.CreateDirectory(objSettings.strLocalImportPath)
+        File.WriteAllLines(objSettings.strItemPathFile, {
+            Fixed(strIDTColumnLength, "IB", "1", "001003", "SNOW SHOVEL", "EA", "CS", "", "", "1", "1", "", "", "1", "6", "", "",
+                  "036000291452", "012345678905", "", "", "EACH 24IN", "Y", "", "5", "1", "", "", "A", "2", "1", "10", "10010", "10000", "ACME", "20"),
+            Fixed(strIDTColumnLength, "IB", "1", "001004", "ICE SCRAPER", "EA", "BX", "", "", "1", "1", "", "", "1", "12", "", "",
+                  "", "", "", "", "EACH", "N", "", "9", "1", "", "", "A", "1", "9", "10", "10010", "10000", "ACME", "20")})
+        File.WriteAllLines(objSettings.strCustomerPathFile, {
+            Fixed(strCDTColumnLength, "CU", "204308", "CORNER HARDWARE", "1 MAIN ST", "SPRINGFIELD", "IL", "", "7"),
+            Fixed(strCDTColumnLength, "CU", "100200", "ABBOTT FEED", "9 MILL RD", "SPRINGFIELD", "IL", "", "7")})
+        File.WriteAllLines(objSettings.strClassPathFile, {Fixed(strSCDTColumnLength, "", "SC", "", "10010", "SNOW TOOLS")})
+        File.WriteAllLines(objSettings.strScanPathFile, {Fixed(strSDTColumnLength, "036000291452", "001003", "1", "20240101", "001", "A")})
+        File.WriteAllLines(objSettings.strPricePathFile, {"204308,001003,2,1.25,29.50,0,0,2.49", "204308,001004,1,0.40,4.50,0,0,0.79", "100200,001004,1,0.40,4.50,0,0,0.79"})
+        Assert.True(db.ClearItems() AndAlso db.LoadItemsFromFile(objSettings.strItemPathFile))
+        Dim intMode = objSettings.intModeIndex
+        objSettings.intModeIndex = 0 ' every customer of the file, as in salesman mode
+        Try
+            Assert.True(db.ClearCustomers() AndAlso db.LoadCustomersFromFile(objSettings.strCustomerPathFile))
+        Finally
+            objSettings.intModeIndex = intMode
+        End Try
+        Assert.True(db.ClearClasses() AndAlso db.LoadClassesFromFile(objSettings.strClassPathFile))
+        Assert.True(db.ClearScans() AndAlso db.LoadScansFromFile(objSettings.strScanPathFile))
+        Assert.True(db.ClearPrices() AndAlso db.LoadPricesFromFile(objSettings.strPricePathFile))
+        objSettings.objSelOrder = New clsSQLOrder
+        objSettings.objSelOrder.strCustNum = "204308"
+        Assert.True(objSettings.objSelOrder.SaveOrder())
+        Assert.True(objSettings.objSelOrder.objLines.AddItem("001003", 2, "1"))
+        Assert.True(objSettings.objSelOrder.objLines.AddItem("001004", 1, "2"))
+        Return objSettings.objSelOrder.intOrderID
+    End Function
+
+    Private Shared Function Fixed(ByVal pstrWidths() As String, ByVal ParamArray pstrValues() As String) As String
+        Return String.Concat(pstrValues.Select(Function(v, i) v.PadRight(CInt(pstrWidths(i)))))
+    End Function
+
+    ''' The output of a poppler tool (pdftotext to standard output, or pdfinfo) for a PDF.
+    Private Shared Function Poppler(ByVal pstrTool As String, ByVal pstrFile As String) As String
+        Dim psi As New ProcessStartInfo(pstrTool, """" & pstrFile & """" & If(pstrTool = "pdftotext", " -", "")) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p = Process.Start(psi)
+            Dim s = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return s
+        End Using
+    End Function
+
+    Private Shared Function PdfPages(ByVal pstrFile As String) As Integer
+        Return CInt(Text.RegularExpressions.Regex.Match(Poppler("pdfinfo", pstrFile), "Pages:\s+(\d+)").Groups(1).Value)
+    End Function
+
+    ''' Maintenance > Labels: the seeded versions fill the list, the chosen version and its sheet
+    ''' are previewed, the customer's order is chosen and OK writes the labels of its lines.
+    <Fact>
+    Public Sub LabelsDialogWritesTheOrderLabelsPdf()
+        Dim intOrder = LoadLabelData()
+        ' A later order of the customer comes first in its list.
+        objSettings.objSelOrder = New clsSQLOrder With {.strCustNum = "204308"}
+        Assert.True(objSettings.objSelOrder.SaveOrder() AndAlso objSettings.objSelOrder.objLines.AddItem("001004", 5, "1"))
+        Dim strPdf = Path.Combine(objSettings.strRetailLabelsPath, "clsPDFRetailLabels.pdf")
+        If File.Exists(strPdf) Then File.Delete(strPdf)
+        Using frm As New diaLANTAZOLabels
+            frm.Show()
+            Application.DoEvents()
+            Assert.True(frm.cboVersions.Items.Count > 10)
+            Assert.Equal(CLng(frm.cboVersions.Items.Count), CLng(DbScalar("SELECT count(*) FROM LabelVersions WHERE Type = 'RSL'")))
+            frm.cboVersions.SelectedIndex = frm.cboVersions.FindStringExact(frm.cboVersions.Items.Cast(Of DataRowView).First(Function(r) CStr(r("IDName")).EndsWith(":RSL Version 1"))("IDName"))
+            Assert.Equal("Version: RSL Version 1", frm.lblVersion.Text)
+            Assert.True(File.Exists(Path.Combine(objSettings.strRetailLabelsPath, "Page.gif")))
+            Assert.True(File.Exists(Path.Combine(objSettings.strRetailLabelsPath, "RSLVersion.gif")))
+            Assert.NotNull(frm.picVersion.Image)
+            frm.cboCusts.SelectedIndex = frm.cboCusts.FindString("204308:")
+            frm.cboSalesOrder.SelectedIndex = frm.cboSalesOrder.FindStringExact(intOrder.ToString)
+            Assert.EndsWith("Lines: 2", frm.lblSOdesc.Text)
+            frm.OK_Button.PerformClick()
+        End Using
+        Assert.Equal(1, PdfPages(strPdf))
+        Dim strText = Poppler("pdftotext", strPdf)
+        Assert.Contains("SNOW SHOVEL", strText)
+        Assert.Contains("ICE SCRAPER", strText)
+    End Sub
+End Class
