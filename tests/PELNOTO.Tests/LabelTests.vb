@@ -83,4 +83,62 @@ Public Class LabelTests
         Assert.Contains("SNOW SHOVEL", strText)
         Assert.Contains("ICE SCRAPER", strText)
     End Sub
+
+    ''' Presses a key in a control as the user does.
+    Private Shared Sub PressKey(ByVal ctl As Control, ByVal pKey As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(pKey)})
+    End Sub
+
+    ''' Scan-and-print: an item number typed and entered prints that item's label alone, and the
+    ''' dialog's settings are kept for the next time it opens.
+    <Fact>
+    Public Sub LabelsDialogPrintsATypedItemAndKeepsItsSettings()
+        LoadLabelData()
+        Dim strPdf = Path.Combine(objSettings.strRetailLabelsPath, "clsPDFRetailLabels.pdf")
+        Dim strXml = Path.Combine(objSettings.strRetailLabelsPath, "xLANTAZOLabels.xml")
+        If File.Exists(strPdf) Then File.Delete(strPdf)
+        If File.Exists(strXml) Then File.Delete(strXml)
+        Using frm As New diaLANTAZOLabels
+            frm.Show()
+            Application.DoEvents()
+            frm.cboCusts.SelectedIndex = frm.cboCusts.FindString("204308:")
+            frm.chkScanPrint.Checked = True
+            frm.txtItem.Text = "001003"
+            PressKey(frm.txtItem, Keys.Enter)
+            Assert.Equal("SNOW SHOVEL", frm.lblItemDescription.Text)
+            Assert.Equal("", frm.txtItem.Text)
+        End Using
+        Assert.Equal(1, PdfPages(strPdf))
+        Dim strText = Poppler("pdftotext", strPdf)
+        Assert.Contains("SNOW SHOVEL", strText)
+        Assert.DoesNotContain("ICE SCRAPER", strText)
+        Assert.True(File.Exists(strXml))
+        Using frm As New diaLANTAZOLabels
+            frm.Show()
+            Application.DoEvents()
+            Assert.True(frm.chkScanPrint.Checked)
+        End Using
+    End Sub
+
+    ''' A typed code that is not an item number is found through its scan, and that item's label
+    ''' is printed; a code found nowhere prints nothing and says so.
+    <Fact>
+    Public Sub LabelsDialogPrintsAScannedUpcAndRefusesAnUnknownCode()
+        LoadLabelData()
+        Dim strPdf = Path.Combine(objSettings.strRetailLabelsPath, "clsPDFRetailLabels.pdf")
+        Using frm As New diaLANTAZOLabels
+            frm.Show()
+            Application.DoEvents()
+            frm.chkScanPrint.Checked = True
+            If File.Exists(strPdf) Then File.Delete(strPdf)
+            frm.txtItem.Text = "999999"
+            PressKey(frm.txtItem, Keys.Enter)
+            Assert.Equal("Item not found- nothing to print", frm.lblMessage.Text)
+            Assert.False(File.Exists(strPdf))
+            frm.txtItem.Text = "036000291452"
+            PressKey(frm.txtItem, Keys.Enter)
+            Assert.Equal("SNOW SHOVEL", frm.lblItemDescription.Text)
+        End Using
+        Assert.Contains("SNOW SHOVEL", Poppler("pdftotext", strPdf))
+    End Sub
 End Class
