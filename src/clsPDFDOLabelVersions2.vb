@@ -682,8 +682,8 @@ Public Class clsPDFDOLabelVersions2
     End Function
     ''' <summary>
     ''' pstrWhere is placed as-is between FROM and ORDER BY, so it must be empty or begin with
-    ''' WHERE. Constant columns (Vendor, EntryDt, MSRP, ConUnits, the MOQs) keep the result shape
-    ''' the same for every row.
+    ''' WHERE. Constant columns (Vendor, EntryDt, MSRP, ConUnits, the MOQs, LocWidth, LocDepth)
+    ''' keep the result shape the same for every row.
     ''' </summary>
     Private Function getSQLforRSL(ByVal pstrCustNum As String, ByVal pstrWhere As String) As String
         Dim lstrSQL As String = ""
@@ -708,6 +708,7 @@ Public Class clsPDFDOLabelVersions2
             lstrSelect &= ", 0 as U1MOQ, 0 as U2MOQ, 0 as U3MOQ, 0 as U4MOQ "
             lstrSelect &= ", IFNull(P.U1Price,0) as U1Price, IFNull(P.U2Price,0) as U2Price, IFNull(P.U3Price,0) as U3Price, IFNull(P.U4Price,0) as U4Price  "
             lstrSelect &= ", C.ClsName as Class "
+            lstrSelect &= ", '' as LocWidth, '' as LocDepth "
 
             lstrFROM = " FROM ITEMS I "
             If pstrCustNum.Trim.Length > 0 Then
@@ -799,6 +800,7 @@ Public Class clsPDFDOLabelVersions2
             lstrSelect &= ", 0 as U1MOQ, 0 as U2MOQ, 0 as U3MOQ, 0 as U4MOQ "
             lstrSelect &= ", IFNull(P.U1Price,0) as U1Price, IFNull(P.U2Price,0) as U2Price, IFNull(P.U3Price,0) as U3Price, IFNull(P.U4Price,0) as U4Price  "
             lstrSelect &= ", C.ClsName as Class "
+            lstrSelect &= ", '' as LocWidth, '' as LocDepth "
 
             lstrFROM = " FROM ITEMS I "
             lstrFROM &= " left join price P on (P.CustNum = @CustNum and P.ItemNum= I.ItemNum) "

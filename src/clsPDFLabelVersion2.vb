@@ -306,6 +306,7 @@ Public Class clsPDFLabelVersion2
                                 objFont = New Font(strFontStyle, sngFontSize)
                             Case "UPC#-SSU-AllTwelve"
                                 'Added 16 March 2012 for Enhanced Retail Labels project
+                                strVal = ""
                                 If mintUPCUnitIndex > 0 Then
                                     strVal = DetermineRetailUPCNumber(mintUPCUnitIndex, pdrRetailData)
                                 End If
@@ -632,11 +633,11 @@ Public Class clsPDFLabelVersion2
         ' Determines the UPC Number to Use
         DetermineUPC = CStr(pintUnit)
         Try
-            ' Unit 0 is replaced by the row's SSU value. A non-numeric or out-of-range SSU gives
+            ' Unit 0 is replaced by the row's StdSell value. A non-numeric or out-of-range StdSell gives
             ' an empty string.
             If pintUnit = 0 Then
                 'If Unit is 0, then pull SSU and determine unit
-                pintUnit = Val(pdr("SSU").ToString.Trim)
+                pintUnit = Val(pdr("StdSell").ToString.Trim)
             End If
             Select Case pintUnit
                 Case 1 : DetermineUPC = pdr.Item("UPC1").ToString.Trim
@@ -656,11 +657,11 @@ Public Class clsPDFLabelVersion2
         'Pulls the appropriate UM for the specified Unit
         DetermineUM = CStr(pintUnit)
         Try
-            ' Unit 0 is replaced by the row's SSU value. A non-numeric or out-of-range SSU gives
+            ' Unit 0 is replaced by the row's StdSell value. A non-numeric or out-of-range StdSell gives
             ' an empty string.
             If pintUnit = 0 Then
                 'If Unit is 0, then pull SSU and determine unit
-                pintUnit = Val(pdr("SSU").ToString.Trim)
+                pintUnit = Val(pdr("StdSell").ToString.Trim)
             End If
 
             Select Case pintUnit
@@ -681,11 +682,11 @@ Public Class clsPDFLabelVersion2
         'Pulls the appropriate QM for the specified Unit
         DetermineQM = CStr(pintUnit)
         Try
-            ' Unit 0 is replaced by the row's SSU value. A non-numeric or out-of-range SSU gives
+            ' Unit 0 is replaced by the row's StdSell value. A non-numeric or out-of-range StdSell gives
             ' an empty string.
             If pintUnit = 0 Then
                 'If Unit is 0, then pull SSU and determine unit
-                pintUnit = Val(pdr("SSU").ToString.Trim)
+                pintUnit = Val(pdr("StdSell").ToString.Trim)
             End If
             Select Case pintUnit
                 Case 1 : DetermineQM = pdr.Item("QM1").ToString.Trim

@@ -535,10 +535,11 @@ Public Class diaLANTAZOLabels
                 drItem = Nothing
             End Try
 
-            ' The exclusion checkboxes are copied onto the version before rendering so the preview
-            ' reflects them.
+            ' The exclusion checkboxes and the UPC unit are copied onto the version before
+            ' rendering so the preview reflects them.
             mcls.objLabelVersions.objLabelVersion.blnExcludeLogo = chkExcLogo.Checked
             mcls.objLabelVersions.objLabelVersion.blnExcludeRetail = chkExcRetail.Checked
+            mcls.objLabelVersions.objLabelVersion.intUPCUnitIndex = cboUPCUnit.SelectedIndex
 
             strImagePathFile = mcls.objLabelVersions.objLabelVersion.ShowRetailLabel(mcls.objLabelVersions.objLabelSheet, mcls.objLabelVersions.dtVersionData, drItem)
             ' Image.FromFile keeps the file open for as long as the image exists.

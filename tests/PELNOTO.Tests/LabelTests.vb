@@ -141,4 +141,52 @@ Public Class LabelTests
         End Using
         Assert.Contains("SNOW SHOVEL", Poppler("pdftotext", strPdf))
     End Sub
+
+    ''' The preview draws the UPC of the chosen unit: the standard selling unit (2 for 001003)
+    ''' draws as unit 2 does, unit 1 draws another UPC.
+    <Fact>
+    Public Sub LabelsPreviewShowsTheChosenUpcUnit()
+        LoadLabelData()
+        Using frm As New diaLANTAZOLabels
+            frm.Show()
+            Application.DoEvents()
+            frm.chkScanPrint.Checked = False
+            frm.cboVersions.SelectedIndex = frm.cboVersions.FindString(frm.cboVersions.Items.Cast(Of DataRowView).First(Function(r) CStr(r("IDName")).EndsWith(":Avery 5160- 3x10- UPCA v1"))("IDName"))
+            Dim Preview = Function(intUnit As Integer)
+                              frm.cboUPCUnit.SelectedIndex = intUnit
+                              frm.txtItem.Text = "001003"
+                              PressKey(frm.txtItem, Keys.Enter)
+                              Using ms As New MemoryStream
+                                  frm.picVersion.Image.Save(ms, Drawing.Imaging.ImageFormat.Png)
+                                  Return ms.ToArray()
+                              End Using
+                          End Function
+            Dim bytSSU = Preview(0)
+            Assert.Equal(bytSSU, Preview(2))
+            Assert.NotEqual(bytSSU, Preview(1))
+        End Using
+    End Sub
+
+    ''' The fields of the standard selling unit and the calculated fields print from the item's
+    ''' retail data.
+    <Fact>
+    Public Sub LabelsPrintStandardSellingUnitAndCalculatedFields()
+        LoadLabelData()
+        Dim cls As New clsPDFRetailLabels2
+        Assert.True(cls.objLabelVersions.InitLabelSheetsAndVersions())
+        Dim intVersion = CInt(DbScalar("SELECT VersionID FROM LabelVersions WHERE Name = 'RSL Version 1'"))
+        Assert.True(cls.objLabelVersions.LoadVersionFromDB(intVersion) AndAlso cls.objLabelVersions.LoadVersionDataFromDB(intVersion))
+        Dim dt = cls.objLabelVersions.dtVersionData
+        Dim drField = dt.Rows(0).ItemArray
+        dt.Rows.Clear()
+        For Each strField In {"UM-SSU", "Calc:[Width][Depth]#[ItemNum]"}
+            Dim dr = dt.Rows.Add(drField)
+            dr("Field") = strField
+            dr("YPos") = 5 + 20 * dt.Rows.Count
+        Next
+        Assert.True(cls.objLabelVersions.ImportRetailItemsFromDB("204308", "001003", True))
+        Dim strText = Poppler("pdftotext", cls.CreatePDFFile())
+        Assert.Contains("CS", strText)
+        Assert.Contains("#001003", strText)
+    End Sub
 End Class
