@@ -39,9 +39,10 @@ Public Class LabelTests
         Return String.Concat(pstrValues.Select(Function(v, i) v.PadRight(CInt(pstrWidths(i)))))
     End Function
 
-    ''' The output of a poppler tool (pdftotext to standard output, or pdfinfo) for a PDF.
+    ''' The output of a poppler tool for a PDF: pdftotext (to standard output), pdfinfo or
+    ''' pdfimages (its list).
     Private Shared Function Poppler(ByVal pstrTool As String, ByVal pstrFile As String) As String
-        Dim psi As New ProcessStartInfo(pstrTool, """" & pstrFile & """" & If(pstrTool = "pdftotext", " -", "")) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim psi As New ProcessStartInfo(pstrTool, If(pstrTool = "pdfimages", "-list ", "") & """" & pstrFile & """" & If(pstrTool = "pdftotext", " -", "")) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p = Process.Start(psi)
             Dim s = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
@@ -63,9 +64,12 @@ Public Class LabelTests
         Assert.True(objSettings.objSelOrder.SaveOrder() AndAlso objSettings.objSelOrder.objLines.AddItem("001004", 5, "1"))
         Dim strPdf = Path.Combine(objSettings.strRetailLabelsPath, "clsPDFRetailLabels.pdf")
         If File.Exists(strPdf) Then File.Delete(strPdf)
+        ' The dialog opens with its default settings.
+        File.Delete(Path.Combine(objSettings.strRetailLabelsPath, "xLANTAZOLabels.xml"))
         Using frm As New diaLANTAZOLabels
             frm.Show()
             Application.DoEvents()
+            Assert.Equal("", frm.lblMessage.Text)
             Assert.True(frm.cboVersions.Items.Count > 10)
             Assert.Equal(CLng(frm.cboVersions.Items.Count), CLng(DbScalar("SELECT count(*) FROM LabelVersions WHERE Type = 'RSL'")))
             frm.cboVersions.SelectedIndex = frm.cboVersions.FindStringExact(frm.cboVersions.Items.Cast(Of DataRowView).First(Function(r) CStr(r("IDName")).EndsWith(":RSL Version 1"))("IDName"))
@@ -215,5 +219,69 @@ Public Class LabelTests
         Dim strText = Poppler("pdftotext", strPdf)
         Assert.Contains("SNOW SHOVEL", strText)
         Assert.Contains("ICE SCRAPER", strText)
+    End Sub
+
+    ''' Maintenance > Passthrough: Print writes the quantity scan sheet, one page of Code 39
+    ''' quantity codes, at the settings' scan-sheet file.
+    <Fact>
+    Public Sub PassthroughPrintsTheQuantityScanSheet()
+        Dim strPdf = objSettings.strPDFFilename
+        If File.Exists(strPdf) Then File.Delete(strPdf)
+        Using ans As New ModalAnswerer(DialogResult.OK)
+            Using frm As New frmLANTAZOPassthrough
+                frm.Show()
+                Application.DoEvents()
+                frm.chkPrefixQ.Checked = True
+                frm.btnPrint.PerformClick()
+            End Using
+        End Using
+        Assert.Equal(1, PdfPages(strPdf))
+        Dim strText = Poppler("pdftotext", strPdf)
+        Assert.Contains("Quantity Scan Codes", strText)
+        Assert.Contains("Q900", strText)
+        ' The 27 quantity codes are images: one line each after the list's two header lines.
+        Assert.Equal(27, Poppler("pdfimages", strPdf).Trim.Split(CChar(vbLf)).Length - 2)
+    End Sub
+    ''' A labels PDF that cannot be written is reported as such on the labels dialog.
+    <Fact>
+    Public Sub LabelsDialogReportsALabelsPdfThatCannotBeWritten()
+        Dim strPdf = Path.Combine(objSettings.strRetailLabelsPath, "clsPDFRetailLabels.pdf")
+        For Each strFile In {strPdf, strPdf.Replace(".pdf", "2.pdf")}
+            If File.Exists(strFile) Then File.Delete(strFile)
+            Directory.CreateDirectory(strFile)
+        Next
+        Try
+            Using ans As New ModalAnswerer(DialogResult.OK)
+                Using frm As New diaLANTAZOLabels
+                    frm.Show()
+                    Application.DoEvents()
+                    frm.OK_Button.PerformClick()
+                    Assert.StartsWith("Could not export the labels.", frm.lblMessage.Text)
+                End Using
+            End Using
+        Finally
+            Directory.Delete(strPdf)
+            Directory.Delete(strPdf.Replace(".pdf", "2.pdf"))
+        End Try
+    End Sub
+
+    ''' A scan sheet that cannot be written is reported as such on the passthrough screen.
+    <Fact>
+    Public Sub PassthroughReportsAScanSheetThatCannotBeWritten()
+        Dim strPdf = objSettings.strPDFFilename
+        If File.Exists(strPdf) Then File.Delete(strPdf)
+        Directory.CreateDirectory(strPdf)
+        Try
+            Using ans As New ModalAnswerer(DialogResult.OK)
+                Using frm As New frmLANTAZOPassthrough
+                    frm.Show()
+                    Application.DoEvents()
+                    frm.btnPrint.PerformClick()
+                End Using
+                Assert.StartsWith("OK Could not export the scan sheet.", ans.Texts.Last)
+            End Using
+        Finally
+            Directory.Delete(strPdf)
+        End Try
     End Sub
 End Class
