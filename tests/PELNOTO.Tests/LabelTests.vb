@@ -284,4 +284,22 @@ Public Class LabelTests
             Directory.Delete(strPdf)
         End Try
     End Sub
+
+    ''' Reload drops the label sheets and versions of the program's database and seeds them again.
+    <Fact>
+    Public Sub LabelsReloadSeedsTheVersionsAgain()
+        Using frm As New diaLANTAZOLabels
+            frm.Show()
+            Application.DoEvents()
+            Dim intCount = frm.cboVersions.Items.Count
+            Dim objVersions As New clsPDFDOLabelVersions2
+            Dim intVersion = CInt(DbScalar("SELECT min(VersionID) FROM LabelVersions"))
+            Assert.True(objVersions.LoadVersionFromDB(intVersion))
+            objVersions.objLabelVersion.strName = "Renamed"
+            Assert.True(objVersions.SaveVersionToDB(intVersion))
+            frm.btnReload.PerformClick()
+            Assert.Equal(0L, CLng(DbScalar("SELECT count(*) FROM LabelVersions WHERE Name = 'Renamed'")))
+            Assert.Equal(intCount, frm.cboVersions.Items.Count)
+        End Using
+    End Sub
 End Class
