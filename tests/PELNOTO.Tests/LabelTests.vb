@@ -1,7 +1,7 @@
 Public Class LabelTests
-    ''' Loads customer 204308, the items 001003 and 001004 with the customer's prices and a scan
-    ''' for 001003 through the program's import code, and saves an order of both items as the
-    ''' selected order. Returns the order's ID.
+    ''' Loads the customers 204308 and 100200, the items 001003 and 001004 of sales class 10010,
+    ''' their prices and a scan for 001003 through the program's import code, and saves an order
+    ''' of both items for 204308 as the selected order. Returns the order's ID.
     Private Shared Function LoadLabelData() As Integer
         Dim db = objSettings.objDatabase
         Directory.CreateDirectory(objSettings.strLocalImportPath)
