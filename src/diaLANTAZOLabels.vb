@@ -197,6 +197,10 @@ Public Class diaLANTAZOLabels
             End If
             AddToLog("Customers: " & mcls.intCustomerCount)
 
+            If Not mcls.FillDisplayRetailCBO(cboDisplayRetail) Then
+                Throw New Exception(mcls.strError)
+            End If
+
             If Not mcls.FillUPCUnitCBO(cboUPCUnit) Then
                 Throw New Exception(mcls.strError)
             End If
@@ -531,10 +535,11 @@ Public Class diaLANTAZOLabels
                 drItem = Nothing
             End Try
 
-            ' The exclusion checkboxes are copied onto the version before rendering so the preview
-            ' reflects them.
+            ' The exclusion checkboxes and the UPC unit are copied onto the version before
+            ' rendering so the preview reflects them.
             mcls.objLabelVersions.objLabelVersion.blnExcludeLogo = chkExcLogo.Checked
             mcls.objLabelVersions.objLabelVersion.blnExcludeRetail = chkExcRetail.Checked
+            mcls.objLabelVersions.objLabelVersion.intUPCUnitIndex = cboUPCUnit.SelectedIndex
 
             strImagePathFile = mcls.objLabelVersions.objLabelVersion.ShowRetailLabel(mcls.objLabelVersions.objLabelSheet, mcls.objLabelVersions.dtVersionData, drItem)
             ' Image.FromFile keeps the file open for as long as the image exists.
@@ -783,7 +788,7 @@ Public Class diaLANTAZOLabels
             mcls.blnExcludeLogo = chkExcLogo.Checked
             mcls.blnExcludeRetail = chkExcRetail.Checked
             If Not mcls.ExportToPDF() Then
-                mstrMessage += "Could not export " & sender.focuseditem.text & ".  " & mcls.strError
+                mstrMessage += "Could not export the labels.  " & mcls.strError
                 Throw New Exception(mstrMessage)
             End If
 
