@@ -43,6 +43,7 @@ Public Class clsSELTAVOHostServer
     Public Sub ClearLog()
         Try
             mstrLog = ""
+            mstrDATLog = ""
         Catch ex As Exception
             mstrError = ex.Message
         End Try
@@ -749,13 +750,14 @@ Public Class clsSELTAVOHostServer
             mstrMessage = ""
             mstrError = ""
             mstrMessage = "Downloaded customer file. "
+            mstrDATLog += mstrMessage & vbCrLf
 
             If Not objSettings.objDatabase.ClearCustomers Then
-                mstrHostLog += "Could not clear customer table. " & vbCrLf
+                mstrDATLog += "Could not clear customer table. " & vbCrLf
             End If
 
             If Not objSettings.objDatabase.LoadCustomersFromFile(objSettings.strCustomerPathFile) Then
-                mstrHostLog += "Could not load customer table. " & vbCrLf
+                mstrDATLog += "Could not load customer table. " & vbCrLf
             End If
 
 
@@ -830,13 +832,14 @@ Public Class clsSELTAVOHostServer
             mstrMessage = ""
             mstrError = ""
             mstrMessage = "Downloaded Class file. "
+            mstrDATLog += mstrMessage & vbCrLf
 
             If Not objSettings.objDatabase.ClearClasses Then
-                mstrHostLog += "Could not clear Classes table. " & vbCrLf
+                mstrDATLog += "Could not clear Classes table. " & vbCrLf
             End If
 
             If Not objSettings.objDatabase.LoadClassesFromFile(objSettings.strClassPathFile) Then
-                mstrHostLog += "Could not load Classes table. " & vbCrLf
+                mstrDATLog += "Could not load Classes table. " & vbCrLf
             End If
 
             Return True
@@ -921,17 +924,18 @@ Public Class clsSELTAVOHostServer
             Dim strPathFile As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & objSettings.strImportItemFile & objSettings.strImportItemFileExt
             Dim strFilename As String = objSettings.strImportItemFile & objSettings.strImportItemFileExt
             mstrMessage = "Downloaded Item file. "
+            mstrDATLog += mstrMessage & vbCrLf
 
             If Not objSettings.objDatabase.ClearItems Then
-                mstrHostLog += "Could not clear items table. " & vbCrLf
+                mstrDATLog += "Could not clear items table. " & vbCrLf
             End If
 
             If Not objSettings.objDatabase.LoadItemsFromFile(objSettings.strItemPathFile) Then
-                mstrHostLog += "Could not load items table. " & vbCrLf
+                mstrDATLog += "Could not load items table. " & vbCrLf
             End If
 
             If Not objSettings.objDatabase.RemoveItemsInExcludedCategories Then
-                mstrHostLog += "Could not load items table. " & vbCrLf
+                mstrDATLog += "Could not load items table. " & vbCrLf
             End If
             blnPass = True
 
@@ -1007,13 +1011,14 @@ Public Class clsSELTAVOHostServer
             mstrMessage = ""
             mstrError = ""
             mstrMessage = "Downloaded Scan file. "
+            mstrDATLog += mstrMessage & vbCrLf
 
             If Not objSettings.objDatabase.ClearScans Then
-                mstrHostLog += "Could not clear Scan table. " & vbCrLf
+                mstrDATLog += "Could not clear Scan table. " & vbCrLf
             End If
 
             If Not objSettings.objDatabase.LoadScansFromFile(objSettings.strScanPathFile) Then
-                mstrHostLog += "Could not load Scan table. " & vbCrLf
+                mstrDATLog += "Could not load Scan table. " & vbCrLf
             End If
 
             blnPass = True
@@ -1138,12 +1143,13 @@ Public Class clsSELTAVOHostServer
             mstrMessage = ""
             mstrError = ""
             mstrMessage = "Downloaded Price file. "
+            mstrDATLog += mstrMessage & vbCrLf
 
 
             'regardless of download success lets clear the price table
             If objSettings.objDatabase(objSettings.strPriceFilename).intLines > 0 Then
                 If Not objSettings.objPrice.ClearPrices Then
-                    mstrHostLog += "Could not clear price table. " & vbCrLf
+                    mstrDATLog += "Could not clear price table. " & vbCrLf
                 End If
             End If
 
@@ -1151,7 +1157,7 @@ Public Class clsSELTAVOHostServer
             ' Returning from inside Try still runs Finally, so UpdatePriceUI is raised on this
             ' path too.
             If Not objSettings.objPrice.LoadPricesFromFile Then
-                mstrHostLog += "Could not load price table. " & vbCrLf
+                mstrDATLog += "Could not load price table. " & vbCrLf
                 Return False
             End If
 
@@ -1245,9 +1251,10 @@ Public Class clsSELTAVOHostServer
             End If
 
             mstrMessage = "Downloaded Alt Price file. "
+            mstrDATLog += mstrMessage & vbCrLf
 
             If Not objSettings.objPrice.LoadPricesFromAltFile Then
-                mstrHostLog += "Could not load price table. " & vbCrLf
+                mstrDATLog += "Could not load price table. " & vbCrLf
                 Return False
             End If
 
@@ -1318,6 +1325,7 @@ Public Class clsSELTAVOHostServer
             If mobjFTP.DownloadDOOGReport() Then
                 blnPass = True
             End If
+            mstrDOLog = mobjFTP.strDOLog
 
             ' The file info is updated even when the download failed.
             objSettings.objDatabase.UpdateFileInfo(objSettings.strDOOGFilename)
@@ -1342,6 +1350,7 @@ Public Class clsSELTAVOHostServer
             ' The hot list table is always cleared and reloaded, even when this download fails and
             ' no new file arrived.
             blnPass = mobjFTP.DownloadDOHotListReport()
+            mstrDOLog = mobjFTP.strDOLog
             Try
                 objSettings.objHotList.Cleanup()
                 objSettings.objHotList = Nothing
@@ -1381,6 +1390,7 @@ Public Class clsSELTAVOHostServer
             ' The return value only sets blnPass. The table is rebuilt from whatever local file
             ' exists even if this download failed.
             blnPass = mobjFTP.DownloadDOCustHistoryReport()
+            mstrDOLog = mobjFTP.strDOLog
             'ignore the return and continue trying to download Classic, Blue or Green
             '   classic cust history file
             Try
@@ -1445,6 +1455,7 @@ Public Class clsSELTAVOHostServer
             ' Same pattern as the hot list: the voids table is cleared and reloaded whatever the
             ' download result.
             blnPass = mobjFTP.DownloadDOVoidsReport()
+            mstrDOLog = mobjFTP.strDOLog
             Try
                 objSettings.objVoids.Cleanup()
                 objSettings.objVoids = Nothing

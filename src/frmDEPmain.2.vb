@@ -581,8 +581,8 @@ Partial Public Class frmDEPmain
 
 
             ' RefreshCnn returns False instead of throwing when the test fails, so the failure is
-            ' turned into an exception here with the settings error text.
-            If Not RefreshCnn() Then Throw New Exception(objSettings.strError)
+            ' turned into an exception here with the host server's error text.
+            If Not RefreshCnn() Then Throw New Exception(objSettings.objHostServer.strError)
 
             strMessage("Connection established.", 0)
 
@@ -602,14 +602,14 @@ Partial Public Class frmDEPmain
         Try
             If objSettings.objHostServer.TestFTPConnection() Then
                 DisplayCnnStatus(True)
-                strMessage(objSettings.strMessage, 0)
+                strMessage(objSettings.objHostServer.strMessage, 0)
                 Return True
             End If
 
             ' The status icons are updated on both outcomes of the test, but not when the test
             ' itself throws.
             DisplayCnnStatus(False)
-            strMessageBox(objSettings.strError, 1)
+            strMessageBox(objSettings.objHostServer.strError, 1)
             Return False
         Catch ex As Exception
             mstrError = ex.Message
@@ -655,6 +655,7 @@ Partial Public Class frmDEPmain
 
             strMessage("Downloading DAT files... please wait.", 0)
             btnUpdateAll.Cursor = Cursors.WaitCursor
+            mobjHost.ClearLog()
 
             'customer file
             Try
@@ -743,7 +744,7 @@ Partial Public Class frmDEPmain
 
             strMessage("DAT files updated.", 0)
             ' The log is read after all downloads, so it covers every file attempted above.
-            strDATLog = objSettings.objHostServer.strDATLog
+            strDATLog = mobjHost.strDATLog
 
             ' DO reports are skipped whenever Exclude Pricing is checked, even though they are not
             ' a price file.

@@ -25,14 +25,14 @@ Partial Public Class frmDEPmain
             If Not DownloadCustFile() Then
                 Call DisplayCnnStatus(False)
                 Call Me.strMessage("*** Customer Update failed!", 0)
-                Throw New System.Exception(objSettings.strError)
+                Throw New System.Exception(mstrError)
             End If
             ' The import runs only after a successful download, so it never reads a partly written
             ' file from a failed transfer.
             If Not mobjHost.ImportCustomerFileNoDL Then
                 Call DisplayCnnStatus(False)
                 Me.strMessage("***Customer Update Failed!", 0)
-                Throw New System.Exception(objSettings.strError)
+                Throw New System.Exception(mobjHost.strError)
             End If
             Call Me.strMessage("Customer File Updated.", 0)
             ' The count goes up only on success. After a failed load the count stays at zero, and
@@ -280,13 +280,13 @@ Partial Public Class frmDEPmain
             If Not DownloadClassFile() Then
                 Call DisplayCnnStatus(False)
                 Call Me.strMessage("*** Class Update failed!", 0)
-                Throw New System.Exception(objSettings.strError)
+                Throw New System.Exception(mstrError)
             End If
 
             If Not mobjHost.ImportClassFileNoDL Then
                 Call DisplayCnnStatus(False)
                 Me.strMessage("***Class Update Failed!", 0)
-                Throw New System.Exception(objSettings.strError)
+                Throw New System.Exception(mobjHost.strError)
             End If
             Call Me.strMessage("Class File Updated.", 0)
 
@@ -408,12 +408,12 @@ Partial Public Class frmDEPmain
             If Not DownloadItemFile() Then
                 Call DisplayCnnStatus(False)
                 Call Me.strMessage("*** Item Update failed!", 0)
-                Throw New System.Exception(objSettings.strError)
+                Throw New System.Exception(mstrError)
             End If
             If Not mobjHost.ImportItemFileNoDL Then
                 Call DisplayCnnStatus(False)
                 Me.strMessage("***Item Update Failed!", 0)
-                Throw New System.Exception(objSettings.strError)
+                Throw New System.Exception(mobjHost.strError)
             End If
             Call Me.strMessage("Item File Updated.", 0)
 
@@ -654,12 +654,12 @@ Partial Public Class frmDEPmain
             If Not DownloadScanFile() Then
                 Call DisplayCnnStatus(False)
                 Call Me.strMessage("*** Scan Update failed!", 0)
-                Throw New System.Exception(objSettings.strError)
+                Throw New System.Exception(mstrError)
             End If
             If Not mobjHost.ImportScanFileNoDL Then
                 Call DisplayCnnStatus(False)
                 Me.strMessage("***Scan Update Failed!", 0)
-                Throw New System.Exception(objSettings.strError)
+                Throw New System.Exception(mobjHost.strError)
             End If
 
             Call Me.strMessage("Scan File Updated.", 0)

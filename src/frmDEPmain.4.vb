@@ -100,16 +100,15 @@ Partial Public Class frmDEPmain
             If Not blnGotFile Then
                 DisplayCnnStatus(False)
                 strMessage("*** Price Update failed!", 0)
-                ' The download helpers record their failure text in mstrError. The exception
-                ' raised here carries objSettings.strError instead.
-                Throw New Exception(objSettings.strError)
+                ' The download helpers record their failure text in mstrError.
+                Throw New Exception(mstrError)
             End If
 
             ' The file may have been already downloaded by the Scan file download. Therefore, we cannot check whether
             ' the file is downloaded or not in this function
             If Not mobjHost.ImportPriceFileNoDL() Then
                 strMessage("***Price Import Failed!", 0)
-                Throw New Exception(objSettings.strError)
+                Throw New Exception(mobjHost.strError)
             End If
             strMessage("Price File Updated.", 0)
             DisplayCnnStatus(True)
@@ -472,14 +471,14 @@ Partial Public Class frmDEPmain
             If blnGotFile = False Then
                 DisplayCnnStatus(False)
                 strMessage("*** Alt Price Update failed!", 0)
-                Throw New Exception(objSettings.strError)
+                Throw New Exception(mstrError)
             End If
 
 
             If mobjHost.ImportAltPriceFileNoDL() = False Then
                 DisplayCnnStatus(False)
                 strMessage("***Alt Price Update Failed!", 0)
-                Throw New Exception(objSettings.strError)
+                Throw New Exception(mobjHost.strError)
             End If
             strMessage("Alt Price File Updated.", 0)
             DisplayCnnStatus(True)

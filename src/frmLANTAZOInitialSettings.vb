@@ -192,7 +192,7 @@ Public Class frmLANTAZOInitialSettings
                 objSettings.strHostCnnTimeout = "20000"
                 If Not objSettings.objHostServer.TestFTPConnection Then
                     objSettings.strHostCnnTimeout = "30000"
-                    Throw New Exception("Problem with host connection: Verify your host information is correct. Error:" & objSettings.strError)
+                    Throw New Exception("Problem with host connection: Verify your host information is correct. Error:" & objSettings.objHostServer.strError)
                 Else
                     MsgBox("Host Connection Successful. Enter your Mode Settings and click the Activate button to verify you have an account on your host.", MsgBoxStyle.Information, "DAC Express Message")
                     lblMessage.Text = "Connection established (2nd try)."
@@ -247,7 +247,7 @@ Public Class frmLANTAZOInitialSettings
             ' it.
             If Not objSettings.objHostServer.ActivateAccount(mblnDebug) Then
                 objSettings.strHostCnnTimeout = "30000"
-                Throw New Exception("Problem activating account.  Make sure your customer and device code are correct and try again. Try using passive mode. Error:" & objSettings.strError)
+                Throw New Exception("Problem activating account.  Make sure your customer and device code are correct and try again. Try using passive mode. Error:" & objSettings.objHostServer.strError)
             Else
                 If gstrAppName.Length = 0 Then
                     lblMessage.Text = "Account has been activated."
@@ -288,7 +288,7 @@ Public Class frmLANTAZOInitialSettings
             ' The next click passes True after a failure here.
             If Not objSettings.objHostServer.InitializeINI(mblnDebug) Then
                 objSettings.strHostCnnTimeout = "30000"
-                Throw New Exception("Could not initialize settings, try again or defaults will be used. " & objSettings.strError)
+                Throw New Exception("Could not initialize settings, try again or defaults will be used. " & objSettings.objHostServer.strError)
             Else
                 lblMessage.Text = "" & gstrAppName & " has been initialized."
                 MsgBox("Initialization Successful. Click the Save button to save your settings.", MsgBoxStyle.Information, "DAC Express Message")

@@ -334,7 +334,7 @@ Public Class frmLANTAZOMode
     ''' Options that affect order types also set blnOrderTypesChanged, unlike the other checkbox
     ''' handlers below.
     ''' </summary>
-    Private Sub chkAllowedCR_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAllowedCR_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllowedCR.CheckedChanged
         Try
             mblnChanged = True : objSettings.blnOrderTypesChanged = True
         Catch ex As Exception
@@ -342,7 +342,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkAllowLabels_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAllowLabels_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllowLabels.CheckedChanged
         Try
             mblnChanged = True : objSettings.blnOrderTypesChanged = True
         Catch ex As Exception
@@ -350,7 +350,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkAllowRetailInv_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAllowRetailInv_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllowRetailInv.CheckedChanged
         Try
             mblnChanged = True : objSettings.blnOrderTypesChanged = True
         Catch ex As Exception
@@ -358,7 +358,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkAllowPrebooks_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAllowPrebooks_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllowPrebooks.CheckedChanged
         Try
             mblnChanged = True : objSettings.blnOrderTypesChanged = True
         Catch ex As Exception
@@ -366,7 +366,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkUnit1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkUnit1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUnit1.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -374,7 +374,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkUnit2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkUnit2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUnit2.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -382,7 +382,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkUnit3_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkUnit3_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUnit3.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -390,7 +390,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkUnit4_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkUnit4_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUnit4.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -398,7 +398,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkAllowPriceChg_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAllowPriceChg_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllowPriceChg.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -406,7 +406,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkAllowRoutes_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAllowRoutes_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllowRoutes.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -414,7 +414,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkAllowPO_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAllowPO_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAllowPO.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -422,7 +422,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkMultipleWarehouse_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkMultipleWarehouse_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMultipleWarehouse.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -430,7 +430,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkClearScanner_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkClearScanner_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkClearScanner.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -438,7 +438,7 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
-    Private Sub chkAutoUpdateFiles_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAutoUpdateFiles_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAutoUpdateFiles.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -474,7 +474,7 @@ Public Class frmLANTAZOMode
             strMessageBox(mstrError, 1)
         End Try
     End Sub
-    Private Sub chkAllowAutoLabels_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkAllowAutoLabels_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAllowAutoLabels.CheckedChanged
         Try
             mblnChanged = True
             objSettings.blnAllowAutoLabels = Me.chkAllowAutoLabels.Checked
@@ -492,7 +492,7 @@ Public Class frmLANTAZOMode
             strMessage("", 0)
             Me.Cursor = Cursors.WaitCursor
             If Not SaveUI(False) Then Throw New Exception(mstrError)
-            If Not objSettings.objHostServer.TestDeviceCnn Then Throw New Exception(objSettings.strError)
+            If Not objSettings.objHostServer.TestDeviceCnn Then Throw New Exception(objSettings.objHostServer.strError)
             strMessageBox("Test file sent.", 0)
             Me.Cursor = Cursors.Arrow
         Catch ex As Exception
@@ -667,7 +667,7 @@ Public Class frmLANTAZOMode
             If objSettings.objHostServer.ActivateAccount(False) Then
                 strMessage("Account activated.", 0)
             Else
-                Throw New Exception("Problem activating account. " & objSettings.strError)
+                Throw New Exception("Problem activating account. " & objSettings.objHostServer.strError)
             End If
             If objSettings.objHostServer.InitializeINI(False) Then
                 strMessageBox("Account activated and settings initialized.", 0)
@@ -675,7 +675,7 @@ Public Class frmLANTAZOMode
                 ' block still restores the cursor after Exit Sub.
                 LoadUI() : Exit Sub
             Else
-                Throw New Exception("Problem initializing your account, contact the distributor for options. " & objSettings.strError)
+                Throw New Exception("Problem initializing your account, contact the distributor for options. " & objSettings.objHostServer.strError)
             End If
         Catch ex As Exception
             Me.Cursor = Cursors.Arrow
