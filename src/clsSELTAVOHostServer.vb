@@ -726,7 +726,7 @@ Public Class clsSELTAVOHostServer
 
     ''' <summary>
     ''' Same as ImportCustomerFile but uses the local file already in place. mstrMessage still says
-    ''' "Downloaded".
+    ''' "Downloaded". This and the other NoDL imports log their steps in strDATLog.
     ''' </summary>
     Public Function ImportCustomerFileNoDL() As Boolean
         Dim intLine As Integer = 0
