@@ -269,6 +269,8 @@ Public Class HostTests
             End Using
         End Using
         File.WriteAllLines(Path.Combine(strDAC, "OUT", "S43.PRC"), {"654321,123456,1,11.75,0,0,0,19.99"})
+        ' Other tests load prices without recording a price file, which the update would clear.
+        Assert.True(objSettings.objDatabase.ClearPrices())
         Using frm As frmDEPmain = NewMain()
             Using ans As New ModalAnswerer(DialogResult.OK)
                 frm.btnPriceUpdate.PerformClick()
