@@ -184,6 +184,8 @@ Public Class clsFTPUploadV5
             TestUpload = True
         Catch ex As Exception
             mstrError = ex.Message
+            pstrError = mstrMessageDetail
+            pstrLog = mstrMessage
             TestUpload = False
         End Try
     End Function
@@ -228,6 +230,8 @@ Public Class clsFTPUploadV5
             TestDownload = True
         Catch ex As Exception
             mstrError = ex.Message
+            pstrError = mstrMessageDetail
+            pstrLog = mstrMessage
             TestDownload = False
         End Try
     End Function
@@ -273,6 +277,8 @@ Public Class clsFTPUploadV5
             TestDelete = True
         Catch ex As Exception
             mstrError = ex.Message
+            pstrError = mstrMessageDetail
+            pstrLog = mstrMessage
             TestDelete = False
         End Try
     End Function

@@ -497,6 +497,10 @@ Public Class HostTests
                 Assert.Contains("Test file was downloaded.", ans.Texts.Last)
                 frm.btnTestRCV.PerformClick()
                 Assert.Contains("Device Code test successful", ans.Texts.Last)
+                ' A failed download shows the FTP reason before the step that failed.
+                File.Delete(Path.Combine(strDAC, "DEVICES", objSettings.strRCVDataFilename))
+                frm.btnTestDownload.PerformClick()
+                Assert.Matches("550.*Could not download test file", ans.Texts.Last.Replace(vbCr, "").Replace(vbLf, " "))
             End Using
         End Using
         Assert.True(File.Exists(Path.Combine(strDAC, "COPY", "Test.DAT")))
