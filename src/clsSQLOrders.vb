@@ -411,7 +411,7 @@ Public Class clsSQLOrders
             'Send the RCV file
             If strLoaded.Trim.Length > 0 AndAlso Not objSettings.objHostServer.SendLocalRCVFile Then
                 ' Sending is skipped when no order was written, so an empty file is never sent.
-                Throw New Exception("Could not send file. " & mstrError)
+                Throw New Exception("Could not send file. " & objSettings.objHostServer.strError)
             End If
 
             ' Runs only after a successful send. With an empty list it returns True without

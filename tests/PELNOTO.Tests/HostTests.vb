@@ -388,6 +388,33 @@ Public Class HostTests
         Assert.Equal("101", objSettings.strRCVCode)
     End Sub
 
+    ''' A send the host refuses shows the host's reason and leaves the order among the current ones.
+    <Fact>
+    Public Sub SendAllCheckedShowsWhyTheHostRefused()
+        Dim strDAC As String = UseCustomerHost()
+        WriteDeviceFile(strDAC)
+        objSettings.objSelOrder = New clsSQLOrder
+        objSettings.objSelOrder.strCustNum = "123456"
+        Assert.True(objSettings.objSelOrder.SaveOrder())
+        Dim intOrderID As Integer = objSettings.objSelOrder.intOrderID
+        Assert.True(objSettings.objSelOrder.objLines.AddItem("123456", 1, "1"))
+        Assert.True(New clsSQLOrders().ReadyToSend(intOrderID))
+        ' A folder where the order file should go makes the host refuse the upload.
+        Dim strBlock As String = Path.Combine(strDAC, "IN", objSettings.strRCVFilename)
+        Directory.CreateDirectory(strBlock)
+        Try
+            Using frm As frmDEPmain = NewMain()
+                Using ans As New ModalAnswerer(DialogResult.OK)
+                    frm.btnExport.PerformClick()
+                    Assert.Contains("Could not send file. Could not send file : PutFile", ans.Texts.Last)
+                End Using
+            End Using
+            Assert.NotEqual(2L, Count("SELECT status FROM ORDERS WHERE OrderID = " & intOrderID))
+        Finally
+            Directory.Delete(strBlock)
+        End Try
+    End Sub
+
 #End Region
 
 #Region "Mode Settings and Host Connection screens"
