@@ -355,8 +355,8 @@ Partial Public Class frmLANTAZOOrderEdit
             If mblnLoading Then
                 Exit Sub
             Else
-                ' The chosen warehouse is written back to the shared default setting. It may
-                ' change only while the lines grid is empty.
+                ' The chosen warehouse is written back to the shared default setting and to the
+                ' order. It may change only while the lines grid is empty.
                 If cboWarehouse.Text <> objSettings.strDefaultWarehouse Then
                     If dgLines.Rows.Count > 0 Then
                         MsgBox("Warehouse cannot be changed once lines are added to the order.  Create a new order or delete the existing lines.", MsgBoxStyle.Information, "Warehouse Change Not Allowed")
@@ -365,6 +365,7 @@ Partial Public Class frmLANTAZOOrderEdit
                         cboWarehouse.Text = objSettings.strDefaultWarehouse
                     Else
                         objSettings.strDefaultWarehouse = cboWarehouse.Text
+                        If objSettings.objSelOrder.ChangeWhse(cboWarehouse.Text) Then objSettings.objSelOrder.strWhse = cboWarehouse.Text
                     End If
                 End If
             End If
@@ -423,8 +424,8 @@ Partial Public Class frmLANTAZOOrderEdit
         Dim intTemp As Integer
 
         Try
-            ' Acts only when the loaded order's type is 2.
-            If objSettings.objSelOrder.intType = 2 Then
+            ' Acts only when the loaded order is a pre-book (type 3), the type that shows the picker.
+            If objSettings.objSelOrder.intType = 3 Then
                 If mblnLoading Then
                     ' During load the picker shows the stored ship date, which CDate parses under
                     ' the current culture. Setting Value re-raises this event, which sets the same

@@ -44,15 +44,20 @@ Public Class OrderEditTests
         End With
     End Sub
 
-    ''' Opens a new order as the main screen's Create New does and runs pAct while the screen is
-    ''' shown (it is modal); the screen is closed afterwards if pAct left it open. The mode settings
-    ''' the data needs are restored at the end.
-    Private Shared Sub OnNewOrder(ByVal pAct As Action(Of frmLANTAZOOrderEdit))
-        Dim intMode As Integer = objSettings.intModeIndex
-        Dim strRep As String = objSettings.strSlsmnNo
+    ''' The settings the tests change, restored after each screen.
+    Private Shared ReadOnly mstrSettings() As String = {"intModeIndex", "strSlsmnNo", "blnAllowCR", "blnAllowRoutes", "blnAllowPOs",
+        "blnAllowPrebooks", "blnMultipleWarehouse", "strWarehouses", "strDefaultWarehouse", "strReasons"}
+
+    ''' Opens a new order as the main screen's Create New does, after pSet has changed settings,
+    ''' and runs pAct while the screen is shown (it is modal); the screen is closed afterwards if
+    ''' pAct left it open, and the settings are restored.
+    Private Shared Sub OnNewOrder(ByVal pAct As Action(Of frmLANTAZOOrderEdit), Optional ByVal pSet As Action = Nothing)
+        Dim props = mstrSettings.Select(Function(s) objSettings.GetType.GetProperty(s, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)).ToList
+        Dim objSaved = props.Select(Function(p) p.GetValue(objSettings)).ToList
         Dim exFail As Exception = Nothing
         Try
             ImportData()
+            If pSet IsNot Nothing Then pSet()
             objSettings.objSelOrder = New clsSQLOrder
             Using frm As New frmLANTAZOOrderEdit
                 Using New ModalAnswerer(Function(f)
@@ -69,8 +74,9 @@ Public Class OrderEditTests
                 End Using
             End Using
         Finally
-            objSettings.intModeIndex = intMode
-            objSettings.strSlsmnNo = strRep
+            For i = 0 To props.Count - 1
+                props(i).SetValue(objSettings, objSaved(i))
+            Next
         End Try
         If exFail IsNot Nothing Then Throw exFail
     End Sub
@@ -87,8 +93,9 @@ Public Class OrderEditTests
         End Using
     End Sub
 
-    Private Shared Function OrderCustomer(ByVal frm As frmLANTAZOOrderEdit) As String
-        Return CStr(DbScalar("SELECT CustNum FROM Orders WHERE OrderID = " & CInt(frm.txtRemoteOrderNo.Text)))
+    ''' A column of the screen's order as stored in the database.
+    Private Shared Function OrderField(ByVal frm As frmLANTAZOOrderEdit, Optional ByVal pstrColumn As String = "CustNum") As String
+        Return CStr(DbScalar("SELECT " & pstrColumn & " FROM Orders WHERE OrderID = " & CInt(frm.txtRemoteOrderNo.Text)))
     End Function
 
     ''' A customer comes from the typed number (padded to six digits), the keypad, the list and the
@@ -101,7 +108,7 @@ Public Class OrderEditTests
                        frm.chkShowAll.Focus()
                        Application.DoEvents()
                        Assert.Equal("ACME HARDWARE", frm.lblCustomer.Text)
-                       Assert.Equal("001001", OrderCustomer(frm))
+                       Assert.Equal("001001", OrderField(frm))
 
                        OnDialog(Of frmLANTAZO10keyLg)(Sub() frm.txtCustNo.Focus(),
                                                       Sub(k)
@@ -110,12 +117,12 @@ Public Class OrderEditTests
                                                           Next
                                                       End Sub)
                        Assert.Equal("BOLT SUPPLY", frm.lblCustomer.Text)
-                       Assert.Equal("001002", OrderCustomer(frm))
+                       Assert.Equal("001002", OrderField(frm))
 
                        frm.chkShowAll.Checked = True
                        frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("OTHER REP STORE")
                        Assert.Equal("OGDENVILLE, OH", frm.lblCitySt.Text)
-                       Assert.Equal("002001", OrderCustomer(frm))
+                       Assert.Equal("002001", OrderField(frm))
 
                        OnDialog(Of frmLANTAZOCustSearch)(Sub() frm.btnCustSearch.PerformClick(),
                                                          Sub(s)
@@ -126,7 +133,48 @@ Public Class OrderEditTests
                                                              GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s.dgCusts, {New MouseEventArgs(MouseButtons.Left, 2, r.X + 2, r.Y + 2, 0)})
                                                          End Sub)
                        Assert.Equal("ACME HARDWARE", frm.lblCustomer.Text)
-                       Assert.Equal("001001", OrderCustomer(frm))
+                       Assert.Equal("001001", OrderField(frm))
+                   End Sub)
+    End Sub
+
+    ''' Route, PO, message, warehouse, order type with its layout, credit reason and ship date are
+    ''' each written to the order as they are left or chosen.
+    <Fact>
+    Public Sub HeaderFieldsAreWrittenToTheOrder()
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.txtRoute.Focus()
+                       frm.txtRoute.Text = "R12"
+                       frm.txtPO.Focus()
+                       frm.txtPO.Text = "PO-77"
+                       frm.txtMessage.Focus()
+                       frm.txtMessage.Text = "LEAVE AT BACK"
+                       frm.txtRoute.Focus()
+                       Application.DoEvents()
+                       Assert.Equal({"R12", "PO-77", "LEAVE AT BACK"}, {OrderField(frm, "Route"), OrderField(frm, "PONum"), OrderField(frm, "Message")})
+                       frm.cboWarehouse.SelectedItem = "2"
+                       Assert.Equal("2", OrderField(frm, "Whse"))
+
+                       frm.cboOrderType.SelectedItem = "1-Credit"
+                       Assert.Equal("1", OrderField(frm, "Type"))
+                       Assert.Equal("Reason", frm.lblRouteHeader.Text)
+                       Assert.True(frm.cboDefReason.Visible)
+                       frm.cboDefReason.SelectedIndex = 1
+                       Assert.Equal("O", OrderField(frm, "DefaultCR"))
+
+                       frm.cboOrderType.SelectedItem = "3-Pre-book"
+                       Assert.Equal("Ship Date", frm.lblRouteHeader.Text)
+                       frm.dtpShipDate.Value = Today.AddDays(7)
+                       Assert.Equal({"3", Today.AddDays(7).ToString("MMddyy")}, {OrderField(frm, "Type"), OrderField(frm, "ShipDate")})
+                   End Sub,
+                   Sub()
+                       objSettings.blnAllowCR = True
+                       objSettings.blnAllowPrebooks = True
+                       objSettings.blnAllowRoutes = True
+                       objSettings.blnAllowPOs = True
+                       objSettings.blnMultipleWarehouse = True
+                       objSettings.strWarehouses = "1,2"
+                       objSettings.strReasons = "D-Damaged,O-Out of date"
                    End Sub)
     End Sub
 End Class
