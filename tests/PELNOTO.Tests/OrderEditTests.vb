@@ -83,14 +83,17 @@ Public Class OrderEditTests
 
     ''' Answers the modal form of type T that pAct opens with pOnForm, then closes it if still open.
     Private Shared Sub OnDialog(Of T As Form)(ByVal pAct As Action, ByVal pOnForm As Action(Of T))
+        Dim blnSeen As Boolean = False
         Using New ModalAnswerer(Function(f)
                                     If Not TypeOf f Is T Then Return False
+                                    blnSeen = True
                                     pOnForm(DirectCast(f, T))
                                     If f.Visible Then f.Close()
                                     Return True
                                 End Function, DialogResult.Yes)
             pAct()
         End Using
+        Assert.True(blnSeen, GetType(T).Name & " did not open")
     End Sub
 
     ''' A column of the screen's order as stored in the database.
@@ -175,6 +178,70 @@ Public Class OrderEditTests
                        objSettings.blnMultipleWarehouse = True
                        objSettings.strWarehouses = "1,2"
                        objSettings.strReasons = "D-Damaged,O-Out of date"
+                   End Sub)
+    End Sub
+
+    ''' Raises the control's own On... event method, as a key or mouse action on it does.
+    Private Shared Sub Raise(ByVal pCtl As Control, ByVal pstrOn As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(pstrOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pCtl, {e})
+    End Sub
+
+    ''' Types pstrItem into the item box and leaves it for the quantity box with Enter, then enters
+    ''' the quantity (if any) with Enter.
+    Private Shared Sub EnterItem(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrItem As String, ByVal pstrQty As String, Optional ByVal pintUnit As Integer = 0)
+        frm.txtItemNo.Focus()
+        frm.txtItemNo.Text = pstrItem
+        Raise(frm.txtItemNo, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        If pstrQty = "" Then Exit Sub
+        If pintUnit > 0 Then frm.cboItemUnit.SelectedIndex = pintUnit
+        frm.txtQty.Text = pstrQty
+        Raise(frm.txtQty, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+    End Sub
+
+    Private Shared Function GridColumn(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrColumn As String) As String()
+        Return frm.dgLines.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(pstrColumn).Value)).ToArray
+    End Function
+
+    ''' Item then quantity (and unit) adds a line; a letter in the empty item box and the search
+    ''' button open the item search; an unknown item asks before it is added; an inactive item is
+    ''' refused; the grid sorts by the chosen column and direction.
+    <Fact>
+    Public Sub ItemsAreEnteredSearchedCheckedAndSorted()
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.chkQtyEntry.Checked = True
+                       EnterItem(frm, "100001", "12", 1)
+                       EnterItem(frm, "100002", "2")
+                       Assert.Equal({"100001", "100002"}, GridColumn(frm, "Item"))
+                       Assert.Equal({"12", "2"}, GridColumn(frm, "Qty"))
+                       Assert.Equal({"EA", "BX"}, GridColumn(frm, "UM"))
+                       Assert.Equal("31.00", frm.lblOrdTot.Text)
+
+                       OnDialog(Of frmLANTAZOItemSearch2)(Sub() Raise(frm.txtItemNo, "OnKeyPress", New KeyPressEventArgs("L"c)),
+                                                          Sub(s)
+                                                              Assert.Equal("L", s.txtItem.Text)
+                                                              Assert.Equal("LED LANTERN", CStr(s.dg.Rows(0).Cells("Item").Value))
+                                                              s.btn3.PerformClick()
+                                                              s.btnEnter.PerformClick()
+                                                          End Sub)
+                       OnDialog(Of frmLANTAZOItemSearch2)(Sub() frm.btnItemSearch.PerformClick(),
+                                                          Sub(s)
+                                                              Assert.Equal("", s.txtItem.Text)
+                                                          End Sub)
+                       Assert.Equal({"100001", "100002", "100004"}, GridColumn(frm, "Item"))
+
+                       Using ans As New ModalAnswerer(DialogResult.No, DialogResult.OK)
+                           EnterItem(frm, "999999", "")
+                           Assert.Contains("Add anyway?", ans.Texts.First)
+                           EnterItem(frm, "100003", "")
+                           Assert.Contains("inactive, substitute item: 100004", frm.lblMessage.Text)
+                       End Using
+                       Assert.Equal(3, frm.dgLines.RowCount)
+
+                       frm.cboSortLinesBy.SelectedItem = "ItemDesc"
+                       Assert.Equal({"100001", "100004", "100002"}, GridColumn(frm, "Item"))
+                       frm.chkSortDesc.Checked = True
+                       Assert.Equal({"100002", "100004", "100001"}, GridColumn(frm, "Item"))
                    End Sub)
     End Sub
 End Class
