@@ -309,18 +309,16 @@ Partial Public Class frmLANTAZOOrderEdit
                 End If
                 'format the grid
                 If Not Me.chkShowAllCol.Checked Then
-                    Me.dgLines.Columns("OrderID").Width = 0
+                    ' Hidden columns keep their width: Mono refuses a width below the column's
+                    ' minimum, and the throw would skip the totals below.
                     Me.dgLines.Columns("OrderID").Visible = False
-                    Me.dgLines.Columns("LineNum").Width = 0
                     Me.dgLines.Columns("LineNum").Visible = False
                     If objSettings.blnMultipleWarehouse Then
-                        Me.dgLines.Columns("Whse").Width = 0
                         Me.dgLines.Columns("Whse").Visible = False
                     Else
                         Me.dgLines.Columns("Whse").Visible = False
                     End If
                     Me.dgLines.Columns("Item").Width = 60
-                    Me.dgLines.Columns("Unit").Width = 0
                     Me.dgLines.Columns("Unit").Visible = False
                     Me.dgLines.Columns("Qty").Width = 40
                     Me.dgLines.Columns("UM").Width = 40

@@ -183,7 +183,7 @@ Public Class OrderEditTests
 
     ''' Raises the control's own On... event method, as a key or mouse action on it does.
     Private Shared Sub Raise(ByVal pCtl As Control, ByVal pstrOn As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(pstrOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pCtl, {e})
+        pCtl.GetType.GetMethod(pstrOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pCtl, {e})
     End Sub
 
     ''' Types pstrItem into the item box and leaves it for the quantity box with Enter, then enters
@@ -199,7 +199,7 @@ Public Class OrderEditTests
     End Sub
 
     Private Shared Function GridColumn(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrColumn As String) As String()
-        Return frm.dgLines.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(pstrColumn).Value)).ToArray
+        Return frm.dgLines.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(pstrColumn).Value)).ToArray
     End Function
 
     ''' Item then quantity (and unit) adds a line; a letter in the empty item box and the search
@@ -242,6 +242,62 @@ Public Class OrderEditTests
                        Assert.Equal({"100001", "100004", "100002"}, GridColumn(frm, "Item"))
                        frm.chkSortDesc.Checked = True
                        Assert.Equal({"100002", "100004", "100001"}, GridColumn(frm, "Item"))
+                   End Sub)
+    End Sub
+
+    ''' Clicks the cell of column pstrColumn in row pintRow of the lines grid.
+    Private Shared Sub ClickCell(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrColumn As String, ByVal pintRow As Integer)
+        Dim intCol As Integer = frm.dgLines.Columns(pstrColumn).Index
+        Dim r = frm.dgLines.GetCellDisplayRectangle(intCol, pintRow, False)
+        Raise(frm.dgLines, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, r.X + 2, r.Y + 2, 0))
+        Raise(frm.dgLines, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, r.X + 2, r.Y + 2, 0))
+    End Sub
+
+    ''' On a credit order the Qty cell changes the quantity or deletes with 0, the UM cell changes
+    ''' the unit, the CR cell changes the line's reason, Delete Line deletes; totals follow.
+    <Fact>
+    Public Sub LinesAreChangedAndDeletedFromTheGrid()
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.cboOrderType.SelectedItem = "1-Credit"
+                       frm.chkQtyEntry.Checked = True
+                       EnterItem(frm, "100001", "12", 1)
+                       EnterItem(frm, "100002", "2")
+                       Assert.Equal({"31.00", "2", "14"}, {frm.lblOrdTot.Text, frm.lblItemCnt.Text, frm.lblPieceCnt.Text})
+
+                       OnDialog(Of frmLANTAZOQty)(Sub() ClickCell(frm, "Qty", 1), Sub(q)
+                                                                                       q.btn5.PerformClick()
+                                                                                       q.btnEnter.PerformClick()
+                                                                                   End Sub)
+                       Assert.Equal({"41.50", "17"}, {frm.lblOrdTot.Text, frm.lblPieceCnt.Text})
+                       OnDialog(Of frmLANTAZOQty)(Sub() ClickCell(frm, "UM", 0), Sub(q)
+                                                                                      q.btn2.PerformClick()
+                                                                                      q.btnSSU.PerformClick()
+                                                                                      q.btnEnter.PerformClick()
+                                                                                  End Sub)
+                       Assert.Equal({"100002", "100001"}, GridColumn(frm, "Item"))
+                       Assert.Equal({"BX", "CS"}, GridColumn(frm, "UM"))
+                       Assert.Equal("65.50", frm.lblOrdTot.Text)
+
+                       OnDialog(Of frmLANTAZOLineReason)(Sub() ClickCell(frm, "CR", 1), Sub(r)
+                                                                                             r.cboReason.SelectedIndex = 1
+                                                                                             r.btnSave.PerformClick()
+                                                                                         End Sub)
+                       Assert.Equal({"", "O"}, GridColumn(frm, "CR"))
+
+                       OnDialog(Of frmLANTAZOQty)(Sub() ClickCell(frm, "Qty", 0), Sub(q)
+                                                                                       q.btn0.PerformClick()
+                                                                                       q.btnEnter.PerformClick()
+                                                                                   End Sub)
+                       Assert.Equal({"100001"}, GridColumn(frm, "Item"))
+                       ClickCell(frm, "Item", 0)
+                       frm.btnLineDel.PerformClick()
+                       Assert.Equal({"0.00", "0"}, {frm.lblOrdTot.Text, frm.lblItemCnt.Text})
+                       Assert.Equal(0L, CLng(DbScalar("SELECT count(*) FROM OrderLines WHERE OrderID = " & frm.txtRemoteOrderNo.Text)))
+                   End Sub,
+                   Sub()
+                       objSettings.blnAllowCR = True
+                       objSettings.strReasons = "D-Damaged,O-Out of date"
                    End Sub)
     End Sub
 End Class
