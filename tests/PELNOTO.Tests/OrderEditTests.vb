@@ -46,7 +46,9 @@ Public Class OrderEditTests
 
     ''' The settings the tests change, restored after each screen.
     Private Shared ReadOnly mstrSettings() As String = {"intModeIndex", "strSlsmnNo", "blnAllowCR", "blnAllowRoutes", "blnAllowPOs",
-        "blnAllowPrebooks", "blnMultipleWarehouse", "strWarehouses", "strDefaultWarehouse", "strReasons"}
+        "blnAllowPrebooks", "blnMultipleWarehouse", "strWarehouses", "strDefaultWarehouse", "strReasons", "strRCVCode",
+        "blnAllowAutoLabels", "blnLabelPrinting", "blnAllowUnit1", "blnAllowUnit2", "blnAllowUnit3", "blnAllowUnit4",
+        "strHostFTPSite", "blnHostUseInternal", "strHostFTPPort", "strHostUsername", "strHostPassword", "blnHostUsePassive", "strHostDACFolder"}
 
     ''' Opens a new order as the main screen's Create New does, after pSet has changed settings,
     ''' and runs pAct while the screen is shown (it is modal); the screen is closed afterwards if
@@ -77,6 +79,7 @@ Public Class OrderEditTests
             For i = 0 To props.Count - 1
                 props(i).SetValue(objSettings, objSaved(i))
             Next
+            Chilkat.Ftp2.TestUnlocked = False
         End Try
         If exFail IsNot Nothing Then Throw exFail
     End Sub
@@ -298,6 +301,32 @@ Public Class OrderEditTests
                    Sub()
                        objSettings.blnAllowCR = True
                        objSettings.strReasons = "D-Damaged,O-Out of date"
+                   End Sub)
+    End Sub
+
+    ''' Send checks the expiry and the account on the host, asks, then writes the order's RCV file
+    ''' and uploads it to the host's IN folder, marks the order sent, bumps the RCV code and closes.
+    <Fact>
+    Public Sub SendUploadsTheOrderToTheHost()
+        OnNewOrder(Sub(frm)
+                       Dim strDAC As String = UseTestHost()
+                       File.WriteAllText(Path.Combine(strDAC, "DEVICES", objSettings.strRCVDataFilename), "device" & vbCrLf)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.chkQtyEntry.Checked = True
+                       EnterItem(frm, "100002", "1")
+                       Dim strRCV As String = objSettings.strRCVFilename
+                       Dim intCode As Integer = CInt(objSettings.strRCVCode)
+                       Dim strOrder As String = frm.txtRemoteOrderNo.Text
+                       Using ans As New ModalAnswerer(DialogResult.OK)
+                           frm.btnSend.PerformClick()
+                           Assert.Contains("Are you sure you want to send this order?", ans.Texts.Single)
+                       End Using
+                       Dim strLines() As String = File.ReadAllLines(Path.Combine(strDAC, "IN", strRCV))
+                       Assert.StartsWith("H" & REP & "00001001", strLines(0))
+                       Assert.Matches("^I100002 +001\+", strLines(1))
+                       Assert.Equal(2L, CLng(DbScalar("SELECT status FROM Orders WHERE OrderID = " & strOrder)))
+                       Assert.Equal(intCode + 1, CInt(objSettings.strRCVCode))
+                       Assert.False(frm.Visible)
                    End Sub)
     End Sub
 End Class
