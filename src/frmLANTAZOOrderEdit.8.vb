@@ -240,7 +240,7 @@ Partial Public Class frmLANTAZOOrderEdit
                 Case "2-Labels"
                     objSettings.objSelOrder.intType = 2
                     objSettings.objSelOrder.strRoute = txtRoute.Text
-                Case "4-Retail"
+                Case "4-Retail Inventory"
                     objSettings.objSelOrder.intType = 4
                     objSettings.objSelOrder.strRoute = txtRoute.Text
                 ' Any text not in the list above is saved as type 5 with the typed route.
@@ -381,7 +381,7 @@ Partial Public Class frmLANTAZOOrderEdit
             If objSettings.ExportToPDF(objSettings.strPDFOrder) Then
             Else
 
-                mstrMessage += "Could not export " & sender.focuseditem.text & "."
+                mstrMessage += "Could not export " & objSettings.strPDFOrder & "."
             End If
 
             If mstrMessage.Length > 0 Then MsgBox(mstrMessage)

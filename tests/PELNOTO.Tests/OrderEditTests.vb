@@ -46,7 +46,7 @@ Public Class OrderEditTests
 
     ''' The settings the tests change, restored after each screen.
     Private Shared ReadOnly mstrSettings() As String = {"intModeIndex", "strSlsmnNo", "blnAllowCR", "blnAllowRoutes", "blnAllowPOs",
-        "blnAllowPrebooks", "blnMultipleWarehouse", "strWarehouses", "strDefaultWarehouse", "strReasons", "strRCVCode",
+        "blnAllowPrebooks", "blnAllowRetailInv", "blnMultipleWarehouse", "strWarehouses", "strDefaultWarehouse", "strReasons", "strRCVCode",
         "blnAllowAutoLabels", "blnLabelPrinting", "blnAllowUnit1", "blnAllowUnit2", "blnAllowUnit3", "blnAllowUnit4",
         "strHostFTPSite", "blnHostUseInternal", "strHostFTPPort", "strHostUsername", "strHostPassword", "blnHostUsePassive", "strHostDACFolder"}
 
@@ -328,5 +328,60 @@ Public Class OrderEditTests
                        Assert.Equal(intCode + 1, CInt(objSettings.strRCVCode))
                        Assert.False(frm.Visible)
                    End Sub)
+    End Sub
+
+    ''' The text of the PDF file at pstrFile as pdftotext gives it (with pstrArgs before the name).
+    Private Shared Function PdfText(ByVal pstrFile As String, Optional ByVal pstrArgs As String = "") As String
+        Dim psi As New ProcessStartInfo("pdftotext", pstrArgs & " """ & pstrFile & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(psi)
+            Return p.StandardOutput.ReadToEnd
+        End Using
+    End Function
+
+    ''' Print writes the order report at strPDFOrder in the chosen format (8.5, 4, 3 or 2 inches:
+    ''' margin and columns) with the customer, the order number and every line.
+    <Fact>
+    Public Sub PrintWritesTheOrderReportInEachFormat()
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.chkQtyEntry.Checked = True
+                       EnterItem(frm, "100001", "12", 1)
+                       EnterItem(frm, "100002", "2")
+                       For Each f In {(0, "18.0", True), (1, "10.8", True), (2, "7.2", False), (3, "7.2", False)}
+                           frm.cboPrintFormat.SelectedIndex = f.Item1
+                           Using New ModalAnswerer(DialogResult.OK)
+                               frm.btnPrint.PerformClick()
+                           End Using
+                           Assert.Matches("xMin=""" & f.Item2 & "0*"" [^>]*>Receipt<", PdfText(objSettings.strPDFOrder, "-bbox"))
+                           Dim strText As String = PdfText(objSettings.strPDFOrder)
+                           Assert.Equal(f.Item3, Text.RegularExpressions.Regex.IsMatch(strText, "\bPrice\b"))
+                           Assert.Equal(f.Item1 = 3, strText.Contains("Internal Order #: " & frm.txtRemoteOrderNo.Text))
+                           For Each strPart In {"ACME HARDWARE", "Order #: " & frm.txtRemoteOrderNo.Text, "CLAW HAMMER", "WOOD SCREWS", "24.00", "7.00"}
+                               Assert.Contains(strPart, strText)
+                           Next
+                       Next
+                   End Sub)
+    End Sub
+
+    ''' Print saves a retail inventory order as type 4, and an order report that cannot be written is
+    ''' reported by its file name.
+    <Fact>
+    Public Sub PrintKeepsRetailInventoryAndReportsAFailedExport()
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.cboOrderType.SelectedItem = "4-Retail Inventory"
+                       If File.Exists(objSettings.strPDFOrder) Then File.Delete(objSettings.strPDFOrder)
+                       Directory.CreateDirectory(objSettings.strPDFOrder)
+                       Try
+                           Using ans As New ModalAnswerer(DialogResult.OK)
+                               frm.btnPrint.PerformClick()
+                               Assert.Contains("Could not export " & objSettings.strPDFOrder & ".", ans.Texts.Single)
+                           End Using
+                       Finally
+                           Directory.Delete(objSettings.strPDFOrder)
+                       End Try
+                       Assert.Equal("4", OrderField(frm, "Type"))
+                   End Sub,
+                   Sub() objSettings.blnAllowRetailInv = True)
     End Sub
 End Class
