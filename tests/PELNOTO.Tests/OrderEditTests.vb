@@ -384,4 +384,32 @@ Public Class OrderEditTests
                    End Sub,
                    Sub() objSettings.blnAllowRetailInv = True)
     End Sub
+
+    ''' Exit closes the screen and keeps the order; Delete asks three times (any Cancel keeps the
+    ''' order), then marks the order deleted (status 9) and closes.
+    <Fact>
+    Public Sub ExitKeepsTheOrderAndDeleteAsksThreeTimes()
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       Dim strOrder As String = frm.txtRemoteOrderNo.Text
+                       frm.btnExit.PerformClick()
+                       Assert.False(frm.Visible)
+                       Assert.Equal(0L, CLng(DbScalar("SELECT status FROM Orders WHERE OrderID = " & strOrder)))
+                   End Sub)
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       Using ans As New ModalAnswerer(DialogResult.OK, DialogResult.OK, DialogResult.Cancel)
+                           frm.btnDelete.PerformClick()
+                           Assert.Equal(3, ans.Texts.Count)
+                       End Using
+                       Assert.True(frm.Visible)
+                       Assert.Equal("0", OrderField(frm, "status"))
+                       Using ans As New ModalAnswerer(DialogResult.OK)
+                           frm.btnDelete.PerformClick()
+                           Assert.Contains("LAST CHANCE!", ans.Texts(2))
+                       End Using
+                       Assert.False(frm.Visible)
+                       Assert.Equal("9", OrderField(frm, "status"))
+                   End Sub)
+    End Sub
 End Class
