@@ -48,7 +48,9 @@ Public Class OrderEditTests
     Private Shared ReadOnly mstrSettings() As String = {"intModeIndex", "strSlsmnNo", "blnAllowCR", "blnAllowRoutes", "blnAllowPOs",
         "blnAllowPrebooks", "blnAllowRetailInv", "blnMultipleWarehouse", "strWarehouses", "strDefaultWarehouse", "strReasons", "strRCVCode",
         "blnAllowAutoLabels", "blnLabelPrinting", "blnAllowUnit1", "blnAllowUnit2", "blnAllowUnit3", "blnAllowUnit4",
-        "strHostFTPSite", "blnHostUseInternal", "strHostFTPPort", "strHostUsername", "strHostPassword", "blnHostUsePassive", "strHostDACFolder"}
+        "strHostFTPSite", "blnHostUseInternal", "strHostFTPPort", "strHostUsername", "strHostPassword", "blnHostUsePassive", "strHostDACFolder",
+        "strDACOfficePath", "blnDACOffice", "blnCompanyWeb", "strCompanySite", "blnCompanyEmail", "strCompanyEmail", "blnDACConnect", "strDCSite",
+        "strDCUser", "blnInfobate", "strInfobateSite"}
 
     ''' Opens a new order as the main screen's Create New does, after pSet has changed settings,
     ''' and runs pAct while the screen is shown (it is modal); the screen is closed afterwards if
@@ -411,5 +413,50 @@ Public Class OrderEditTests
                        Assert.False(frm.Visible)
                        Assert.Equal("9", OrderField(frm, "status"))
                    End Sub)
+    End Sub
+
+    ''' The office reports tab lists the PDF files of the office folder and a click opens one; its
+    ''' Hot List button opens the hot list. The links tab shows the company, e-mail, DC and
+    ''' Infobate addresses that its buttons open.
+    <Fact>
+    Public Sub OfficeReportsAndLinksTabs()
+        Dim strOffice As String = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
+        Directory.CreateDirectory(strOffice)
+        For Each strFile In {"SALES.PDF", "HOTLST.CSV", "NOTES.TXT"}
+            File.WriteAllText(Path.Combine(strOffice, strFile), "")
+        Next
+        OnNewOrder(Sub(frm)
+                       Assert.Equal({"Order", "Links", "Office Reports", "History"}, frm.TabControl1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text))
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.TabControl1.SelectedTab = frm.TabPage3
+                       Assert.Equal({"SALES.PDF"}, frm.dgDO.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                       Using New ModalAnswerer(DialogResult.OK)
+                           Raise(frm.dgDO, "OnCellClick", New DataGridViewCellEventArgs(0, 0))
+                       End Using
+                       OnDialog(Of frmLANTAZOHotList)(Sub() frm.btnHotList.PerformClick(), Sub(h) Exit Sub)
+
+                       frm.TabControl1.SelectedTab = frm.TabPage2
+                       Assert.Equal({"http://www.acme.example", "orders@acme.example", "http://dc.acme.example", "User: rep42", "http://rebates.acme.example"},
+                                    {frm.lblCompanySite.Text, frm.lblCompanyEmail.Text, frm.lblDCSite.Text, frm.lblDCUser.Text, frm.lblInfobateLink.Text})
+                       Using New ModalAnswerer(DialogResult.OK)
+                           For Each b In {frm.btnPortal, frm.btnEmail, frm.btnDC, frm.btnInfobate}
+                               b.PerformClick()
+                           Next
+                       End Using
+                   End Sub,
+                   Sub()
+                       objSettings.strDACOfficePath = strOffice
+                       objSettings.blnDACOffice = True
+                       objSettings.blnCompanyWeb = True
+                       objSettings.strCompanySite = "www.acme.example"
+                       objSettings.blnCompanyEmail = True
+                       objSettings.strCompanyEmail = "orders@acme.example"
+                       objSettings.blnDACConnect = True
+                       objSettings.strDCSite = "http://dc.acme.example"
+                       objSettings.strDCUser = "rep42"
+                       objSettings.blnInfobate = True
+                       objSettings.strInfobateSite = "rebates.acme.example"
+                   End Sub)
+        Directory.Delete(strOffice, True)
     End Sub
 End Class
