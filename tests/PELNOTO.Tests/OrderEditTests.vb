@@ -101,6 +101,11 @@ Public Class OrderEditTests
         Assert.True(blnSeen, GetType(T).Name & " did not open")
     End Sub
 
+    ''' Raises the control's own On... event method, as a key or mouse action on it does.
+    Private Shared Sub Raise(ByVal pCtl As Control, ByVal pstrOn As String, ByVal e As EventArgs)
+        pCtl.GetType.GetMethod(pstrOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pCtl, {e})
+    End Sub
+
     ''' A column of the screen's order as stored in the database.
     Private Shared Function OrderField(ByVal frm As frmLANTAZOOrderEdit, Optional ByVal pstrColumn As String = "CustNum") As String
         Return CStr(DbScalar("SELECT " & pstrColumn & " FROM Orders WHERE OrderID = " & CInt(frm.txtRemoteOrderNo.Text)))
@@ -138,7 +143,7 @@ Public Class OrderEditTests
                                                              s.txtCustName.Text = "ACME"
                                                              s.btnFind.PerformClick()
                                                              Dim r = s.dgCusts.GetCellDisplayRectangle(0, 0, False)
-                                                             GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s.dgCusts, {New MouseEventArgs(MouseButtons.Left, 2, r.X + 2, r.Y + 2, 0)})
+                                                             Raise(s.dgCusts, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, r.X + 2, r.Y + 2, 0))
                                                          End Sub)
                        Assert.Equal("ACME HARDWARE", frm.lblCustomer.Text)
                        Assert.Equal("001001", OrderField(frm))
@@ -186,11 +191,6 @@ Public Class OrderEditTests
                    End Sub)
     End Sub
 
-    ''' Raises the control's own On... event method, as a key or mouse action on it does.
-    Private Shared Sub Raise(ByVal pCtl As Control, ByVal pstrOn As String, ByVal e As EventArgs)
-        pCtl.GetType.GetMethod(pstrOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pCtl, {e})
-    End Sub
-
     ''' Types pstrItem into the item box and leaves it for the quantity box with Enter, then enters
     ''' the quantity (if any) with Enter.
     Private Shared Sub EnterItem(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrItem As String, ByVal pstrQty As String, Optional ByVal pintUnit As Integer = 0)
@@ -207,9 +207,9 @@ Public Class OrderEditTests
         Return frm.dgLines.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(pstrColumn).Value)).ToArray
     End Function
 
-    ''' Item then quantity (and unit) adds a line; a letter in the empty item box and the search
-    ''' button open the item search; an unknown item asks before it is added; an inactive item is
-    ''' refused; the grid sorts by the chosen column and direction.
+    ''' Item number or scan code then quantity (and unit) adds a line; a letter in the empty item
+    ''' box and the search button open the item search; an unknown item asks before it is added;
+    ''' an inactive item is refused; the grid sorts by the chosen column and direction.
     <Fact>
     Public Sub ItemsAreEnteredSearchedCheckedAndSorted()
         OnNewOrder(Sub(frm)
@@ -217,10 +217,11 @@ Public Class OrderEditTests
                        frm.chkQtyEntry.Checked = True
                        EnterItem(frm, "100001", "12", 1)
                        EnterItem(frm, "100002", "2")
+                       EnterItem(frm, "012345678905", "3")
                        Assert.Equal({"100001", "100002"}, GridColumn(frm, "Item"))
-                       Assert.Equal({"12", "2"}, GridColumn(frm, "Qty"))
+                       Assert.Equal({"12", "5"}, GridColumn(frm, "Qty"))
                        Assert.Equal({"EA", "BX"}, GridColumn(frm, "UM"))
-                       Assert.Equal("31.00", frm.lblOrdTot.Text)
+                       Assert.Equal("41.50", frm.lblOrdTot.Text)
 
                        OnDialog(Of frmLANTAZOItemSearch2)(Sub() Raise(frm.txtItemNo, "OnKeyPress", New KeyPressEventArgs("L"c)),
                                                           Sub(s)
