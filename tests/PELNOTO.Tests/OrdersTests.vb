@@ -1,0 +1,107 @@
+Imports System.Reflection
+
+Public Class OrdersTests
+    Private Const CustNum As String = "110011"
+    Private Const ItemNum As String = "110011"
+
+    ''' Imports one customer and one item through the program's import code (once), then saves a
+    ''' held order for them with two lines through the order classes. pblnSent moves it to history
+    ''' the way a send does: ready, then history. Returns the order's ID.
+    Friend Shared Function NewOrder(Optional ByVal pblnSent As Boolean = False) As Integer
+        Directory.CreateDirectory(objSettings.strLocalImportPath)
+        ' The import keeps every customer only in salesman mode (0).
+        Dim intMode As Integer = objSettings.intModeIndex
+        objSettings.intModeIndex = 0
+        If CLng(DbScalar("SELECT count(*) FROM CUSTS WHERE Num = '" & CustNum & "'")) = 0 Then
+            File.WriteAllText(objSettings.strCustomerPathFile, Fixed(strCDTColumnLength, "CU", CustNum, "Orders Test Market", "1 Main St", "Springfield", "IL", "1", "7"))
+            Assert.True(objSettings.objDatabase.LoadCustomersFromFile(objSettings.strCustomerPathFile))
+        End If
+        If CLng(DbScalar("SELECT count(*) FROM ITEMS WHERE ItemNum = '" & ItemNum & "'")) = 0 Then
+            File.WriteAllText(objSettings.strItemPathFile, Fixed(strIDTColumnLength, "IB", "1", ItemNum, "Test Widget", "EA", "CS", "", "", "1", "1", "", "", "1", "12", "", "", "", "", "", "", "", "", "", "", "", "", "", "A", "1", "", "10", "100", "1000", "ACME", "20"))
+            Assert.True(objSettings.objDatabase.LoadItemsFromFile(objSettings.strItemPathFile))
+        End If
+        objSettings.intModeIndex = intMode
+        objSettings.objSelOrder = New clsSQLOrder
+        objSettings.objSelOrder.strCustNum = CustNum
+        objSettings.objSelOrder.objCustomer.LoadCustomer(CInt(CustNum))
+        objSettings.objSelOrder.dblTotal = 12.5
+        Assert.True(objSettings.objSelOrder.SaveOrder())
+        Assert.True(objSettings.objSelOrder.objLines.AddItem(ItemNum, 2, "1"))
+        Assert.True(objSettings.objSelOrder.objLines.AddItem(ItemNum, 3, "2"))
+        Dim intID As Integer = objSettings.objSelOrder.intOrderID
+        If pblnSent Then
+            Dim objOrders As New clsSQLOrders
+            Assert.True(objOrders.ReadyToSend(intID) AndAlso objOrders.MoveToHistory(intID))
+        End If
+        Return intID
+    End Function
+
+    Private Shared Function Fixed(ByVal parrLengths() As String, ByVal ParamArray parrValues() As String) As String
+        Return String.Concat(parrValues.Select(Function(s, i) s.PadRight(CInt(parrLengths(i))))) & vbCrLf
+    End Function
+
+    Private Shared Function Status(ByVal pintID As Integer) As Long
+        Return CLng(DbScalar("SELECT status FROM Orders WHERE OrderID = " & pintID))
+    End Function
+
+    Private Shared Function RowOf(ByVal pdg As DataGridView, ByVal pintCol As Integer, ByVal pintID As Integer) As Integer
+        Return pdg.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells(pintCol).Value) = pintID).Index
+    End Function
+
+    ''' Raises a mouse button release on a grid cell, as a click there does.
+    Private Shared Sub ClickCell(ByVal pdg As DataGridView, ByVal pButton As MouseButtons, ByVal pintCol As Integer, ByVal pintRow As Integer)
+        Dim rc As Drawing.Rectangle = pdg.GetCellDisplayRectangle(pintCol, pintRow, False)
+        Raise(pdg, "OnMouseUp", New MouseEventArgs(pButton, 1, rc.X + 3, rc.Y + 3, 0))
+    End Sub
+
+    Private Shared Sub Raise(ByVal pctl As Control, ByVal pstrOn As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(pstrOn, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pctl, {e})
+        Application.DoEvents()
+    End Sub
+
+    ''' The main grid lists the order; Space and a click in column 0 toggle it between ready and
+    ''' held; the context menu's Edit, Edit Selected and Create New open the order screen, and
+    ''' Delete marks the order deleted.
+    <Fact>
+    Public Sub MainGridTogglesEditsAndDeletesOrders()
+        Dim intID As Integer = NewOrder()
+        Dim lstOpened As New List(Of String)
+        Using ans As New ModalAnswerer(Function(dia)
+                                           lstOpened.Add(dia.GetType.Name & ":" & objSettings.objSelOrder.intOrderID)
+                                           dia.Close()
+                                           Return True
+                                       End Function, DialogResult.OK)
+            Using frm As New frmDEPmain
+                frm.Show()
+                Application.DoEvents()
+                Dim dg As DataGridView = frm.dgOrders
+                Dim intRow As Integer = RowOf(dg, 5, intID)
+                Assert.Equal("Orders Test Market", dg.Rows(intRow).Cells("Customer").Value)
+                Assert.Equal("2", dg.Rows(intRow).Cells("LineCnt").Value.ToString)
+
+                dg.CurrentCell = dg.Rows(intRow).Cells(0)
+                Raise(dg, "OnKeyDown", New KeyEventArgs(Keys.Space))
+                Assert.Equal(1L, Status(intID))
+                intRow = RowOf(dg, 5, intID)
+                Assert.Equal("true", dg.Rows(intRow).Cells(0).Value)
+
+                ClickCell(dg, MouseButtons.Left, 0, intRow)
+                Assert.Equal(0L, Status(intID))
+
+                ClickCell(dg, MouseButtons.Right, 4, RowOf(dg, 5, intID))
+                frm.EditToolStripMenuItem.PerformClick()
+                Application.DoEvents()
+                dg.CurrentCell = dg.Rows(RowOf(dg, 5, intID)).Cells(0)
+                frm.btnEdit.PerformClick()
+                frm.btnNew.PerformClick()
+                Assert.Equal({"frmLANTAZOOrderEdit:" & intID, "frmLANTAZOOrderEdit:" & intID, "frmLANTAZOOrderEdit:0"}, lstOpened)
+
+                ClickCell(dg, MouseButtons.Right, 4, RowOf(dg, 5, intID))
+                frm.DeleteToolStripMenuItem.PerformClick()
+                Application.DoEvents()
+                Assert.Equal(9L, Status(intID))
+                Assert.DoesNotContain(dg.Rows.Cast(Of DataGridViewRow), Function(r) CInt(r.Cells(5).Value) = intID)
+            End Using
+        End Using
+    End Sub
+End Class
