@@ -534,9 +534,9 @@ Public Class clsSQLOrders
                 cn.Open()
                 Dim cmd As SQLiteCommand = cn.CreateCommand()
 
-                ' Same column list as the current grid except OrderType, which the HOGrid query
-                ' does not select.
-                Dim strColumns As String = "Selected,SR,CustNum,Customer,OrderID,Created,Type,LineCnt,QtyCnt"
+                ' HOGrid has no Selected column: the history grid adds its own unbound one, so the
+                ' order number lands at column 4.
+                Dim strColumns As String = "SR,CustNum,Customer,OrderID,Created,Type,LineCnt,QtyCnt"
                 strSQL = "Select " & strColumns & _
                         " from HOGrid" & _
                         " order by orderid desc "
@@ -578,7 +578,7 @@ Public Class clsSQLOrders
                 strSQL = "insert into orders (Whse, Slsrep,CustNum,Message,CreateDt,Route,PONum,status,type,'total') "
                 ' The copy always starts in status 0 (on hold), so it is not sent until
                 ' ReadyToSend is called for it.
-                strSQL += " select Whse,Slsrep,CustNum,Message,CreateDt,Route,PONum,0,type,'total' from orders where orderid = " & pintOrderID.ToString
+                strSQL += " select Whse,Slsrep,CustNum,Message,CreateDt,Route,PONum,0,type,total from orders where orderid = " & pintOrderID.ToString
                 cmd.CommandText = strSQL
                 intRows = cmd.ExecuteNonQuery
 

@@ -104,4 +104,49 @@ Public Class OrdersTests
             End Using
         End Using
     End Sub
+
+    ''' View History lists the sent order; Select All ticks every row and clears them again; View
+    ''' shows it read-only; Copy brings a ticked order back among the current orders with its lines
+    ''' and total; Delete marks a ticked order deleted.
+    <Fact>
+    Public Sub HistoryViewsCopiesAndDeletesSentOrders()
+        Dim intID As Integer = NewOrder(True)
+        Dim lstViewed As New List(Of Object)
+        Using ans As New ModalAnswerer(Function(dia)
+                                           Dim v As frmLANTAZOOrderView = dia
+                                           lstViewed.AddRange({v.lblCustomer.Text, v.txtRemoteOrderNo.Text, v.lblItemCnt.Text, v.lblPieceCnt.Text, v.dgLines.ReadOnly, v.txtPO.Enabled})
+                                           dia.Close()
+                                           Return True
+                                       End Function, DialogResult.OK)
+            Using frm As New frmLANTAZOHistory
+                frm.Show()
+                Application.DoEvents()
+                Dim dg As DataGridView = frm.dgOrders
+                Dim intRow As Integer = RowOf(dg, 4, intID)
+                Assert.Equal("Orders Test Market", dg.Rows(intRow).Cells(3).Value)
+                frm.btnSelectAll.PerformClick()
+                Assert.All(dg.Rows.Cast(Of DataGridViewRow), Sub(r) Assert.True(r.Cells(0).Value))
+                frm.btnSelectAll.PerformClick()
+                Assert.All(dg.Rows.Cast(Of DataGridViewRow), Sub(r) Assert.False(r.Cells(0).Value))
+
+                ClickCell(dg, MouseButtons.Left, 1, intRow)
+                frm.btnView.PerformClick()
+                Assert.Equal(New Object() {CustNum & ":Orders Test Market", CStr(intID), "2", "5", True, False}, lstViewed)
+
+                ClickCell(dg, MouseButtons.Left, 0, intRow)
+                frm.btnCopy.PerformClick()
+            End Using
+            Dim intCopy As Integer = CInt(DbScalar("SELECT max(OrderID) FROM Orders"))
+            Assert.Equal("0|" & CustNum & "|12.5|2|5", DbScalar("SELECT status||'|'||CustNum||'|'||total||'|'||(SELECT count(*)||'|'||sum(Qty) FROM OrderLines L WHERE L.OrderID = O.OrderID) FROM Orders O WHERE OrderID = " & intCopy))
+
+            Using frm As New frmLANTAZOHistory
+                frm.Show()
+                Application.DoEvents()
+                ClickCell(frm.dgOrders, MouseButtons.Left, 0, RowOf(frm.dgOrders, 4, intID))
+                frm.btnDelete.PerformClick()
+                Assert.Equal(9L, Status(intID))
+                Assert.DoesNotContain(frm.dgOrders.Rows.Cast(Of DataGridViewRow), Function(r) CInt(r.Cells(4).Value) = intID)
+            End Using
+        End Using
+    End Sub
 End Class
