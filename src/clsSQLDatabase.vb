@@ -156,8 +156,7 @@ Partial Public Class clsSQLDatabase
     Public Function Vacuum() As Boolean
         Try
             Dim intResult As Integer = -1
-            ' This compacts the file named by mstrConn, which is a relative Data Source. It
-            ' resolves against the process's current directory, not objSettings.strDBPathFile.
+            ' This compacts the file named by mstrConn, which New sets to objSettings.strDBPathFile.
             Using tobjConn As New SQLiteConnection(mstrConn)
                 tobjConn.Open()
                 Dim tobjCmd As SQLiteCommand = tobjConn.CreateCommand

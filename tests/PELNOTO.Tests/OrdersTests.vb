@@ -149,4 +149,30 @@ Public Class OrdersTests
             End Using
         End Using
     End Sub
+
+    ''' Maintenance > Vacuum Database compacts the database, Help > About shows the version, and the
+    ''' log tab's Clear shows the instance counts and rebuilds the order line indexes.
+    <Fact>
+    Public Sub VacuumAboutAndLogClear()
+        Using ans As New ModalAnswerer(DialogResult.OK)
+            Using frm As New frmDEPmain
+                frm.Show()
+                Application.DoEvents()
+                Dim intSeen As Integer = ans.Texts.Count
+                frm.MaintenanceToolStripMenuItem.ShowDropDown()
+                frm.VacuumDatabaseToolStripMenuItem.PerformClick()
+                frm.HelpToolStripMenuItem.ShowDropDown()
+                frm.AboutToolStripMenuItem.PerformClick()
+                Assert.Equal(intSeen + 2, ans.Texts.Count)
+                Assert.Contains("Completed database maintenance!", ans.Texts(intSeen))
+                Assert.Contains("Version " & gstrVersion, ans.Texts(intSeen + 1))
+
+                objSettings.objDatabase.ClearLog()
+                frm.TabControl1.SelectedTab = frm.TabPage2
+                frm.btnClear.PerformClick()
+                Assert.StartsWith("Customer Instances:", frm.rtbNotes.Text)
+                Assert.Contains("Created Index: 'IDX_ORDERLINES_OrderID_LineNum'", objSettings.objDatabase.strLog)
+            End Using
+        End Using
+    End Sub
 End Class
