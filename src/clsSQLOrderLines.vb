@@ -427,7 +427,7 @@ Public Class clsSQLOrderLines
     End Function
     Private Function InternalFill(ByVal pdr As DataRow) As Boolean
         Try
-            ' RtlPak, Price and DefaultCR are optional and keep their previous values when
+            ' RtlPak, Price and CR are optional and keep their previous values when
             ' missing. Any other missing column, such as Override in type 2 and 4 loads, ends the
             ' fill with False and leaves the later fields unset.
             mintOrderID = pdr("OrderID")
@@ -450,9 +450,7 @@ Public Class clsSQLOrderLines
             Catch ex As Exception
             End Try
             Try
-                ' The loads in this class select CR, not DefaultCR, so for those rows mstrCR keeps
-                ' its earlier value.
-                mstrCR = pdr("DefaultCR")
+                mstrCR = pdr("CR")
             Catch ex As Exception
             End Try
 
@@ -879,7 +877,8 @@ Public Class clsSQLOrderLines
                 cn.Open()
                 Dim cmd As SQLiteCommand = cn.CreateCommand
 
-                strSQL = " SELECT linenum from OrderLines Where OrderID = :O and Whse = :W and ItemNum = :IN and Unit= :U"
+                ' OrderLines has no Whse; a line's warehouse is its order's.
+                strSQL = " SELECT L.linenum from OrderLines L join Orders O on O.OrderID = L.OrderID Where L.OrderID = :O and O.Whse = :W and L.ItemNum = :IN and L.Unit= :U"
 
                 strSQL = strSQL.Replace(":O", objSettings.objSelOrder.intOrderID.ToString)
                 cmd.Parameters.AddWithValue(":W", pstrWhse)

@@ -59,15 +59,15 @@ Public Class OrdersTests
         Application.DoEvents()
     End Sub
 
-    ''' The main grid lists the order; Space and a click in column 0 toggle it between ready and
-    ''' held; the context menu's Edit, Edit Selected and Create New open the order screen, and
+    ''' The main grid lists the order; Space, a click in column 0 and Enter toggle it between
+    ''' ready and held; the context menu's Edit, Edit Selected and Create New open the order screen, and
     ''' Delete marks the order deleted.
     <Fact>
     Public Sub MainGridTogglesEditsAndDeletesOrders()
         Dim intID As Integer = NewOrder()
         Dim lstOpened As New List(Of String)
         Using ans As New ModalAnswerer(Function(dia)
-                                           lstOpened.Add(dia.GetType.Name & ":" & objSettings.objSelOrder.intOrderID)
+                                           If TypeOf dia Is frmLANTAZOOrderEdit Then lstOpened.Add(objSettings.objSelOrder.intOrderID.ToString)
                                            dia.Close()
                                            Return True
                                        End Function, DialogResult.OK)
@@ -87,6 +87,9 @@ Public Class OrdersTests
 
                 ClickCell(dg, MouseButtons.Left, 0, intRow)
                 Assert.Equal(0L, Status(intID))
+                dg.CurrentCell = dg.Rows(RowOf(dg, 5, intID)).Cells(0)
+                Raise(dg, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                Assert.Equal(1L, Status(intID))
 
                 ClickCell(dg, MouseButtons.Right, 4, RowOf(dg, 5, intID))
                 frm.EditToolStripMenuItem.PerformClick()
@@ -94,7 +97,7 @@ Public Class OrdersTests
                 dg.CurrentCell = dg.Rows(RowOf(dg, 5, intID)).Cells(0)
                 frm.btnEdit.PerformClick()
                 frm.btnNew.PerformClick()
-                Assert.Equal({"frmLANTAZOOrderEdit:" & intID, "frmLANTAZOOrderEdit:" & intID, "frmLANTAZOOrderEdit:0"}, lstOpened)
+                Assert.Equal({CStr(intID), CStr(intID), "0"}, lstOpened)
 
                 ClickCell(dg, MouseButtons.Right, 4, RowOf(dg, 5, intID))
                 frm.DeleteToolStripMenuItem.PerformClick()
@@ -105,16 +108,16 @@ Public Class OrdersTests
         End Using
     End Sub
 
-    ''' View History lists the sent order; Select All ticks every row and clears them again; View
-    ''' shows it read-only; Copy brings a ticked order back among the current orders with its lines
-    ''' and total; Delete marks a ticked order deleted.
+    ''' Orders > View History lists the sent order; Select All ticks every row and clears them
+    ''' again; View shows it read-only; Copy brings a ticked order back among the current orders
+    ''' with its lines and total; Delete marks a ticked order deleted.
     <Fact>
     Public Sub HistoryViewsCopiesAndDeletesSentOrders()
         Dim intID As Integer = NewOrder(True)
         Dim lstViewed As New List(Of Object)
         Using ans As New ModalAnswerer(Function(dia)
-                                           Dim v As frmLANTAZOOrderView = dia
-                                           lstViewed.AddRange({v.lblCustomer.Text, v.txtRemoteOrderNo.Text, v.lblItemCnt.Text, v.lblPieceCnt.Text, v.dgLines.ReadOnly, v.txtPO.Enabled})
+                                           Dim v As frmLANTAZOOrderView = TryCast(dia, frmLANTAZOOrderView)
+                                           If v Is Nothing Then lstViewed.Add(dia.GetType.Name) Else lstViewed.AddRange({v.lblCustomer.Text, v.txtRemoteOrderNo.Text, v.lblItemCnt.Text, v.lblPieceCnt.Text, v.dgLines.ReadOnly, v.txtPO.Enabled})
                                            dia.Close()
                                            Return True
                                        End Function, DialogResult.OK)
@@ -147,6 +150,15 @@ Public Class OrdersTests
                 Assert.Equal(9L, Status(intID))
                 Assert.DoesNotContain(frm.dgOrders.Rows.Cast(Of DataGridViewRow), Function(r) CInt(r.Cells(4).Value) = intID)
             End Using
+
+            lstViewed.Clear()
+            Using frm As New frmDEPmain
+                frm.Show()
+                Application.DoEvents()
+                frm.OrdersToolStripMenuItem.ShowDropDown()
+                frm.ViewHistoryToolStripMenuItem.PerformClick()
+                Assert.Equal({"frmLANTAZOHistory"}, lstViewed)
+            End Using
         End Using
     End Sub
 
@@ -174,5 +186,13 @@ Public Class OrdersTests
                 Assert.Contains("Created Index: 'IDX_ORDERLINES_OrderID_LineNum'", objSettings.objDatabase.strLog)
             End Using
         End Using
+    End Sub
+
+    ''' The line lookup by warehouse takes the warehouse from the line's order: order lines have none.
+    <Fact>
+    Public Sub FindWhseItemLooksUpTheOrdersWarehouse()
+        NewOrder()
+        Dim objLines As clsSQLOrderLines = objSettings.objSelOrder.objLines
+        Assert.True(objLines.FindWhseItem(objSettings.objSelOrder.strWhse, ItemNum, "2"), objLines.strError)
     End Sub
 End Class
