@@ -12,15 +12,18 @@ Public Class OrdersTests
         ' The import keeps every customer only in salesman mode (0).
         Dim intMode As Integer = objSettings.intModeIndex
         objSettings.intModeIndex = 0
-        If CLng(DbScalar("SELECT count(*) FROM CUSTS WHERE Num = '" & CustNum & "'")) = 0 Then
-            File.WriteAllText(objSettings.strCustomerPathFile, Fixed(strCDTColumnLength, "CU", CustNum, "Orders Test Market", "1 Main St", "Springfield", "IL", "1", "7"))
-            Assert.True(objSettings.objDatabase.LoadCustomersFromFile(objSettings.strCustomerPathFile))
-        End If
-        If CLng(DbScalar("SELECT count(*) FROM ITEMS WHERE ItemNum = '" & ItemNum & "'")) = 0 Then
-            File.WriteAllText(objSettings.strItemPathFile, Fixed(strIDTColumnLength, "IB", "1", ItemNum, "Test Widget", "EA", "CS", "", "", "1", "1", "", "", "1", "12", "", "", "", "", "", "", "", "", "", "", "", "", "", "A", "1", "", "10", "100", "1000", "ACME", "20"))
-            Assert.True(objSettings.objDatabase.LoadItemsFromFile(objSettings.strItemPathFile))
-        End If
-        objSettings.intModeIndex = intMode
+        Try
+            If CLng(DbScalar("SELECT count(*) FROM CUSTS WHERE Num = '" & CustNum & "'")) = 0 Then
+                File.WriteAllText(objSettings.strCustomerPathFile, Fixed(strCDTColumnLength, "CU", CustNum, "Orders Test Market", "1 Main St", "Springfield", "IL", "1", "7"))
+                Assert.True(objSettings.objDatabase.LoadCustomersFromFile(objSettings.strCustomerPathFile))
+            End If
+            If CLng(DbScalar("SELECT count(*) FROM ITEMS WHERE ItemNum = '" & ItemNum & "'")) = 0 Then
+                File.WriteAllText(objSettings.strItemPathFile, Fixed(strIDTColumnLength, "IB", "1", ItemNum, "Test Widget", "EA", "CS", "", "", "1", "1", "", "", "1", "12", "", "", "", "", "", "", "", "", "", "", "", "", "", "A", "1", "", "10", "100", "1000", "ACME", "20"))
+                Assert.True(objSettings.objDatabase.LoadItemsFromFile(objSettings.strItemPathFile))
+            End If
+        Finally
+            objSettings.intModeIndex = intMode
+        End Try
         objSettings.objSelOrder = New clsSQLOrder
         objSettings.objSelOrder.strCustNum = CustNum
         objSettings.objSelOrder.objCustomer.LoadCustomer(CInt(CustNum))
