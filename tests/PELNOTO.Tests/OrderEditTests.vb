@@ -363,7 +363,7 @@ Public Class OrderEditTests
                                Assert.Contains(strPart, strText)
                            Next
                        Next
-                   End Sub)
+                   End Sub, Sub() gstrDistributorName = "Distributor Name")
     End Sub
 
     ''' Print saves a retail inventory order as type 4, and an order report that cannot be written is
