@@ -1311,7 +1311,7 @@ Public Class clsSQLOrder
             ' The send step runs only when this order's record was written.
             If strOrdersToSend.Trim.Length > 0 Then
                 If Not objSettings.objHostServer.SendLocalRCVFile() Then
-                    Throw New Exception("Could not send file. " & mstrError)
+                    Throw New Exception("Could not send file. " & objSettings.objHostServer.strError)
                 End If
             End If
 

@@ -333,6 +333,31 @@ Public Class OrderEditTests
                    End Sub)
     End Sub
 
+    ''' A send the host refuses keeps the host's reason, and the order stays open and unsent.
+    <Fact>
+    Public Sub SendShowsWhyTheHostRefused()
+        OnNewOrder(Sub(frm)
+                       Dim strDAC As String = UseTestHost()
+                       File.WriteAllText(Path.Combine(strDAC, "DEVICES", objSettings.strRCVDataFilename), "device" & vbCrLf)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.chkQtyEntry.Checked = True
+                       EnterItem(frm, "100002", "1")
+                       ' A folder where the order file should go makes the host refuse the upload.
+                       Dim strBlock As String = Path.Combine(strDAC, "IN", objSettings.strRCVFilename)
+                       Directory.CreateDirectory(strBlock)
+                       Try
+                           Using ans As New ModalAnswerer(DialogResult.OK)
+                               frm.btnSend.PerformClick()
+                               Assert.Equal("OK Could not send order.", ans.Texts.Last.Trim)
+                               Assert.Contains("Could not send file. Could not send file : PutFile", objSettings.objSelOrder.strError)
+                           End Using
+                       Finally
+                           Directory.Delete(strBlock)
+                       End Try
+                       Assert.NotEqual(2L, CLng(DbScalar("SELECT status FROM Orders WHERE OrderID = " & frm.txtRemoteOrderNo.Text)))
+                   End Sub)
+    End Sub
+
     ''' The text of the PDF file at pstrFile as pdftotext gives it (with pstrArgs before the name).
     Private Shared Function PdfText(ByVal pstrFile As String, Optional ByVal pstrArgs As String = "") As String
         Dim psi As New ProcessStartInfo("pdftotext", pstrArgs & " """ & pstrFile & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
