@@ -657,7 +657,7 @@ Public Class clsSQLCustomer
                 While sqlReader.Read
                     dr = mdtDeviceHist.NewRow
                     For i = 0 To strColumns.Split(",").Length - 1
-                        dr(i) = sqlReader(strColumns.Split(",")(i))
+                        dr(i) = sqlReader(i)
                     Next
                     InternalFill(dr)
                     mdtDeviceHist.Rows.Add(dr)

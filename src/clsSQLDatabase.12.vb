@@ -67,7 +67,7 @@ Partial Public Class clsSQLDatabase
     End Function
 
     ''' <summary>
-    ''' Counts the rows in HotLists, logs the count and keeps it in mintPriceLines.
+    ''' Counts the rows in HotLists, logs the count and keeps it in intHotListLines.
     ''' </summary>
     Public Function LoadHotListCountFromDB() As Boolean
         Dim blnReturn As Boolean = False
@@ -83,8 +83,8 @@ Partial Public Class clsSQLDatabase
                 ' count(*) always yields exactly one row, so Read is not checked; an empty table
                 ' gives 0.
                 sdr.Read()
-                mintPriceLines = CInt(sdr(0))
-                AddToLog(" Hot Lists Loaded: " & CStr(mintPriceLines))
+                mintHotListLines = CInt(sdr(0))
+                AddToLog(" Hot Lists Loaded: " & CStr(mintHotListLines))
                 mycommand.Dispose()
                 mycommand = Nothing
             End Using

@@ -301,7 +301,7 @@ Partial Public Class clsSQLDatabase
                 tobjCmd.ExecuteNonQuery()
                 tobjCmd.CommandText = "CREATE TABLE CLASSES (ClassType VARCHAR(2)  NOT NULL,ClsNum vARCHAR(6)  NOT NULL,ClsName vARCHAR(35)  NOT NULL)"
                 tobjCmd.ExecuteNonQuery()
-                tobjCmd.CommandText = "CREATE TABLE CUSTHIST (CUSTNUM varchar(6) NOT NULL , WHSE varchar(6) NOT NULL, CATNO varchar(6) NOT NULL, SCNO varchar(6) NOT NULL, PCNO varchar(6) NOT NULL, BRAND varchar(20), PHNO varchar(6) NOT NULL, ITEMNO varchar(6) NOT NULL, ITEM varchar(35) NOT NULL, SSU varchar(1) NOT NULL, UNIT varchar(1) NOT NULL, SELLABLE varchar(1) NOT NULL, YTDQTY INTEGER, TOTINV INTEGER, MINQTY INTEGER, MAXQTY INTEGER, AVGQTY INTEGER  )"
+                tobjCmd.CommandText = "CREATE TABLE CUSTHIST (CUSTNUM varchar(6) NOT NULL , WHSE varchar(6) NOT NULL, CATNO varchar(6) NOT NULL, SCNO varchar(6) NOT NULL, PCNO varchar(6) NOT NULL, BRAND varchar(20), PHNO varchar(6) NOT NULL, ITEMNO varchar(6) NOT NULL, ITEM varchar(35) NOT NULL, SSU varchar(1) NOT NULL, UNIT varchar(1) NOT NULL, SELLABLE varchar(1) NOT NULL, YTDQTY INTEGER, TOTINV INTEGER, MINQTY INTEGER, MAXQTY INTEGER, AVGQTY INTEGER, LastPurch varchar(12)  )"
                 tobjCmd.ExecuteNonQuery()
                 tobjCmd.CommandText = "CREATE TABLE CUSTS (Num VARCHAR(6) PRIMARY KEY  NOT NULL  UNIQUE , Customer VARCHAR(35) NOT NULL , Address Varchar(30), City Varchar(30), State Varchar(2), Branch Varchar(6), Slsrep Varchar(6));"
                 tobjCmd.ExecuteNonQuery()
