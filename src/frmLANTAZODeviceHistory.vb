@@ -599,7 +599,7 @@ Public Class frmLANTAZODeviceHistory
     Private Sub UpdateItemUnit(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
         Try
 
-            If Not objSettings.objSelOrder.objLines.UpdateUnit(pstrItemNo, pstrQty, pstrUnit) Then
+            If Not objSettings.objSelOrder.objLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit) Then
                 Throw New Exception(objSettings.objSelOrder.objLines.strError)
             Else
                 Call frmParent.RefreshGridNew()

@@ -69,8 +69,10 @@ Public Class frmLANTAZOHotList
 
             blnAns = mobjHotList.LoadHotLists
             If blnAns = True Then
-                cboHotList.DataSource = mobjHotList.dtHotLists
+                ' The display member goes first, so the selection that binding raises already
+                ' shows the list's text, whose leading number picks the list.
                 cboHotList.DisplayMember = "Hot List"
+                cboHotList.DataSource = mobjHotList.dtHotLists
             Else
                 Dim dt As New DataTable
                 cboHotList.DataSource = dt
@@ -546,7 +548,7 @@ Exitproc:
 
     Private Sub UpdateItemUnit(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
         Try
-            If objSettings.objSelOrder.objLines.UpdateUnit(pstrItemNo, pstrQty, pstrUnit) = False Then
+            If objSettings.objSelOrder.objLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit) = False Then
                 Throw New Exception(objSettings.objSelOrder.objLines.strError)
             End If
 

@@ -468,7 +468,7 @@ Public Class frmLANTAZOVoidsReport
 
         Try
             ' UpdateUnit takes the quantity before the unit, both as strings.
-            If objSettings.objSelOrder.objLines.UpdateUnit(pstrItemNo, pstrQty, pstrUnit) = False Then
+            If objSettings.objSelOrder.objLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit) = False Then
                 Throw New Exception(objSettings.objSelOrder.objLines.strError)
             Else
                 ' Unlike add and update, the unit change and delete paths do not reload this grid.
