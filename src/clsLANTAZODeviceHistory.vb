@@ -193,10 +193,6 @@ Public Class clsLANTAZODeviceHistory
                             strPHNum += "Brand = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
-                ' A second selector outside 1-5 also discards the clause from the first selector,
-                ' leaving the grid unfiltered.
-                Case Else
-                    strPHNum = ""
             End Select
             ' An empty clause switches LoadHistoryOrders to the items the customer has ordered
             ' before.

@@ -267,7 +267,7 @@ Public Class frmLANTAZODeviceHistory
         End Try
     End Sub
 
-    Private Sub dg_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dg.CellContentClick
+    Private Sub dg_ColumnHeaderMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dg.ColumnHeaderMouseClick
         'Here you have not to get the column by its index:
         'but by its name or text:
         If e.ColumnIndex < 0 Then Exit Sub
@@ -285,8 +285,7 @@ Public Class frmLANTAZODeviceHistory
 
 
                 Case Else
-                    ' Header clicks arrive with a row index of -1; clicks in the body of these
-                    ' columns do nothing.
+                    ' Header clicks arrive with a row index of -1.
                     If e.RowIndex < 0 Then
                         If MsgBox("Update Qty column with values in the '" & strColName & "' column?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                             If PerformUpdateGridWithColumn(strColName) Then
@@ -311,10 +310,10 @@ Public Class frmLANTAZODeviceHistory
             '-----------------------------------------------------------------
             Dim objDTUpdate As DataTable = dg.DataSource
 
-            ' The clicked grid row index is used as the table row position, and the grid column
-            ' index as the table column index; both hold only while the grid shows the table's
-            ' rows and columns in their own order.
-            Dim drRow As DataRow = objDTUpdate.Rows(pintRow)
+            ' The row is the one behind the clicked grid row, which a header click may have
+            ' sorted. The grid column index is used as the table column index, which holds while
+            ' the grid shows the table's columns in their own order.
+            Dim drRow As DataRow = CType(dg.Rows(pintRow).DataBoundItem, DataRowView).Row
             Dim intPrevQty As Integer = 0
             Dim intQty As Integer = 0
 
@@ -360,7 +359,7 @@ Public Class frmLANTAZODeviceHistory
             '-----------------------------------------------------------------
             Dim objDTUpdate As DataTable = dg.DataSource
 
-            Dim drRow As DataRow = objDTUpdate.Rows(pintRow)
+            Dim drRow As DataRow = CType(dg.Rows(pintRow).DataBoundItem, DataRowView).Row
             Dim intPrevQty As Integer = 0
             Dim intQty As Integer = 0
 
@@ -406,7 +405,7 @@ Public Class frmLANTAZODeviceHistory
 
             '-----------------------------------------------------------------
             Dim objDTUpdate As DataTable = dg.DataSource
-            Dim drRow As DataRow = objDTUpdate.Rows(pintRow)
+            Dim drRow As DataRow = CType(dg.Rows(pintRow).DataBoundItem, DataRowView).Row
             Dim intQty As Integer = 0
             Dim intPrevUnit As Integer = 0
             Dim intStdUnit As Integer = 0
