@@ -484,6 +484,7 @@ Partial Public Class frmLANTAZOOrderEdit
             End If
             strMessage("Receive complete.", MsgType.Information)
             RefreshGridNew()
+            UpdatePrices()
             Return True
         Catch ex As Exception
             mstrError = ex.Message

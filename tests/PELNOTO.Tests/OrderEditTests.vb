@@ -55,7 +55,7 @@ Public Class OrderEditTests
     ''' Opens a new order as the main screen's Create New does, after pSet has changed settings,
     ''' and runs pAct while the screen is shown (it is modal); the screen is closed afterwards if
     ''' pAct left it open, and the settings are restored.
-    Private Shared Sub OnNewOrder(ByVal pAct As Action(Of frmLANTAZOOrderEdit), Optional ByVal pSet As Action = Nothing)
+    Friend Shared Sub OnNewOrder(ByVal pAct As Action(Of frmLANTAZOOrderEdit), Optional ByVal pSet As Action = Nothing)
         Dim props = mstrSettings.Select(Function(s) objSettings.GetType.GetProperty(s, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)).ToList
         Dim objSaved = props.Select(Function(p) p.GetValue(objSettings)).ToList
         Dim exFail As Exception = Nothing
@@ -203,7 +203,7 @@ Public Class OrderEditTests
         Raise(frm.txtQty, "OnKeyDown", New KeyEventArgs(Keys.Enter))
     End Sub
 
-    Private Shared Function GridColumn(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrColumn As String) As String()
+    Friend Shared Function GridColumn(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrColumn As String) As String()
         Return frm.dgLines.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(pstrColumn).Value)).ToArray
     End Function
 

@@ -11,6 +11,7 @@ Public Class ScannerTests
     Private mstrPort As String = objSettings.strColDevPort
     Private mintScanType As Integer = objSettings.intScanType
     Private mstrCS3070 As String = objSettings.strPathFileLoadCS3070
+    Private mblnClearScanner As Boolean = objSettings.blnClearScanner
 
     Public Sub New()
         LoadScannerData()
@@ -22,6 +23,7 @@ Public Class ScannerTests
         objSettings.strColDevPort = mstrPort
         objSettings.intScanType = mintScanType
         objSettings.strPathFileLoadCS3070 = mstrCS3070
+        objSettings.blnClearScanner = mblnClearScanner
         objSettings.SaveCollectionDeviceSettings()
     End Sub
 
@@ -87,6 +89,82 @@ Public Class ScannerTests
 
         Assert.Equal("0:1", Line(intOrderID, "12345678901"))
         Assert.Equal("0:1", Line(intOrderID, "001413"))
+    End Sub
+
+    ''' Job 1 through the order screen: Load Scanner reads the CSV file (an item, a unit code, a
+    ''' quantity code, a UPC) into the order's lines, and Clear Scanner deletes the file.
+    <Fact>
+    Public Sub OrderScreenLoadsAndClearsTheCsvFile()
+        OrderEditTests.OnNewOrder(Sub(frm)
+                                      frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                                      Directory.CreateDirectory(objSettings.strDACPath)
+                                      File.WriteAllLines(objSettings.strPathFileLoadCSV, {"100001,UPC-A", "U1,Code 39", "Q5,Code 39", "012345678905,UPC-A"})
+                                      Using ans As New ModalAnswerer(DialogResult.Yes)
+                                          frm.btnScannerDump.PerformClick()
+                                          Assert.Equal({"100001", "100002"}, OrderEditTests.GridColumn(frm, "Item"))
+                                          Assert.Equal({"EA", "BX"}, OrderEditTests.GridColumn(frm, "UM"))
+                                          Assert.Equal({"5", "1"}, OrderEditTests.GridColumn(frm, "Qty"))
+                                          Assert.Empty(ans.Texts)
+                                          frm.btnScannerClear.PerformClick()
+                                          Assert.Contains("Are you sure you would like to clear the scanner?", ans.Texts.Single)
+                                      End Using
+                                      Assert.False(File.Exists(objSettings.strPathFileLoadCSV))
+                                  End Sub, Sub() objSettings.intScanType = 2)
+    End Sub
+
+    ''' The Opticon device: a load without clearing marks the scans loaded, so a second load asks
+    ''' first (No loads nothing again) and Clear Scanner empties the device without asking.
+    <Fact>
+    Public Sub OrderScreenLoadsTheOpticonDeviceOnceThenClearsIt()
+        modOpticon.LoadScans("100002", "Code 39", "Q3", "Code 39")
+        Try
+            OrderEditTests.OnNewOrder(Sub(frm)
+                                          frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                                          Using ans As New ModalAnswerer(DialogResult.No)
+                                              frm.btnScannerDump.PerformClick()
+                                              Assert.Equal({"3"}, OrderEditTests.GridColumn(frm, "Qty"))
+                                              Assert.Equal("10.50", frm.lblOrdTot.Text)
+                                              frm.btnScannerDump.PerformClick()
+                                              Assert.Contains("Items have already been loaded", ans.Texts.Single)
+                                              Assert.Equal({"3"}, OrderEditTests.GridColumn(frm, "Qty"))
+                                              frm.btnScannerClear.PerformClick()
+                                              Assert.Single(ans.Texts)
+                                          End Using
+                                          Assert.Equal("Data clear successfully!", frm.lblMessage.Text)
+                                      End Sub, Sub()
+                                                   objSettings.intScanType = 0
+                                                   objSettings.strColDevPort = "1"
+                                                   objSettings.blnClearScanner = False
+                                               End Sub)
+            Dim lngReturn As Long = -1
+            modOpticon.getBarcodes(1, lngReturn)
+            Assert.Equal(2L, lngReturn)
+        Finally
+            modOpticon.colScans = Nothing
+        End Try
+    End Sub
+
+    ''' The CS3070 file: Load Scanner reads its codes into priced lines and, as set, clears the
+    ''' scanner by deleting the file.
+    <Fact>
+    Public Sub OrderScreenLoadsAndClearsTheCs3070File()
+        Dim strFile As String = Path.Combine(objSettings.strDACPath, "Barcodes.txt")
+        OrderEditTests.OnNewOrder(Sub(frm)
+                                      frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                                      Directory.CreateDirectory(objSettings.strDACPath)
+                                      File.WriteAllLines(strFile, {"100002", "Q2"})
+                                      Using ans As New ModalAnswerer(DialogResult.Yes)
+                                          frm.btnScannerDump.PerformClick()
+                                          Assert.Empty(ans.Texts)
+                                      End Using
+                                      Assert.Equal({"2"}, OrderEditTests.GridColumn(frm, "Qty"))
+                                      Assert.Equal("7.00", frm.lblOrdTot.Text)
+                                      Assert.Equal("Items loaded and scanner cleared.", frm.lblMessage.Text)
+                                  End Sub, Sub()
+                                               objSettings.intScanType = 7
+                                               objSettings.strPathFileLoadCS3070 = strFile
+                                           End Sub)
+        Assert.False(File.Exists(strFile))
     End Sub
 
     ''' Job 2: Retrieve reads the CSV file, totals item and quantity scans into a priced order,
