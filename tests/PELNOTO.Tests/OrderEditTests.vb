@@ -413,6 +413,29 @@ Public Class OrderEditTests
                    Sub() objSettings.blnAllowRetailInv = True)
     End Sub
 
+    ''' Labels (shown when label printing is on) opens the labels form for the order; the chosen
+    ''' version's Print writes the shelf labels of the order's lines.
+    <Fact>
+    Public Sub LabelsButtonPrintsTheOrderShelfLabels()
+        Dim strPdf As String = Path.Combine(objSettings.strRetailLabelsPath, "clsPDFRetailLabels.pdf")
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.chkQtyEntry.Checked = True
+                       EnterItem(frm, "100001", "12", 1)
+                       EnterItem(frm, "100002", "2")
+                       If File.Exists(strPdf) Then File.Delete(strPdf)
+                       OnDialog(Of frmLANTAZOPrintLabels)(Sub() frm.btnLabels.PerformClick(),
+                                                          Sub(d)
+                                                              Assert.Equal(2, d.dg.Rows.Count)
+                                                              d.cboVersions.SelectedIndex = d.cboVersions.FindString(d.cboVersions.Items.Cast(Of DataRowView).First(Function(r) CStr(r("IDName")).EndsWith(":RSL Version 2"))("IDName"))
+                                                              d.btnPrint.PerformClick()
+                                                          End Sub)
+                   End Sub, Sub() objSettings.blnLabelPrinting = True)
+        Dim strText As String = PdfText(strPdf)
+        Assert.Contains("CLAW HAMMER", strText)
+        Assert.Contains("WOOD SCREWS", strText)
+    End Sub
+
     ''' Exit closes the screen and keeps the order; Delete asks three times (any Cancel keeps the
     ''' order), then marks the order deleted (status 9) and closes.
     <Fact>
