@@ -55,7 +55,7 @@ Public Class OrderEditTests
     ''' Opens a new order as the main screen's Create New does, after pSet has changed settings,
     ''' and runs pAct while the screen is shown (it is modal); the screen is closed afterwards if
     ''' pAct left it open, and the settings are restored.
-    Private Shared Sub OnNewOrder(ByVal pAct As Action(Of frmLANTAZOOrderEdit), Optional ByVal pSet As Action = Nothing)
+    Friend Shared Sub OnNewOrder(ByVal pAct As Action(Of frmLANTAZOOrderEdit), Optional ByVal pSet As Action = Nothing)
         Dim props = mstrSettings.Select(Function(s) objSettings.GetType.GetProperty(s, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)).ToList
         Dim objSaved = props.Select(Function(p) p.GetValue(objSettings)).ToList
         Dim exFail As Exception = Nothing
@@ -203,7 +203,7 @@ Public Class OrderEditTests
         Raise(frm.txtQty, "OnKeyDown", New KeyEventArgs(Keys.Enter))
     End Sub
 
-    Private Shared Function GridColumn(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrColumn As String) As String()
+    Friend Shared Function GridColumn(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrColumn As String) As String()
         Return frm.dgLines.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(pstrColumn).Value)).ToArray
     End Function
 
@@ -411,6 +411,29 @@ Public Class OrderEditTests
                        Assert.Equal("4", OrderField(frm, "Type"))
                    End Sub,
                    Sub() objSettings.blnAllowRetailInv = True)
+    End Sub
+
+    ''' Labels (shown when label printing is on) opens the labels form for the order; the chosen
+    ''' version's Print writes the shelf labels of the order's lines.
+    <Fact>
+    Public Sub LabelsButtonPrintsTheOrderShelfLabels()
+        Dim strPdf As String = Path.Combine(objSettings.strRetailLabelsPath, "clsPDFRetailLabels.pdf")
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.chkQtyEntry.Checked = True
+                       EnterItem(frm, "100001", "12", 1)
+                       EnterItem(frm, "100002", "2")
+                       If File.Exists(strPdf) Then File.Delete(strPdf)
+                       OnDialog(Of frmLANTAZOPrintLabels)(Sub() frm.btnLabels.PerformClick(),
+                                                          Sub(d)
+                                                              Assert.Equal(2, d.dg.Rows.Count)
+                                                              d.cboVersions.SelectedIndex = d.cboVersions.FindString(d.cboVersions.Items.Cast(Of DataRowView).First(Function(r) CStr(r("IDName")).EndsWith(":RSL Version 2"))("IDName"))
+                                                              d.btnPrint.PerformClick()
+                                                          End Sub)
+                   End Sub, Sub() objSettings.blnLabelPrinting = True)
+        Dim strText As String = PdfText(strPdf)
+        Assert.Contains("CLAW HAMMER", strText)
+        Assert.Contains("WOOD SCREWS", strText)
     End Sub
 
     ''' Exit closes the screen and keeps the order; Delete asks three times (any Cancel keeps the
