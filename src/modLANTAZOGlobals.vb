@@ -392,9 +392,11 @@ Module modLANTAZOGlobals
     ''' as a boxed Single, or -1 on error.
     ''' </summary>
     Public Function CheckBatteryPercent() As Object
-        Dim pps As PowerStatus = System.Windows.Forms.SystemInformation.PowerStatus
+        Dim pps As PowerStatus
         Dim flLifePercent As Single = 0
         Try
+            ' A platform without a power reading gives -1, no battery.
+            pps = System.Windows.Forms.SystemInformation.PowerStatus
             strBatteryMessage = ""
             flLifePercent = pps.BatteryLifePercent
             flLifePercent *= 100

@@ -105,6 +105,7 @@ Public Class ScannerTests
                                           Assert.Equal({"EA", "BX"}, OrderEditTests.GridColumn(frm, "UM"))
                                           Assert.Equal({"5", "1"}, OrderEditTests.GridColumn(frm, "Qty"))
                                           Assert.Empty(ans.Texts)
+                                          Assert.Equal("Receive complete.", frm.lblMessage.Text)
                                           frm.btnScannerClear.PerformClick()
                                           Assert.Contains("Are you sure you would like to clear the scanner?", ans.Texts.Single)
                                       End Using
