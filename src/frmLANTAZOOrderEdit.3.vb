@@ -548,10 +548,10 @@ next01:
                 Case 3 'pre-book
                     cboOrderType.SelectedItem = "3-Pre-book"
                     lblRouteHeader.Text = "Ship Date"
-                    ' An empty or unparsable stored ship date makes CDate throw, which fails the
-                    ' header tab. This value is set before LoadMoreUIStuff applies the minimum
-                    ' date.
-                    dtpShipDate.Value = CDate(objSettings.objSelOrder.strShipDate)
+                    ' The stored ship date is the MMddyy text that dtpShipDate_ValueChanged writes;
+                    ' an empty one throws, which fails the header tab. This value is set before
+                    ' LoadMoreUIStuff applies the minimum date.
+                    dtpShipDate.Value = Date.ParseExact(objSettings.objSelOrder.strShipDate, "MMddyy", Nothing)
                 Case 4 'retail inventory
                     lblRouteHeader.Text = "Route"
                     cboOrderType.SelectedItem = "4-Retail Inventory"

@@ -427,10 +427,9 @@ Partial Public Class frmLANTAZOOrderEdit
             ' Acts only when the loaded order is a pre-book (type 3), the type that shows the picker.
             If objSettings.objSelOrder.intType = 3 Then
                 If mblnLoading Then
-                    ' During load the picker shows the stored ship date, which CDate parses under
-                    ' the current culture. Setting Value re-raises this event, which sets the same
-                    ' value again.
-                    dtpShipDate.Value = CDate(objSettings.objSelOrder.strShipDate)
+                    ' During load the picker shows the stored MMddyy ship date. Setting Value
+                    ' re-raises this event, which sets the same value again.
+                    dtpShipDate.Value = Date.ParseExact(objSettings.objSelOrder.strShipDate, "MMddyy", Nothing)
                 Else
                     ' MMddyy gives the six-character form that the stored ship date is compared
                     ' against.

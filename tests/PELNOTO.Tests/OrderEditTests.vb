@@ -191,6 +191,39 @@ Public Class OrderEditTests
                    End Sub)
     End Sub
 
+    ''' A pre-book order opens again with the ship date it was given.
+    <Fact>
+    Public Sub PrebookReopensWithItsShipDate()
+        Dim strOrder As String = ""
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.cboOrderType.SelectedItem = "3-Pre-book"
+                       frm.dtpShipDate.Value = Today.AddDays(9)
+                       strOrder = frm.txtRemoteOrderNo.Text
+                   End Sub, Sub() objSettings.blnAllowPrebooks = True)
+        Dim datShown As Date
+        Dim intMode As Integer = objSettings.intModeIndex
+        objSettings.intModeIndex = 0
+        objSettings.blnAllowPrebooks = True
+        ' As the main screen's Edit opens it.
+        objSettings.objSelOrder = New clsSQLOrder
+        objSettings.objSelOrder.LoadOrder(strOrder)
+        Using frm As New frmLANTAZOOrderEdit
+            Using ans As New ModalAnswerer(Function(f)
+                                               If f IsNot frm Then Return False
+                                               datShown = frm.dtpShipDate.Value
+                                               frm.Close()
+                                               Return True
+                                           End Function)
+                frm.Dialog_Load(strOrder)
+                Assert.Empty(ans.Texts)
+            End Using
+        End Using
+        objSettings.blnAllowPrebooks = False
+        objSettings.intModeIndex = intMode
+        Assert.Equal(Today.AddDays(9), datShown.Date)
+    End Sub
+
     ''' Types pstrItem into the item box and leaves it for the quantity box with Enter, then enters
     ''' the quantity (if any) with Enter.
     Private Shared Sub EnterItem(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrItem As String, ByVal pstrQty As String, Optional ByVal pintUnit As Integer = 0)
