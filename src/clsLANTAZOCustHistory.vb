@@ -728,7 +728,7 @@ Public Class clsLANTAZOCustHistory
             Dim strCustomer As String = ""
             strCustomer = pstrPathFile
             ' The same path rule applies here, but against strDOAltSRPath. That path also must not
-            ' end in a backslash.
+            ' end in a separator.
             strCustomer = strCustomer.Replace(objSettings.strDOAltSRPath, "")
             strCustomer = strCustomer.Replace(IO.Path.DirectorySeparatorChar & "C", "")
             strCustomer = strCustomer.Replace(".OSH", "")

@@ -160,7 +160,7 @@ Partial Public Class clsLANTAZOSettings
     Public Function PerformPathFileValidation(ByVal pstrPathFilename As String, ByRef pstrError As String) As Boolean
         Dim strError As String = ""
         Try
-            ' With no backslash this is -1, Substring throws, and the method returns False.
+            ' With no separator this is -1, Substring throws, and the method returns False.
             Dim i As Integer = pstrPathFilename.LastIndexOf(IO.Path.DirectorySeparatorChar)
             Dim strPath As String = pstrPathFilename.Substring(0, i)
 

@@ -51,7 +51,7 @@ Partial Public Class clsLANTAZOSettings
 
     Public ReadOnly Property strItemPathFile As String
         Get
-            ' These builders add the backslash themselves, so a stored folder ending in one gives
+            ' These builders add the separator themselves, so a stored folder ending in one gives
             ' a doubled separator. The extension settings must carry their own leading dot:
             ' "C:\Import", "ITEMS" and ".TXT" give "C:\Import\ITEMS.TXT".
             strItemPathFile = strLocalImportPath & IO.Path.DirectorySeparatorChar & strImportItemFile & strImportItemFileExt

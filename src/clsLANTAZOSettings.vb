@@ -407,7 +407,7 @@ Partial Public Class clsLANTAZOSettings
     Private mstrInstallPath As String = gstrInstallPath
     ''' <summary>
     ''' This reads the strDACPath property during initialization. It works only because mstrDACPath
-    ''' is declared and set above, so the INI path starts as "C:\DAC".
+    ''' is declared and set above, so the INI path starts at the DAC root ("C:\DAC" on Windows).
     ''' </summary>
     Private mstrINIPath As String = strDACPath
 

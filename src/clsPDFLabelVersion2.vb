@@ -636,7 +636,7 @@ Public Class clsPDFLabelVersion2
             ' Unit 0 is replaced by the row's StdSell value. A non-numeric or out-of-range StdSell gives
             ' an empty string.
             If pintUnit = 0 Then
-                'If Unit is 0, then pull SSU and determine unit
+                'If Unit is 0, then pull StdSell and determine unit
                 pintUnit = Val(pdr("StdSell").ToString.Trim)
             End If
             Select Case pintUnit
@@ -660,7 +660,7 @@ Public Class clsPDFLabelVersion2
             ' Unit 0 is replaced by the row's StdSell value. A non-numeric or out-of-range StdSell gives
             ' an empty string.
             If pintUnit = 0 Then
-                'If Unit is 0, then pull SSU and determine unit
+                'If Unit is 0, then pull StdSell and determine unit
                 pintUnit = Val(pdr("StdSell").ToString.Trim)
             End If
 
@@ -685,7 +685,7 @@ Public Class clsPDFLabelVersion2
             ' Unit 0 is replaced by the row's StdSell value. A non-numeric or out-of-range StdSell gives
             ' an empty string.
             If pintUnit = 0 Then
-                'If Unit is 0, then pull SSU and determine unit
+                'If Unit is 0, then pull StdSell and determine unit
                 pintUnit = Val(pdr("StdSell").ToString.Trim)
             End If
             Select Case pintUnit

@@ -285,7 +285,7 @@ Partial Public Class clsSQLDatabase
             Return tobjConn2
         End Get
     End Property
-    ''' Opens the cached objConn unless it is already open, so the calls nest.
+    ''' Opens the cached objConn unless it is already open.
     Public Function OpenConnection() As Boolean
         If objConn.State <> ConnectionState.Open Then objConn.Open()
         Return True

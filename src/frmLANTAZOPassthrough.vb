@@ -476,9 +476,9 @@ Public Class frmLANTAZOPassthrough
         End Try
     End Function
     ''' <summary>
-    ''' Reads from a fixed folder and file name. getBarcodesViaText returns 0 when data was read, 1
-    ''' when the file is missing, 2 when it is empty and another value when the file failed. Every
-    ''' nonzero code shows a message box and returns False.
+    ''' Reads DEItems.txt in the DAC folder. getBarcodesViaText returns 0 when data was read, 1
+    ''' when the file is missing and 2 when it is empty. Every nonzero code shows a message box and
+    ''' returns False.
     ''' </summary>
     Private Function ReceiveDataViaText() As Boolean
         Try
@@ -832,8 +832,8 @@ Public Class frmLANTAZOPassthrough
     End Function
     Private Function SaveData() As Boolean
         Try
-            ' The order number is the last number plus one; it is shown in lblSeqNo and copied
-            ' from there into the order. For example, last number 41 gives order 42.
+            ' The sequence number is the last number plus one and is shown in lblSeqNo. For example,
+            ' last number 41 gives 42.
             objSettings.intLastOrderNumber += 1
             lblSeqNo.Text = objSettings.intLastOrderNumber
 
@@ -849,7 +849,7 @@ Public Class frmLANTAZOPassthrough
             ' before saving.
             objOrder.mstrOrderItemCnt = lblItemCnt.Text
             objOrder.mstrOrderPieceCnt = lblPieceCnt.Text
-            If Not objOrder.SaveOrder(mobjSelItems) Then Throw New Exception(objSettings.strError)
+            If Not objOrder.SaveOrder(mobjSelItems) Then Throw New Exception(objOrder.strError)
 
             strMessage("Saved order number " & lblSeqNo.Text & ". ")
 

@@ -467,7 +467,7 @@ Public Class frmLANTAZOVoidsReport
     Private Sub UpdateItemUnit(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
 
         Try
-            ' UpdateUnit takes the quantity before the unit, both as strings.
+            ' UpdateUnit takes the quantity, as a number, before the unit.
             If objSettings.objSelOrder.objLines.UpdateUnit(pstrItemNo, CInt(pstrQty), pstrUnit) = False Then
                 Throw New Exception(objSettings.objSelOrder.objLines.strError)
             Else

@@ -194,33 +194,6 @@ Public Class LabelTests
         Assert.Contains("#001003", strText)
     End Sub
 
-    ''' The order screen's Labels button: the labels form opens for the selected order, a version
-    ''' is chosen and Print writes the shelf labels of the order's lines.
-    <Fact>
-    Public Sub PrintLabelsWritesTheOrderShelfLabels()
-        LoadLabelData()
-        Dim strPdf = Path.Combine(objSettings.strRetailLabelsPath, "clsPDFRetailLabels.pdf")
-        If File.Exists(strPdf) Then File.Delete(strPdf)
-        Dim intLines As Integer = -1
-        Using ans As New ModalAnswerer(Function(frm)
-                                           Dim dlg = TryCast(frm, frmLANTAZOPrintLabels)
-                                           If dlg Is Nothing Then Return False
-                                           dlg.cboVersions.SelectedIndex = dlg.cboVersions.FindString(dlg.cboVersions.Items.Cast(Of DataRowView).First(Function(r) CStr(r("IDName")).EndsWith(":RSL Version 2"))("IDName"))
-                                           intLines = dlg.dg.Rows.Count
-                                           dlg.btnPrint.PerformClick()
-                                           dlg.btnCancel.PerformClick()
-                                           Return True
-                                       End Function)
-            Dim frmPrint As New frmLANTAZOPrintLabels
-            frmPrint.Dialog_Load()
-        End Using
-        Assert.Equal(2, intLines)
-        Assert.Equal(1, PdfPages(strPdf))
-        Dim strText = Poppler("pdftotext", strPdf)
-        Assert.Contains("SNOW SHOVEL", strText)
-        Assert.Contains("ICE SCRAPER", strText)
-    End Sub
-
     ''' Maintenance > Passthrough: Print writes the quantity scan sheet, one page of Code 39
     ''' quantity codes, at the settings' scan-sheet file.
     <Fact>

@@ -197,5 +197,7 @@ Public Class OrdersTests
         NewOrder()
         Dim objLines As clsSQLOrderLines = objSettings.objSelOrder.objLines
         Assert.True(objLines.FindWhseItem(objSettings.objSelOrder.strWhse, ItemNum, "2"), objLines.strError)
+        Assert.Equal(CLng(DbScalar("SELECT LineNum FROM OrderLines WHERE Unit = '2' AND OrderID = " & objSettings.objSelOrder.intOrderID)), CLng(objLines.intSelLineNum))
+        Assert.NotEqual(0, objLines.intSelLineNum)
     End Sub
 End Class
