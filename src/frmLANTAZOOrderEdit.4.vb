@@ -70,6 +70,8 @@ Partial Public Class frmLANTAZOOrderEdit
                     lblDefReasonHdr.Visible = True
                     cboDefReason.Visible = True
                     cboDefReason.SelectedIndex = 0
+                    ' An index already 0 raises no event, so the handler stores the reason shown.
+                    cboDefReason_SelectedIndexChanged(cboDefReason, EventArgs.Empty)
                     lblUnit.Visible = True
                     cboUnit.Visible = True
                     cboUnit.Enabled = True
@@ -129,6 +131,8 @@ Partial Public Class frmLANTAZOOrderEdit
                     lblRouteHeader.Visible = True
                     txtRoute.Visible = True
                     dtpShipDate.Visible = True
+                    ' The date shown is stored at once, not only when the picker is moved.
+                    dtpShipDate_ValueChanged(dtpShipDate, EventArgs.Empty)
                     cboUnit.Visible = False
                     cboUnit.SelectedIndex = 0
                     lblDefReasonHdr.Visible = False

@@ -151,7 +151,8 @@ Public Class OrderEditTests
     End Sub
 
     ''' Route, PO, message, warehouse, order type with its layout, credit reason and ship date are
-    ''' each written to the order as they are left or chosen.
+    ''' each written to the order as they are left or chosen; a credit or pre-book keeps the reason
+    ''' or date shown when it is chosen.
     <Fact>
     Public Sub HeaderFieldsAreWrittenToTheOrder()
         OnNewOrder(Sub(frm)
@@ -169,7 +170,7 @@ Public Class OrderEditTests
                        Assert.Equal("2", OrderField(frm, "Whse"))
 
                        frm.cboOrderType.SelectedItem = "1-Credit"
-                       Assert.Equal("1", OrderField(frm, "Type"))
+                       Assert.Equal({"1", "D"}, {OrderField(frm, "Type"), OrderField(frm, "DefaultCR")})
                        Assert.Equal("Reason", frm.lblRouteHeader.Text)
                        Assert.True(frm.cboDefReason.Visible)
                        frm.cboDefReason.SelectedIndex = 1
@@ -177,6 +178,7 @@ Public Class OrderEditTests
 
                        frm.cboOrderType.SelectedItem = "3-Pre-book"
                        Assert.Equal("Ship Date", frm.lblRouteHeader.Text)
+                       Assert.Equal(frm.dtpShipDate.Value.ToString("MMddyy"), OrderField(frm, "ShipDate"))
                        frm.dtpShipDate.Value = Today.AddDays(7)
                        Assert.Equal({"3", Today.AddDays(7).ToString("MMddyy")}, {OrderField(frm, "Type"), OrderField(frm, "ShipDate")})
                    End Sub,
