@@ -924,6 +924,7 @@ Partial Class frmLANTAZOOrderEdit
         '
         'txtQty
         '
+        Me.txtQty.Enabled = False
         Me.txtQty.Location = New System.Drawing.Point(462, 27)
         Me.txtQty.Name = "txtQty"
         Me.txtQty.Size = New System.Drawing.Size(60, 26)

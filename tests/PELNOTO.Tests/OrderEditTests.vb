@@ -344,14 +344,14 @@ Public Class OrderEditTests
 
     ''' Send checks the expiry and the account on the host, asks, then writes the order's RCV file
     ''' and uploads it to the host's IN folder, marks the order sent, bumps the RCV code and closes.
+    ''' The line is entered with Qty Entry off as it starts, so Enter adds quantity 1.
     <Fact>
     Public Sub SendUploadsTheOrderToTheHost()
         OnNewOrder(Sub(frm)
                        Dim strDAC As String = UseTestHost()
                        File.WriteAllText(Path.Combine(strDAC, "DEVICES", objSettings.strRCVDataFilename), "device" & vbCrLf)
                        frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
-                       frm.chkQtyEntry.Checked = True
-                       EnterItem(frm, "100002", "1")
+                       EnterItem(frm, "100002", "")
                        Dim strRCV As String = objSettings.strRCVFilename
                        Dim intCode As Integer = CInt(objSettings.strRCVCode)
                        Dim strOrder As String = frm.txtRemoteOrderNo.Text
