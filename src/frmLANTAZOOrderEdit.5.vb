@@ -278,24 +278,8 @@ Partial Public Class frmLANTAZOOrderEdit
 
             strColName = dgLines.Columns(e.ColumnIndex).Name
 
-            ' A header click (row -1) sorts. Clicking the same column again flips ascending or
-            ' descending.
-            If e.RowIndex < 0 Then
-                Try
-                    If strColName = mstrPrevColName Then
-                        chkSortDesc.Checked = Not chkSortDesc.Checked
-                    Else
-                        cboSortLinesBy.SelectedItem = strColName
-                        ' The column is remembered only when the combo now holds it. A later click
-                        ' on the same header then toggles direction instead of reselecting.
-                        If cboSortLinesBy.SelectedItem = strColName Then mstrPrevColName = strColName
-                    End If
-                Catch ex As Exception
-                    ' On failure the combo returns to the last column that sorted successfully.
-                    cboSortLinesBy.SelectedItem = mstrPrevColName
-                    strMessage("Can't sort by that column.", 0)
-                End Try
-            Else
+            ' A header click (row -1) sorts in dgLines_ColumnHeaderMouseClick.
+            If e.RowIndex >= 0 Then
                 Try
                     Select Case strColName
                         ' Both Qty and UM open the quantity screen. CR opens the line editor.
@@ -312,6 +296,29 @@ Partial Public Class frmLANTAZOOrderEdit
                 End Try
             End If
         Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub dgLines_ColumnHeaderMouseClick(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgLines.ColumnHeaderMouseClick
+        'Purpose: Sort by the clicked column. Mono raises no CellClick for a header, so the
+        'header click is taken from here. Clicking the same column again flips ascending or
+        'descending.
+
+        Dim strColName As String = dgLines.Columns(e.ColumnIndex).Name
+
+        Try
+            If strColName = mstrPrevColName Then
+                chkSortDesc.Checked = Not chkSortDesc.Checked
+            Else
+                cboSortLinesBy.SelectedItem = strColName
+                ' The column is remembered only when the combo now holds it. A later click
+                ' on the same header then toggles direction instead of reselecting.
+                If cboSortLinesBy.SelectedItem = strColName Then mstrPrevColName = strColName
+            End If
+        Catch ex As Exception
+            ' On failure the combo returns to the last column that sorted successfully.
+            cboSortLinesBy.SelectedItem = mstrPrevColName
+            strMessage("Can't sort by that column.", 0)
         End Try
     End Sub
 

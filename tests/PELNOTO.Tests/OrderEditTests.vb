@@ -244,7 +244,8 @@ Public Class OrderEditTests
 
     ''' Item number or scan code then quantity (and unit) adds a line; a letter in the empty item
     ''' box and the search button open the item search; an unknown item asks before it is added;
-    ''' an inactive item is refused; the grid sorts by the chosen column and direction.
+    ''' an inactive item is refused; the grid sorts by the chosen column and direction, and by a
+    ''' clicked column header (again: the other direction).
     <Fact>
     Public Sub ItemsAreEnteredSearchedCheckedAndSorted()
         OnNewOrder(Sub(frm)
@@ -283,15 +284,20 @@ Public Class OrderEditTests
                        Assert.Equal({"100001", "100004", "100002"}, GridColumn(frm, "Item"))
                        frm.chkSortDesc.Checked = True
                        Assert.Equal({"100002", "100004", "100001"}, GridColumn(frm, "Item"))
+                       ClickCell(frm, "Item", -1)
+                       Assert.Equal({"100004", "100002", "100001"}, GridColumn(frm, "Item"))
+                       ClickCell(frm, "Item", -1)
+                       Assert.Equal({"100001", "100002", "100004"}, GridColumn(frm, "Item"))
                    End Sub)
     End Sub
 
-    ''' Clicks the cell of column pstrColumn in row pintRow of the lines grid.
+    ''' Clicks the cell of column pstrColumn in row pintRow of the lines grid (row -1: the header).
     Private Shared Sub ClickCell(ByVal frm As frmLANTAZOOrderEdit, ByVal pstrColumn As String, ByVal pintRow As Integer)
         Dim intCol As Integer = frm.dgLines.Columns(pstrColumn).Index
         Dim r = frm.dgLines.GetCellDisplayRectangle(intCol, pintRow, False)
-        Raise(frm.dgLines, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, r.X + 2, r.Y + 2, 0))
-        Raise(frm.dgLines, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, r.X + 2, r.Y + 2, 0))
+        For Each strOn In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+            Raise(frm.dgLines, strOn, New MouseEventArgs(MouseButtons.Left, 1, r.X + 2, r.Y + 2, 0))
+        Next
     End Sub
 
     ''' On a credit order the Qty cell changes the quantity or deletes with 0, the UM cell changes
