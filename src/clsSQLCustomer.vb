@@ -230,7 +230,7 @@ Public Class clsSQLCustomer
     End Function
 
     ''' <summary>
-    ''' Returns True when the query runs, even if no customer matches. With no match, the properties
+    ''' Returns True when a customer matches. With no match it returns False, and the properties
     ''' keep whatever values they held before and are not reset.
     ''' </summary>
     Public Function LoadCustomer(ByVal pintCustNum As Integer) As Boolean
@@ -276,7 +276,7 @@ Public Class clsSQLCustomer
                 sqlCommand = Nothing
             End Using
 
-            LoadCustomer = True
+            LoadCustomer = mdt.Rows.Count > 0
         Catch ex As Exception
             mstrError = ex.Message
             AddToLog(" *** : LoadOrder " & mstrError)

@@ -451,8 +451,8 @@ next01:
             If Val(strCustNo) = 0 Then : Throw New Exception("Customer number can't be blank.") : End If
             If strCustNo.Trim.Length < 6 Then strCustNo = strCustNo.PadLeft(6, "0")
 
-            ' The order has already been saved under this number before the user is asked below,
-            ' and answering No does not undo that save.
+            ' A number not on file fails here, before the order is saved, so the question below
+            ' is not reached for it.
             If LoadCustomerDetails(strCustNo) = False Then Throw New Exception(mstrError)
             intIndex = -1
 
@@ -470,7 +470,6 @@ next01:
             Else
                 PlayBeep()
                 ' Only this version asks before accepting a number with no customer record.
-                ' ValidateCustomer accepts it without asking.
                 If MsgBox("Customer not on file, Create anyway?", vbYesNo, "CALRODOR Express- Create Anyway?") = MsgBoxResult.Yes Then
                     cboCustomer.Items.Clear()
                     strNotInFileName = "Not In File"

@@ -112,7 +112,8 @@ Public Class OrderEditTests
     End Function
 
     ''' A customer comes from the typed number (padded to six digits), the keypad, the list and the
-    ''' search screen; each shows its details and saves the order under it.
+    ''' search screen; each shows its details and saves the order under it. A number not on file is
+    ''' refused and saves no order under it.
     <Fact>
     Public Sub CustomerIsTypedKeyedListedOrSearched()
         OnNewOrder(Sub(frm)
@@ -131,6 +132,16 @@ Public Class OrderEditTests
                                                       End Sub)
                        Assert.Equal("BOLT SUPPLY", frm.lblCustomer.Text)
                        Assert.Equal("001002", OrderField(frm))
+                       Dim strKeyed As String = ""
+                       OnDialog(Of frmLANTAZO10keyLg)(Sub() frm.txtCustNo.Focus(),
+                                                      Sub(k)
+                                                          For Each b In {k.btn9, k.btn9, k.btn9, k.btn9, k.btn9, k.btn9, k.btnEnter}
+                                                              b.PerformClick()
+                                                          Next
+                                                          strKeyed = k.lblItem.Text
+                                                      End Sub)
+                       Assert.Equal("Customer number not on file.", strKeyed)
+                       Assert.Equal({"001002", "0"}, {OrderField(frm), CStr(DbScalar("SELECT count(*) FROM Orders WHERE CustNum = '999999'"))})
 
                        frm.chkShowAll.Checked = True
                        frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("OTHER REP STORE")
