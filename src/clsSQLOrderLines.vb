@@ -804,6 +804,33 @@ Public Class clsSQLOrderLines
         End Try
         Return blnRet
     End Function
+    Public Function UpdatePrice(ByVal pstrItemNum As String, ByVal pstrUnit As String, ByVal pstrPrice As String) As Boolean
+        Dim blnRet As Boolean = False
+        Try
+            Using cn As New SQLiteConnection(objSettings.objDatabase.strConn)
+                cn.Open()
+                Dim cmd As SQLiteCommand = cn.CreateCommand
+
+                ' Sets the price override (0 for none) on every line of this item and unit. It is
+                ' the line's Override in SOLinesGrid.
+                cmd.CommandText = " Update OrderLines Set Price = :P Where OrderID = :O and ItemNum = :IN and Unit= :U"
+                cmd.Parameters.AddWithValue(":O", objSettings.objSelOrder.intOrderID)
+                cmd.Parameters.AddWithValue(":IN", pstrItemNum)
+                cmd.Parameters.AddWithValue(":U", pstrUnit)
+                cmd.Parameters.AddWithValue(":P", pstrPrice)
+
+                cmd.ExecuteNonQuery()
+                cmd.Dispose()
+                cmd = Nothing
+            End Using
+            blnRet = True
+        Catch ex As Exception
+            mstrError = ex.Message
+            AddToLog(mstrError)
+            Return False
+        End Try
+        Return blnRet
+    End Function
     Private mintSelLineNum As Integer
     Public Property intSelLineNum() As Integer
         Get

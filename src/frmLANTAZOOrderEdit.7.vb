@@ -613,7 +613,54 @@ Partial Public Class frmLANTAZOOrderEdit
         End Try
     End Sub
 
-    Private Sub btnLineDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLineDel.Click
+    ''' <summary>
+    ''' The lines grid menu's Edit: the line edit screen for the selected line. Its changes to
+    ''' quantity, unit, price and (on a credit) reason are written back to that order line.
+    ''' </summary>
+    Private Sub EditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditToolStripMenuItem.Click
+        Try
+            strMessage("", MsgType.Information)
+            If objSettings.objSelOrder.objLines.LoadLine(mintSelItemRow) = False Then Throw New Exception("can't load line")
+            Dim objLine As clsSQLOrderLine = objSettings.objSelOrder.objLines.objSelLine
+            Dim objItem As New clsLANTAZOSelItem
+            objItem.strItemNum = objLine.strItem
+            objItem.strItemDesc = objLine.strItemDesc
+            objItem.strUnit = objLine.strUnit
+            objItem.strQty = objLine.strQty
+            objItem.strUP = objLine.strPrice
+            objItem.strPrice = objLine.strOverride
+            objItem.strCR = objLine.strCR
+            ' The screen lists the item's units from a row laid out as the item file is: its topic
+            ' first, then the ITEMS columns.
+            Dim objSQLItem As New clsSQLItem
+            If objSQLItem.LoadItem(objLine.strItem) Then
+                Dim dtItem As DataTable = objSQLItem.dt.Copy
+                dtItem.Columns.Add("Topic", GetType(String), "'IB'").SetOrdinal(0)
+                objItem.objDEItem.Fill(dtItem.Rows(0))
+            End If
+            Dim strType As String = If(objSettings.objSelOrder.intType = 1, "C", "")
+            Dim frmLine As New frmLANTAZOOrderLine
+            ' Cancel puts the loaded values back, so only what was saved differs from the line.
+            frmLine.Dialog_Load(strType, objItem, objSettings.objSelOrder.strDefaultCR)
+            With objSettings.objSelOrder.objLines
+                If objItem.strUnit <> objLine.strUnit AndAlso Not .UpdateUnit(objLine.strItem, objLine.strUnit, objItem.strUnit) Then Throw New Exception(.strError)
+                If Val(objItem.strQty) <> Val(objLine.strQty) AndAlso Not .UpdateQty(objLine.strItem, Val(objItem.strQty), objItem.strUnit) Then Throw New Exception(.strError)
+                If Val(objItem.strPrice) <> Val(objLine.strOverride) AndAlso Not .UpdatePrice(objLine.strItem, objItem.strUnit, objItem.strPrice) Then Throw New Exception(.strError)
+                ' The screen stores a blank for the order's default reason; the line then takes the
+                ' default as the Delete Line's reason screen leaves it.
+                If strType = "C" AndAlso objItem.strCR <> objLine.strCR AndAlso Not .UpdateReason(objLine.strItem, objItem.strUnit, objItem.strCR.Trim) Then Throw New Exception(.strError)
+            End With
+
+            RefreshGridNew()
+            UpdatePrices()
+            strMessage("Edited item " & mstrSelItemNo, MsgType.Information)
+        Catch ex As Exception
+            mstrError = ex.Message
+            strMessage(mstrError, MsgType.Error)
+        End Try
+    End Sub
+
+    Private Sub btnLineDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLineDel.Click, DeleteToolStripMenuItem.Click
         Try
             strMessage("", MsgType.Information)
             ' Nothing is selected until a row has been clicked, or right after a delete.

@@ -48,7 +48,7 @@ Public Class OrderEditTests
     Private Shared ReadOnly mstrSettings() As String = {"intModeIndex", "strSlsmnNo", "blnAllowCR", "blnAllowRoutes", "blnAllowPOs",
         "blnAllowPrebooks", "blnAllowRetailInv", "blnMultipleWarehouse", "strWarehouses", "strDefaultWarehouse", "strReasons", "strRCVCode",
         "blnAllowAutoLabels", "blnLabelPrinting", "blnAllowUnit1", "blnAllowUnit2", "blnAllowUnit3", "blnAllowUnit4",
-        "strHostFTPSite", "blnHostUseInternal", "strHostFTPPort", "strHostUsername", "strHostPassword", "blnHostUsePassive", "strHostDACFolder",
+        "blnAllowPriceChg", "strHostFTPSite", "blnHostUseInternal", "strHostFTPPort", "strHostUsername", "strHostPassword", "blnHostUsePassive", "strHostDACFolder",
         "strDACOfficePath", "blnDACOffice", "blnCompanyWeb", "strCompanySite", "blnCompanyEmail", "strCompanyEmail", "blnDACConnect", "strDCSite",
         "strDCUser", "blnInfobate", "strInfobateSite"}
 
@@ -312,7 +312,8 @@ Public Class OrderEditTests
     End Sub
 
     ''' On a credit order the Qty cell changes the quantity or deletes with 0, the UM cell changes
-    ''' the unit, the CR cell changes the line's reason, Delete Line deletes; totals follow.
+    ''' the unit, the CR cell changes the line's reason, the menu's Edit changes quantity, price and
+    ''' reason on the line edit screen, the menu's Delete and Delete Line delete; totals follow.
     <Fact>
     Public Sub LinesAreChangedAndDeletedFromTheGrid()
         OnNewOrder(Sub(frm)
@@ -343,10 +344,26 @@ Public Class OrderEditTests
                                                                                          End Sub)
                        Assert.Equal({"", "O"}, GridColumn(frm, "CR"))
 
+                       ClickCell(frm, "Item", 0)
+                       OnDialog(Of frmLANTAZOOrderLine)(Sub() frm.EditToolStripMenuItem.PerformClick(),
+                                                        Sub(l)
+                                                            l.txtQty.Text = "4"
+                                                            l.txtNewPrice.Text = "3.00"
+                                                            l.cboReason.SelectedIndex = 1
+                                                            l.btnSave.PerformClick()
+                                                        End Sub)
+                       Assert.Equal({"4", "2"}, GridColumn(frm, "Qty"))
+                       Assert.Equal({"O", "O"}, GridColumn(frm, "CR"))
+                       Assert.Equal("60.00", frm.lblOrdTot.Text)
+
                        OnDialog(Of frmLANTAZOQty)(Sub() ClickCell(frm, "Qty", 0), Sub(q)
                                                                                        q.btn0.PerformClick()
                                                                                        q.btnEnter.PerformClick()
                                                                                    End Sub)
+                       Assert.Equal({"100001"}, GridColumn(frm, "Item"))
+                       EnterItem(frm, "100004", "1")
+                       ClickCell(frm, "Item", Array.IndexOf(GridColumn(frm, "Item"), "100004"))
+                       frm.DeleteToolStripMenuItem.PerformClick()
                        Assert.Equal({"100001"}, GridColumn(frm, "Item"))
                        ClickCell(frm, "Item", 0)
                        frm.btnLineDel.PerformClick()
@@ -355,6 +372,7 @@ Public Class OrderEditTests
                    End Sub,
                    Sub()
                        objSettings.blnAllowCR = True
+                       objSettings.blnAllowPriceChg = True
                        objSettings.strReasons = "D-Damaged,O-Out of date"
                    End Sub)
     End Sub
