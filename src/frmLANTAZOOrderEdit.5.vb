@@ -99,6 +99,10 @@ Partial Public Class frmLANTAZOOrderEdit
         End Try
     End Sub
 
+    Private Sub btnDORefresh_Click(sender As System.Object, e As System.EventArgs) Handles btnDORefresh.Click
+        LoadDOGrid()
+    End Sub
+
     Private Function LoadDOGrid() As Boolean
         'Purpose: Calls routine to populate DAC Office Reports grid
 

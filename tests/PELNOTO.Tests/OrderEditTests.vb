@@ -534,9 +534,9 @@ Public Class OrderEditTests
                    End Sub)
     End Sub
 
-    ''' The office reports tab lists the PDF files of the office folder and a click opens one; its
-    ''' Hot List button opens the hot list. The links tab shows the company, e-mail, DC and
-    ''' Infobate addresses that its buttons open.
+    ''' The office reports tab lists the PDF files of the office folder, Refresh lists a new one and
+    ''' a click opens one; its Hot List button opens the hot list. The links tab shows the company,
+    ''' e-mail, DC and Infobate addresses that its buttons open.
     <Fact>
     Public Sub OfficeReportsAndLinksTabs()
         Dim strOffice As String = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
@@ -549,6 +549,9 @@ Public Class OrderEditTests
                        frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
                        frm.TabControl1.SelectedTab = frm.TabPage3
                        Assert.Equal({"SALES.PDF"}, frm.dgDO.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                       File.WriteAllText(Path.Combine(strOffice, "WEEKLY.PDF"), "")
+                       frm.btnDORefresh.PerformClick()
+                       Assert.Equal({"SALES.PDF", "WEEKLY.PDF"}, frm.dgDO.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).OrderBy(Function(n) n))
                        Using New ModalAnswerer(DialogResult.OK)
                            Raise(frm.dgDO, "OnCellClick", New DataGridViewCellEventArgs(0, 0))
                        End Using
