@@ -196,9 +196,9 @@ Partial Public Class frmDEPmain
                 ' The hidden "Selected" field drives the Send checkbox. Only the value "1" shows
                 ' as checked, and anything else, including an empty value, shows as unchecked.
                 If dgOrders.Rows(intIndex).Cells("Selected").Value = "1" Then
-                    dgOrders.Rows(intIndex).Cells("Send").Value = "true"
+                    dgOrders.Rows(intIndex).Cells("Send").Value = True
                 Else
-                    dgOrders.Rows(intIndex).Cells("Send").Value = "false"
+                    dgOrders.Rows(intIndex).Cells("Send").Value = False
                 End If
             Next
 

@@ -129,8 +129,8 @@ Public Class frmLANTAZOHistory
     Private Function countSelected() As Integer
         Dim inteSelected As Integer = 0
         For inteIndex As Integer = 0 To dgOrders.Rows.Count - 1
-            ' Counts ticks in column 0, the Selected column. A cell holding the string "True"
-            ' counts as ticked.
+            ' Counts ticks in column 0, the Selected column. A cell holding True counts as
+            ' ticked.
             If dgOrders.Rows.Item(inteIndex).Cells(0).Value = True Then
                 inteSelected += 1
             End If
@@ -160,13 +160,13 @@ Public Class frmLANTAZOHistory
                 If hti.Type = DataGridViewHitTestType.Cell And _
                     hti.ColumnIndex = enumGridColumns2.inteColSelect Then
                     ' The check box column is read-only, so the grid never toggles it on a click;
-                    ' this toggle is the only way a tick changes. Values are stored as the strings
-                    ' "True"/"False". An unset cell (Nothing) compares unequal to "True", so its
-                    ' first click ticks it.
+                    ' this toggle is the only way a tick changes. Values are stored as Booleans, the
+                    ' only values the check box draws. An unset cell (Nothing) compares unequal to
+                    ' "True", so its first click ticks it.
                     If dgOrders.Rows.Item(hti.RowIndex).Cells(enumGridColumns2.inteColSelect).Value = "True" Then
-                        dgOrders.Rows.Item(hti.RowIndex).Cells(enumGridColumns2.inteColSelect).Value = "False"
+                        dgOrders.Rows.Item(hti.RowIndex).Cells(enumGridColumns2.inteColSelect).Value = False
                     Else
-                        dgOrders.Rows.Item(hti.RowIndex).Cells(enumGridColumns2.inteColSelect).Value = "True"
+                        dgOrders.Rows.Item(hti.RowIndex).Cells(enumGridColumns2.inteColSelect).Value = True
                     End If
 
                 ElseIf e.Button = Windows.Forms.MouseButtons.Right Then

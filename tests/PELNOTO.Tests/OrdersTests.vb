@@ -86,7 +86,7 @@ Public Class OrdersTests
                 Raise(dg, "OnKeyDown", New KeyEventArgs(Keys.Space))
                 Assert.Equal(1L, Status(intID))
                 intRow = RowOf(dg, 5, intID)
-                Assert.Equal("true", dg.Rows(intRow).Cells(0).Value)
+                Assert.Equal(Of Object)(True, dg.Rows(intRow).Cells(0).FormattedValue)
 
                 ClickCell(dg, MouseButtons.Left, 0, intRow)
                 Assert.Equal(0L, Status(intID))
@@ -140,6 +140,7 @@ Public Class OrdersTests
                 Assert.Equal(New Object() {CustNum & ":Orders Test Market", CStr(intID), "2", "5", True, False}, lstViewed)
 
                 ClickCell(dg, MouseButtons.Left, 0, intRow)
+                Assert.Equal(Of Object)(True, dg.Rows(intRow).Cells(0).FormattedValue)
                 frm.btnCopy.PerformClick()
             End Using
             Dim intCopy As Integer = CInt(DbScalar("SELECT max(OrderID) FROM Orders"))
