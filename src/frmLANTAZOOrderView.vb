@@ -305,6 +305,7 @@ Public Class frmLANTAZOOrderView
         Try
 
             Dim lintTotalQty As Integer
+            Dim lsngTotal As Single
 
             strMessage("")
 
@@ -321,9 +322,13 @@ Public Class frmLANTAZOOrderView
                     ' Double result is converted into the Integer total.
                     lintTotalQty += Val(dgLines.Rows(lintCnt).Cells("Qty").Value)
                 End If
+                ' The order total sums the lines' Extended values as the order screen does; a line
+                ' without a price (no Extended) adds nothing.
+                If dgLines.Rows(lintCnt).Cells("Extended").Value IsNot DBNull.Value Then lsngTotal += dgLines.Rows(lintCnt).Cells("Extended").Value
             Next
 
             lblPieceCnt.Text = lintTotalQty.ToString
+            lblTotalOrder.Text = lsngTotal.ToString("N2")
 
             Return True
 

@@ -112,15 +112,18 @@ Public Class OrdersTests
     End Sub
 
     ''' Orders > View History lists the sent order; Select All ticks every row and clears them
-    ''' again; View shows it read-only; Copy brings a ticked order back among the current orders
+    ''' again; View shows it read-only with its total; Copy brings a ticked order back among the current orders
     ''' with its lines and total; Delete marks a ticked order deleted.
     <Fact>
     Public Sub HistoryViewsCopiesAndDeletesSentOrders()
         Dim intID As Integer = NewOrder(True)
+        ' Unit 1 at 1.25 and unit 2 (12 of unit 1) at 15.00: the order's 2 + 3 lines total 47.50.
+        File.WriteAllText(objSettings.strPricePathFile, CustNum & "," & ItemNum & ",1,1.25,15.00,0,0,0")
+        Assert.True(objSettings.objDatabase.ClearPrices() AndAlso objSettings.objDatabase.LoadPricesFromFile(objSettings.strPricePathFile))
         Dim lstViewed As New List(Of Object)
         Using ans As New ModalAnswerer(Function(dia)
                                            Dim v As frmLANTAZOOrderView = TryCast(dia, frmLANTAZOOrderView)
-                                           If v Is Nothing Then lstViewed.Add(dia.GetType.Name) Else lstViewed.AddRange({v.lblCustomer.Text, v.txtRemoteOrderNo.Text, v.lblItemCnt.Text, v.lblPieceCnt.Text, v.dgLines.ReadOnly, v.txtPO.Enabled})
+                                           If v Is Nothing Then lstViewed.Add(dia.GetType.Name) Else lstViewed.AddRange({v.lblCustomer.Text, v.txtRemoteOrderNo.Text, v.lblItemCnt.Text, v.lblPieceCnt.Text, v.lblTotalOrder.Text, v.dgLines.ReadOnly, v.txtPO.Enabled})
                                            dia.Close()
                                            Return True
                                        End Function, DialogResult.OK)
@@ -137,7 +140,7 @@ Public Class OrdersTests
 
                 ClickCell(dg, MouseButtons.Left, 1, intRow)
                 frm.btnView.PerformClick()
-                Assert.Equal(New Object() {CustNum & ":Orders Test Market", CStr(intID), "2", "5", True, False}, lstViewed)
+                Assert.Equal(New Object() {CustNum & ":Orders Test Market", CStr(intID), "2", "5", "47.50", True, False}, lstViewed)
 
                 ClickCell(dg, MouseButtons.Left, 0, intRow)
                 Assert.Equal(Of Object)(True, dg.Rows(intRow).Cells(0).FormattedValue)
