@@ -1,7 +1,8 @@
 Imports System.Data.SQLite
 ''' <summary>
 ''' Builds the purchase-history grid for the customer of the selected order. It has 32 fixed item
-''' columns followed by one quantity column per past order date, newest first.
+''' columns followed by one quantity column per past order date, newest first, then MinQty, MaxQty
+''' and AvgQty.
 ''' </summary>
 Public Class clsLANTAZODeviceHistory
     Private mstrError As String = ""
@@ -328,6 +329,23 @@ Public Class clsLANTAZODeviceHistory
                         ' once for every date.
                         rw.Item(0) = cm.ExecuteScalar
                     Next
+                Next
+                ' The Min, Max and Avg buttons copy these into Qty: each item's lowest, highest and
+                ' average (rounded) quantity over the date columns, leaving out dates without it.
+                Dim intDateEnd As Int32 = mdtHistory.Columns.Count - 1
+                mdtHistory.Columns.Add("MinQty", GetType(Int32))
+                mdtHistory.Columns.Add("MaxQty", GetType(Int32))
+                mdtHistory.Columns.Add("AvgQty", GetType(Int32))
+                For Each rw As DataRow In mdtHistory.Rows
+                    Dim lstQty As New List(Of Double)
+                    For intCol As Int32 = 32 To intDateEnd
+                        If rw.Item(intCol) IsNot DBNull.Value Then lstQty.Add(rw.Item(intCol))
+                    Next
+                    If lstQty.Count > 0 Then
+                        rw.Item("MinQty") = lstQty.Min
+                        rw.Item("MaxQty") = lstQty.Max
+                        rw.Item("AvgQty") = Math.Round(lstQty.Average)
+                    End If
                 Next
                 cm.Dispose()
                 cm = Nothing

@@ -227,23 +227,29 @@ Public Class HistoryTests
 
     ''' The device history shows the customer's sent orders per entry date for the chosen
     ''' category; clicking that date's header copies its quantities into the order and sorts by
-    ''' them, and a Qty click then adds one to the row clicked.
+    ''' them, and a Qty click then adds one to the row clicked. Min, Max and Avg fill Qty from each
+    ''' item's lowest, highest and average quantity over the dates.
     <Fact>
-    Public Sub DeviceHistoryCopiesADateIntoTheOrder()
+    Public Sub DeviceHistoryCopiesADateOrTheAverageIntoTheOrder()
         Dim restore = ImportData()
         Dim blnHistory As Boolean, strDate As String = "", strItems As String = "", strApples As String = "", strPears As String = ""
+        Dim strStats As String = "", strAvg As String = ""
         Dim lstTexts As List(Of String)
         Try
-            ' A sent order: added, made ready and moved to history as the send does.
-            objSettings.objSelOrder = New clsSQLOrder
-            objSettings.objSelOrder.strCustNum = CustNum
-            Assert.True(objSettings.objSelOrder.SaveOrder())
-            objSettings.objSelOrder.objLines.AddItem("000101", 4, "0")
-            objSettings.objSelOrder.objLines.AddItem("000102", 2, "0")
-            objSettings.objSelOrder.objLines.AddItem("000201", 1, "0")
-            Dim objOrders As New clsSQLOrders
-            objOrders.ReadyToSend(objSettings.objSelOrder.intOrderID)
-            objOrders.MoveToHistory(objSettings.objSelOrder.intOrderID)
+            ' Two sent orders, the first moved a day back: added, made ready and moved to history
+            ' as the send does. Apples are 2 then 4, pears 6 then 2.
+            For Each arrQty As Integer() In {({2, 6}), ({4, 2})}
+                DbScalar("UPDATE Orders SET EntryDt = date(EntryDt, '-1 day') WHERE status = 2 AND CustNum = '" & CustNum & "'")
+                objSettings.objSelOrder = New clsSQLOrder
+                objSettings.objSelOrder.strCustNum = CustNum
+                Assert.True(objSettings.objSelOrder.SaveOrder())
+                objSettings.objSelOrder.objLines.AddItem("000101", arrQty(0), "0")
+                objSettings.objSelOrder.objLines.AddItem("000102", arrQty(1), "0")
+                objSettings.objSelOrder.objLines.AddItem("000201", 1, "0")
+                Dim objOrders As New clsSQLOrders
+                objOrders.ReadyToSend(objSettings.objSelOrder.intOrderID)
+                objOrders.MoveToHistory(objSettings.objSelOrder.intOrderID)
+            Next
 
             lstTexts = WithOrderScreen(Sub(frm)
                                            blnHistory = frm.btnHistory.Enabled
@@ -260,6 +266,19 @@ Public Class HistoryTests
                                            strApples = OrderLine("000101")
                                            strPears = OrderLine("000102")
                                        End Sub)
+            ' On a new order each item's lowest, highest and average over the dates, and Avg
+            ' copies the averages into the order.
+            WithOrderScreen(Sub(frm)
+                                frm.btnShowCat.PerformClick()
+                                frm.cboCategories.SelectedIndex = frm.cboCategories.FindString("10:")
+                                frm.btnHistory.PerformClick()
+                            End Sub,
+                            Sub(frmH As frmLANTAZODeviceHistory)
+                                Dim rw As DataGridViewRow = frmH.dg.Rows(RowOf(frmH.dg, "ItemNum", "000102"))
+                                strStats = rw.Cells("MinQty").Value & "|" & rw.Cells("MaxQty").Value & "|" & rw.Cells("AvgQty").Value
+                                frmH.btnAvg.PerformClick()
+                                strAvg = OrderLine("000101") & "," & OrderLine("000102")
+                            End Sub)
         Finally
             restore()
         End Try
@@ -269,6 +288,8 @@ Public Class HistoryTests
         Assert.Equal("000101,000102", strItems)
         Assert.Equal("5/0", strApples)
         Assert.Equal("2/0", strPears)
+        Assert.Equal("2|6|4", strStats)
+        Assert.Equal("3/0,4/0", strAvg)
     End Sub
 
     ''' The hot list shows the imported list's items for the order's warehouse; a Qty click adds a
