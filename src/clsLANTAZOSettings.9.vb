@@ -270,11 +270,10 @@ Partial Public Class clsLANTAZOSettings
 
     Public Property intLastOrderNumber() As Integer
         Get
-            ' Loads lazily, only while the number is zero or negative. A stored value of 0 or
-            ' below therefore triggers a registry read on every Get. If that read fails, the value
-            ' is fixed at 111111.
+            ' Loads lazily, only while the number is zero or negative. If that read fails or
+            ' finds no number above 0 (the stored default is -1), the value is fixed at 111111.
             If mintLastOrderNumber <= 0 Then
-                If LoadDACordSettings() = False Then
+                If LoadDACordSettings() = False OrElse mintLastOrderNumber <= 0 Then
                     mintLastOrderNumber = 111111
                 End If
             End If

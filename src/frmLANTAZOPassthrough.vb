@@ -75,7 +75,9 @@ Public Class frmLANTAZOPassthrough
             mlngCommPort = Val(objSettings.strColDevPort)
 
 
-            Me.lblCustomer.Text = objSettings.objDatabase.dtCusts.Rows(1).Item(1) & "-" & objSettings.objDatabase.dtCusts.Rows(1).Item(2)
+            Dim objCustomer As New clsSQLCustomer
+            objCustomer.LoadCustomer(objSettings.strCustNo)
+            Me.lblCustomer.Text = objSettings.strCustNo & "-" & objCustomer.strCustomer
 
             Return True
         Catch ex As Exception
@@ -867,7 +869,9 @@ Public Class frmLANTAZOPassthrough
     Private Function SendData() As Boolean
         Try
             strMessage("")
-            If Not objSettings.objHostServer.ExportOrders() Then Throw New Exception(objSettings.strError)
+            ' The order SaveData saved goes out as the order screen sends it, with its lines.
+            objSettings.objSelOrder.LoadLines()
+            If Not objSettings.objSelOrder.SendCurrentOrder() Then Throw New Exception(objSettings.objSelOrder.strError)
             ' strRCVCode goes up by one only after a successful export. Val of a blank or
             ' non-numeric value gives 0, so it then becomes 1.
             objSettings.strRCVCode = Val(objSettings.strRCVCode) + 1

@@ -196,8 +196,10 @@ Public Class ScannerTests
         Assert.Equal("0:1", Line(intOrderID, "001414"))
         Assert.False(File.Exists(objSettings.strPathFileLoadCSV))
     End Sub
-    ''' Job 2 from the device with Send and Clear: the scanner's codes are saved as an order, the
-    ''' order goes to the host and the device is emptied.
+    ''' Job 2 from the device with Send and Clear: the screen shows the customer, the scanner's codes
+    ''' are saved as an order under the next number (the first after the stored -1 of a new install),
+    ''' the order's header and lines go to the host, the order moves to history and the device is
+    ''' emptied.
     <Fact>
     Public Sub PassthroughRetrieveFromDeviceSendsAndClears()
         Dim strHost As String = UseTestHost()
@@ -206,6 +208,8 @@ Public Class ScannerTests
         objSettings.intScanType = 0
         objSettings.strColDevPort = "1"
         Assert.True(objSettings.SaveCollectionDeviceSettings())
+        objSettings.intLastOrderNumber = -1
+        Assert.True(objSettings.SaveDACordSettings())
         modOpticon.LoadScans("00141307", "EAN-8", "Q3", "Code 39")
         Try
             Using ans As New ModalAnswerer(DialogResult.OK), frm As New frmLANTAZOPassthrough
@@ -220,8 +224,13 @@ Public Class ScannerTests
                 Assert.Empty(ans.Texts)
                 Assert.Equal("Scanner data was received and saved. Order has been sent and moved to history.", frm.lblMessage.Text)
                 Assert.Equal("3", frm.lblPieceCnt.Text)
+                Assert.Equal("000100-Corner Store", frm.lblCustomer.Text)
+                Assert.Equal("111112", frm.lblSeqNo.Text)
             End Using
-            Assert.True(File.Exists(strRCV))
+            Dim strLines() As String = File.ReadAllLines(strRCV)
+            Assert.Matches("^H {6}00000100", strLines(0))
+            Assert.Matches("^I001413 +003", strLines(1))
+            Assert.Equal(2L, CLng(DbScalar("SELECT status FROM Orders WHERE OrderID = (SELECT max(OrderID) FROM Orders)")))
             Dim lngReturn As Long = -1
             modOpticon.getBarcodes(1, lngReturn)
             Assert.Equal(2L, lngReturn)
