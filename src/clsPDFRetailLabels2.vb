@@ -180,9 +180,10 @@ Public Class clsPDFRetailLabels2
             ' The same label versions object loads customers, so this creates it when it has not
             ' been used yet.
             If (mobjLabelVersions.LoadCustomersDTFromDB(dtCustomers, pblnSortByNum)) Then
-                pcbx.DataSource = dtCustomers
+                ' The members go first, so the selection that binding raises already reads the text.
                 pcbx.DisplayMember = "IDName"
                 pcbx.ValueMember = "IDName"
+                pcbx.DataSource = dtCustomers
             End If
 
             'set the value for the end user 
@@ -226,9 +227,10 @@ Public Class clsPDFRetailLabels2
             End If
 
             If (mobjLabelVersions.LoadCustSOsDTFromDB(dtCustSOs, pstrCustNum)) Then
-                pcbx.DataSource = dtCustSOs
+                ' The members go first, so the selection that binding raises already reads the text.
                 pcbx.DisplayMember = "OrderID"
                 pcbx.ValueMember = "OrderID"
+                pcbx.DataSource = dtCustSOs
             End If
 
             'set the value for the end user 

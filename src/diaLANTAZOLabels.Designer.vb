@@ -558,8 +558,6 @@ Partial Class diaLANTAZOLabels
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.AutoSize = True
-        Me.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.ClientSize = New System.Drawing.Size(962, 552)
         Me.Controls.Add(Me.TableLayoutPanel1)
         Me.Controls.Add(Me.lblMessage)

@@ -54,11 +54,15 @@ Public Class LabelTests
         Return CInt(Text.RegularExpressions.Regex.Match(Poppler("pdfinfo", pstrFile), "Pages:\s+(\d+)").Groups(1).Value)
     End Function
 
-    ''' Maintenance > Labels: the seeded versions fill the list, the chosen version and its sheet
-    ''' are previewed, the customer's order is chosen and OK writes the labels of its lines.
+    ''' Maintenance > Labels opens at its designed size: the seeded versions fill the list, the
+    ''' first customer's orders and the lines of the first are listed, the chosen version and its
+    ''' sheet are previewed, the customer's order is chosen and OK writes the labels of its lines.
     <Fact>
     Public Sub LabelsDialogWritesTheOrderLabelsPdf()
         Dim intOrder = LoadLabelData()
+        objSettings.objSelOrder = New clsSQLOrder With {.strCustNum = "100200"}
+        Assert.True(objSettings.objSelOrder.SaveOrder() AndAlso objSettings.objSelOrder.objLines.AddItem("001004", 3, "1"))
+        Dim intFirst = objSettings.objSelOrder.intOrderID
         ' A later order of the customer comes first in its list.
         objSettings.objSelOrder = New clsSQLOrder With {.strCustNum = "204308"}
         Assert.True(objSettings.objSelOrder.SaveOrder() AndAlso objSettings.objSelOrder.objLines.AddItem("001004", 5, "1"))
@@ -70,6 +74,11 @@ Public Class LabelTests
             frm.Show()
             Application.DoEvents()
             Assert.Equal("", frm.lblMessage.Text)
+            ' The designed client size, 962x552, scaled to the font as every screen is.
+            Dim szFont = frm.CurrentAutoScaleDimensions
+            Assert.Equal(New Drawing.Size(CInt(962 * szFont.Width / 6), CInt(552 * szFont.Height / 13)), frm.ClientSize)
+            Assert.Equal({"100200:ABBOTT FEED", intFirst.ToString}, {frm.cboCusts.Text, frm.cboSalesOrder.Text})
+            Assert.EndsWith("Lines: 1", frm.lblSOdesc.Text)
             Assert.True(frm.cboVersions.Items.Count > 10)
             Assert.Equal(CLng(frm.cboVersions.Items.Count), CLng(DbScalar("SELECT count(*) FROM LabelVersions WHERE Type = 'RSL'")))
             frm.cboVersions.SelectedIndex = frm.cboVersions.FindStringExact(frm.cboVersions.Items.Cast(Of DataRowView).First(Function(r) CStr(r("IDName")).EndsWith(":RSL Version 1"))("IDName"))
