@@ -223,12 +223,13 @@ Partial Public Class frmLANTAZOOrderEdit
                     Exit Sub
                 Else
                     ' On success the order is reloaded from storage, the same way as in
-                    ' cboOrderType_SelectedIndexChanged.
+                    ' cboOrderType_SelectedIndexChanged, and its lines in the grid's order.
                     intTemp = objSettings.objSelOrder.intOrderID
                     objSettings.objSelOrder.Cleanup()
                     objSettings.objSelOrder = Nothing
                     objSettings.objSelOrder = New clsSQLOrder
                     objSettings.objSelOrder.LoadOrder(intTemp)
+                    objSettings.objSelOrder.objLines.LoadLines(cboSortLinesBy.Text.Trim & If(chkSortDesc.Checked, " DESC ", ""))
                 End If
             End If
 
@@ -284,6 +285,7 @@ Partial Public Class frmLANTAZOOrderEdit
                     objSettings.objSelOrder = Nothing
                     objSettings.objSelOrder = New clsSQLOrder
                     objSettings.objSelOrder.LoadOrder(intTemp)
+                    objSettings.objSelOrder.objLines.LoadLines(cboSortLinesBy.Text.Trim & If(chkSortDesc.Checked, " DESC ", ""))
                 End If
             End If
 
@@ -338,6 +340,7 @@ Partial Public Class frmLANTAZOOrderEdit
                     objSettings.objSelOrder = Nothing
                     objSettings.objSelOrder = New clsSQLOrder
                     objSettings.objSelOrder.LoadOrder(intTemp)
+                    objSettings.objSelOrder.objLines.LoadLines(cboSortLinesBy.Text.Trim & If(chkSortDesc.Checked, " DESC ", ""))
                 End If
             End If
 
@@ -444,6 +447,7 @@ Partial Public Class frmLANTAZOOrderEdit
                             objSettings.objSelOrder = Nothing
                             objSettings.objSelOrder = New clsSQLOrder
                             objSettings.objSelOrder.LoadOrder(intTemp)
+                            objSettings.objSelOrder.objLines.LoadLines(cboSortLinesBy.Text.Trim & If(chkSortDesc.Checked, " DESC ", ""))
                         End If
                     End If
                 End If
