@@ -1348,23 +1348,22 @@ Public Class clsSQLOrder
         ' holding only what is written afterwards.
         Dim strSource As String = ""
         Try
-            mstrMessage = ""
             ' if the local path does not exist then create it
             If Not System.IO.Directory.Exists(objSettings.strLocalExportPath) Then
-                mstrMessage += "Creating Directory. "
+                AddToLog("Creating Directory. ")
                 System.IO.Directory.CreateDirectory(objSettings.strLocalExportPath)
             End If
 
             'delete the local RCV file if it exists
             If System.IO.File.Exists(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename) Then
-                mstrMessage += "File exists so delete it. "
+                AddToLog("File exists so delete it. ")
                 System.IO.File.Delete(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename)
             End If
 
             ' create a blank file locally
             strSource = ""
             System.IO.File.WriteAllText(objSettings.strLocalExportPath & IO.Path.DirectorySeparatorChar & objSettings.strRCVFilename, strSource)
-            mstrMessage += "Create an empty file. "
+            AddToLog("Create an empty file. ")
 
             Return True
         Catch ex As Exception
