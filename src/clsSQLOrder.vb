@@ -1169,9 +1169,9 @@ Public Class clsSQLOrder
             End Try
 
             Try
-                ' CDate parses with the current culture; when the stored value does not parse, six
+                ' The create date is stored as MMddyy; when the stored value does not parse, six
                 ' blanks are written. The output is month, day and two-digit year.
-                datBkDate = CDate(mstrCreateDt)
+                datBkDate = Date.ParseExact(mstrCreateDt, "MMddyy", Nothing)
                 strField = datBkDate.Month.ToString.PadLeft(2, "0") & datBkDate.Day.ToString.PadLeft(2, "0") & datBkDate.Year.ToString.Substring(2, 2)
                 strResult &= strField
 

@@ -341,7 +341,9 @@ Public Class OrderEditTests
     End Sub
 
     ''' Send checks the expiry and the account on the host, asks, then writes the order's RCV file
-    ''' and uploads it to the host's IN folder, marks the order sent, bumps the RCV code and closes.
+    ''' (the header with the user's message and the MMddyy create date, then every line, also after
+    ''' a header edit) and uploads it to the host's IN folder, marks the order sent, bumps the RCV
+    ''' code and closes.
     <Fact>
     Public Sub SendUploadsTheOrderToTheHost()
         OnNewOrder(Sub(frm)
@@ -349,7 +351,11 @@ Public Class OrderEditTests
                        File.WriteAllText(Path.Combine(strDAC, "DEVICES", objSettings.strRCVDataFilename), "device" & vbCrLf)
                        frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
                        frm.chkQtyEntry.Checked = True
+                       EnterItem(frm, "100004", "2")
                        EnterItem(frm, "100002", "1")
+                       frm.txtMessage.Focus()
+                       frm.txtMessage.Text = "RUSH DELIVERY"
+                       frm.btnSend.Focus()
                        Dim strRCV As String = objSettings.strRCVFilename
                        Dim intCode As Integer = CInt(objSettings.strRCVCode)
                        Dim strOrder As String = frm.txtRemoteOrderNo.Text
@@ -358,8 +364,9 @@ Public Class OrderEditTests
                            Assert.Contains("Are you sure you want to send this order?", ans.Texts.Single)
                        End Using
                        Dim strLines() As String = File.ReadAllLines(Path.Combine(strDAC, "IN", strRCV))
-                       Assert.StartsWith("H" & REP & "00001001", strLines(0))
-                       Assert.Matches("^I100002 +001\+", strLines(1))
+                       Assert.StartsWith("H" & REP & "00001001  RUSH DELIVERY          " & Today.ToString("MMddyy"), strLines(0))
+                       Assert.Matches("^I100004 +002\+", strLines(1))
+                       Assert.Matches("^I100002 +001\+", strLines(2))
                        Assert.Equal(2L, CLng(DbScalar("SELECT status FROM Orders WHERE OrderID = " & strOrder)))
                        Assert.Equal(intCode + 1, CInt(objSettings.strRCVCode))
                        Assert.False(frm.Visible)
