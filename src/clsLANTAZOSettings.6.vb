@@ -20,15 +20,16 @@ Partial Public Class clsLANTAZOSettings
             'INPOSO = 0
             'POSCAN = 1
             'RTEGM = 2
-            If mstrSlsmnNo.Trim.Length > 0 Then
+            If mstrSlsmnNo.Trim.Length > 0 AndAlso mstrSlsmnNo.Trim <> "None" Then
                 'INPOSO is the default mode
                 mintModeIndex = "0"
             Else
-                ' A blank or whitespace-only salesman number lands here. Mode 1 is the fallback,
-                ' and any non-blank corporate customer numbers raise it to 2. A non-blank salesman
-                ' number always gives mode 0, whatever the corporate numbers hold.
+                ' A blank salesman number or the placeholder "None" lands here. Mode 1 is the
+                ' fallback, and corporate customer numbers other than the "000000" placeholder
+                ' raise it to 2. A real salesman number always gives mode 0, whatever the
+                ' corporate numbers hold.
                 mintModeIndex = "1"
-                If mstrCorpCustNos.Trim.Length > 0 Then
+                If mstrCorpCustNos.Trim.Length > 0 AndAlso mstrCorpCustNos.Trim <> "000000" Then
                     'this will be either route or retail-cnt
                     mintModeIndex = "2"
                 End If

@@ -288,7 +288,7 @@ Public Class clsSELTAVOHostServer
                 If objSettings.blnCorporateMode Then
                     objSettings.intModeIndex = 2
                 Else
-                    objSettings.intModeIndex = 0
+                    objSettings.intModeIndex = 1
                 End If
 
                 If DownloadDeviceFile() Then
