@@ -542,7 +542,7 @@ Public Class frmLANTAZOMode
             ' of leaving edit mode.
             If btnCancel.Text = "E&xit" Then Me.Close() : Exit Sub
 
-            SetButtons(False)
+            LoadUI()
         Catch ex As Exception
             mstrError = ex.Message
             strMessageBox(mstrError, 1)

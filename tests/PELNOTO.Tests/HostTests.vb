@@ -419,10 +419,11 @@ Public Class HostTests
 
 #Region "Mode Settings and Host Connection screens"
 
-    ''' Mode Settings opens read-only; Edit asks for the administrator login, and Save keeps the
-    ''' change and returns to view.
+    ''' Mode Settings opens read-only; Edit asks for the administrator login, Cancel puts back the
+    ''' saved settings, and Save keeps the change (a customer install stays in customer mode) and
+    ''' returns to view.
     <Fact>
-    Public Sub ModeSettingsEditsThroughTheLoginAndSaves()
+    Public Sub ModeSettingsEditsThroughTheLoginCancelsAndSaves()
         UseCustomerHost()
         objSettings.strAuthUser = "admin"
         objSettings.strAuthPass = "pw"
@@ -441,6 +442,12 @@ Public Class HostTests
                                                Return True
                                            End Function, DialogResult.OK)
                 frm.btnEdit.PerformClick()
+                frm.txtCustNo.Text = "654321"
+                frm.cboDevice.SelectedIndex = 2
+                frm.btnCancel.PerformClick()
+                Assert.Equal({"123456", "123456"}, {objSettings.strCustNo, frm.txtCustNo.Text})
+                Assert.Equal(1, objSettings.intDeviceIndex)
+                frm.btnEdit.PerformClick()
                 Assert.True(frm.btnSave.Enabled)
                 frm.nudSeq.Value = 250
                 frm.btnSave.PerformClick()
@@ -451,6 +458,7 @@ Public Class HostTests
         objSettings.strRCVCode = "100"
         Assert.True(objSettings.LoadModeSettings())
         Assert.Equal("250", objSettings.strRCVCode)
+        Assert.Equal(1, objSettings.intModeIndex)
     End Sub
 
     ''' Test sends a note in the host's device file; Activate activates, initializes from the host
