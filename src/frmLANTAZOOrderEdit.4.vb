@@ -227,12 +227,13 @@ Partial Public Class frmLANTAZOOrderEdit
                     Exit Sub
                 Else
                     ' On success the order is reloaded from storage, the same way as in
-                    ' cboOrderType_SelectedIndexChanged.
+                    ' cboOrderType_SelectedIndexChanged, and its lines in the grid's order.
                     intTemp = objSettings.objSelOrder.intOrderID
                     objSettings.objSelOrder.Cleanup()
                     objSettings.objSelOrder = Nothing
                     objSettings.objSelOrder = New clsSQLOrder
                     objSettings.objSelOrder.LoadOrder(intTemp)
+                    objSettings.objSelOrder.objLines.LoadLines(cboSortLinesBy.Text.Trim & If(chkSortDesc.Checked, " DESC ", ""))
                 End If
             End If
 
@@ -288,6 +289,7 @@ Partial Public Class frmLANTAZOOrderEdit
                     objSettings.objSelOrder = Nothing
                     objSettings.objSelOrder = New clsSQLOrder
                     objSettings.objSelOrder.LoadOrder(intTemp)
+                    objSettings.objSelOrder.objLines.LoadLines(cboSortLinesBy.Text.Trim & If(chkSortDesc.Checked, " DESC ", ""))
                 End If
             End If
 
@@ -342,6 +344,7 @@ Partial Public Class frmLANTAZOOrderEdit
                     objSettings.objSelOrder = Nothing
                     objSettings.objSelOrder = New clsSQLOrder
                     objSettings.objSelOrder.LoadOrder(intTemp)
+                    objSettings.objSelOrder.objLines.LoadLines(cboSortLinesBy.Text.Trim & If(chkSortDesc.Checked, " DESC ", ""))
                 End If
             End If
 
@@ -448,6 +451,7 @@ Partial Public Class frmLANTAZOOrderEdit
                             objSettings.objSelOrder = Nothing
                             objSettings.objSelOrder = New clsSQLOrder
                             objSettings.objSelOrder.LoadOrder(intTemp)
+                            objSettings.objSelOrder.objLines.LoadLines(cboSortLinesBy.Text.Trim & If(chkSortDesc.Checked, " DESC ", ""))
                         End If
                     End If
                 End If
