@@ -640,8 +640,10 @@ Partial Public Class frmLANTAZOOrderEdit
             End If
             Dim strType As String = If(objSettings.objSelOrder.intType = 1, "C", "")
             Dim frmLine As New frmLANTAZOOrderLine
-            ' Cancel puts the loaded values back, so only what was saved differs from the line.
+            ' The text boxes' Validated handlers write into objItem even after a Cancel, so only a
+            ' Save is written back.
             frmLine.Dialog_Load(strType, objItem, objSettings.objSelOrder.strDefaultCR)
+            If frmLine.mblnSAved = False Then Exit Sub
             With objSettings.objSelOrder.objLines
                 If objItem.strUnit <> objLine.strUnit AndAlso Not .UpdateUnit(objLine.strItem, objLine.strUnit, objItem.strUnit) Then Throw New Exception(.strError)
                 If Val(objItem.strQty) <> Val(objLine.strQty) AndAlso Not .UpdateQty(objLine.strItem, Val(objItem.strQty), objItem.strUnit) Then Throw New Exception(.strError)

@@ -19,7 +19,7 @@ Public Class frmLANTAZOOrderLine
     Private mstrCurReason As String = ""
     Private mstrChgReason As String = ""
     Private mstrOrderType As String = ""
-    Private mblnSAved As Boolean = False
+    Public mblnSAved As Boolean = False
 #End Region
 
 #Region " Dialog "

@@ -313,7 +313,8 @@ Public Class OrderEditTests
 
     ''' On a credit order the Qty cell changes the quantity or deletes with 0, the UM cell changes
     ''' the unit, the CR cell changes the line's reason, the menu's Edit changes quantity, price and
-    ''' reason on the line edit screen, the menu's Delete and Delete Line delete; totals follow.
+    ''' reason on the line edit screen (a Cancel there after typing leaves the line), the menu's
+    ''' Delete and Delete Line delete; totals follow.
     <Fact>
     Public Sub LinesAreChangedAndDeletedFromTheGrid()
         OnNewOrder(Sub(frm)
@@ -351,6 +352,13 @@ Public Class OrderEditTests
                                                             l.txtNewPrice.Text = "3.00"
                                                             l.cboReason.SelectedIndex = 1
                                                             l.btnSave.PerformClick()
+                                                        End Sub)
+                       Assert.Equal({"4", "2"}, GridColumn(frm, "Qty"))
+                       OnDialog(Of frmLANTAZOOrderLine)(Sub() frm.EditToolStripMenuItem.PerformClick(),
+                                                        Sub(l)
+                                                            l.txtQty.Focus()
+                                                            l.txtQty.Text = "9"
+                                                            l.btnCancel.PerformClick()
                                                         End Sub)
                        Assert.Equal({"4", "2"}, GridColumn(frm, "Qty"))
                        Assert.Equal({"O", "O"}, GridColumn(frm, "CR"))
