@@ -47,7 +47,7 @@ Public Class clsDEBatches
         Get
             If mdt Is Nothing Then
                 mdt = New DataTable
-                Load(mstrFilename)
+                Load(mstrLocalFile)
             End If
             Return mdt
         End Get
@@ -135,7 +135,7 @@ Public Class clsDEBatches
 
             If mdt Is Nothing Then mdt = New DataTable
             If mdt.Rows.Count = 0 Then
-                Load(mstrFilename)
+                Load(mstrLocalFile)
             End If
 
             dr = mdt.Rows(pintIndex)
@@ -153,6 +153,7 @@ Public Class clsDEBatches
         Try
             ' These four columns are in the same order as the parse loop below and the pdr(0) to
             ' pdr(3) reads in clsDEBatch.
+            mdt.Columns.Clear()
             For intIndex As Integer = 0 To 3
                 'add columns to DataTable
                 mdt.Columns.Add(strBDTColumn(intIndex))
@@ -163,7 +164,7 @@ Public Class clsDEBatches
         End Try
 
         Try
-            InternalLoadFromFile(pstrFilename)
+            If InternalLoadFromFile(pstrFilename) = False Then Return False
         Catch ex As Exception
             mstrError = "Error: InternalLoad - problem with Item.DAT file. " & ex.Message
             Return False
