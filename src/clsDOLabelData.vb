@@ -259,8 +259,8 @@ Public Class clsDOLabelData
                 tDataRow(enumDTColumns.inteBCType) = tstrArr(enumDTColumns.inteBCType)
                 tDataRow(enumDTColumns.intePrint) = tstrArr(enumDTColumns.intePrint)
                 tDataRow(enumDTColumns.inteFont) = tstrArr(enumDTColumns.inteFont)
-                tDataRow(enumDTColumns.inteFontSize) = tstrArr(enumDTColumns.inteFontColor)
-                tDataRow(enumDTColumns.inteFontColor) = tstrArr(enumDTColumns.inteFontSize)
+                tDataRow(enumDTColumns.inteFontColor) = tstrArr(enumDTColumns.inteFontColor)
+                tDataRow(enumDTColumns.inteFontSize) = tstrArr(enumDTColumns.inteFontSize)
                 tDataRow(enumDTColumns.intePosX) = tstrArr(enumDTColumns.intePosX)
                 tDataRow(enumDTColumns.intePosY) = tstrArr(enumDTColumns.intePosY)
                 tDataRow(enumDTColumns.inteExample) = tstrArr(enumDTColumns.inteExample)
@@ -326,14 +326,14 @@ Public Class clsDOLabelData
             Dim tintTry As Integer
             Dim tstrSQL As String = ""
             tintTry = 0
+            Dim tcmdDB As SQLiteCommand = Nothing
             Try
-                Dim tcmdDB As SQLiteCommand
                 Dim treader As SQLiteDataReader
                 ResetDT()
                 objSettings.objDatabase.OpenConnection()
                 tcmdDB = objSettings.objDatabase.objConn.CreateCommand()
-' Any query failure rebuilds VersionData with the defaults and retries once. If the retry also
-' fails, the table is rebuilt again and no further retry is made.
+' A missing VersionData table is rebuilt with the defaults and the query is retried once. If the
+' retry also fails, the error is returned.
 Again:
                 Try
                     tstrSQL = "Select * from VersionData where versionid = (Select versionID from Versions where Name = @VersionName) Order by VersionID, DataName"
@@ -343,12 +343,20 @@ Again:
                     treader = tcmdDB.ExecuteReader()
                     mdt.Load(treader)
                 Catch ex1 As Exception
-                    ' CreateVersionData drops the table first. That means any query error, not
-                    ' only a missing table, replaces every stored layout with the defaults.
+                    ' CreateVersionData drops the table first, so it is only called when the
+                    ' table is missing. Any other query error is passed on.
+                    tcmdDB.CommandText = "Select count(*) from sqlite_master where type = 'table' and name = 'VersionData'"
+                    tcmdDB.Parameters.Clear()
+                    If CInt(tcmdDB.ExecuteScalar()) > 0 Then
+                        Throw New Exception(ex1.Message)
+                    End If
                     If CreateVersionData() Then
                         tintTry = tintTry + 1
                         If tintTry = 1 Then
+                            objSettings.objDatabase.OpenConnection()
                             GoTo Again
+                        Else
+                            Throw New Exception(ex1.Message)
                         End If
                     Else
                         Throw New Exception("Couldn't create defaults.")
@@ -363,6 +371,8 @@ Again:
                 LoadFromDB = True
             Catch ex As Exception
                 mstrError = ex.Message
+                If tcmdDB IsNot Nothing Then tcmdDB.Dispose()
+                objSettings.objDatabase.CloseConnection()
                 LoadFromDB = False
             End Try
         Catch ex1 As Exception
@@ -378,9 +388,9 @@ Again:
     Public Function CreateVersionData() As Boolean
         CreateVersionData = False
         Dim tstrSQL As String = ""
+        Dim tcmdDB As SQLiteCommand = Nothing
         Try
             Dim tintRentn As Integer = 0
-            Dim tcmdDB As SQLiteCommand
             objSettings.objDatabase.OpenConnection()
             tcmdDB = objSettings.objDatabase.objConn.CreateCommand()
             ' A failed drop, for example when the table does not exist, is tolerated. Its message
@@ -468,6 +478,8 @@ Again:
             End If
         Catch ex As Exception
             mstrError = ex.Message
+            If tcmdDB IsNot Nothing Then tcmdDB.Dispose()
+            objSettings.objDatabase.CloseConnection()
             Return False
         End Try
     End Function
