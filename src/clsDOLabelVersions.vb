@@ -109,15 +109,16 @@ Public Class clsDOLabelVersions
         Dim bolRet As Boolean = False
         Dim strSQL As String = ""
         Dim intLoop As Integer = 0
+        Dim dbCommand As SQLiteCommand = Nothing
         Try
             'Clear the current datatable
             ResetDT()
             'Open the local database
             objSettings.objDatabase.OpenConnection()
             'Create a new command
-            Dim dbCommand As SQLiteCommand = objSettings.objDatabase.objConn.CreateCommand()
+            dbCommand = objSettings.objDatabase.objConn.CreateCommand()
             ' Runs the query at most twice. The first failure recreates the default table and
-            ' retries once. A second failure leaves the loop with mdt empty.
+            ' retries once. A second failure is passed on, and False is returned.
             Do
 
                 Try
@@ -131,6 +132,9 @@ Public Class clsDOLabelVersions
                     Exit Do
 
                 Catch ex As Exception
+                    If intLoop >= 1 Then
+                        Throw
+                    End If
                     'Try to create the table
                     If Not CreateDefaultVersions() Then
                         'Give up
@@ -140,6 +144,7 @@ Public Class clsDOLabelVersions
                     intLoop += 1
 
                     If intLoop = 1 Then
+                        objSettings.objDatabase.OpenConnection()
                         Continue Do
                     Else
                         Exit Do
@@ -155,6 +160,8 @@ Public Class clsDOLabelVersions
             bolRet = True
         Catch ex As Exception
             mstrError = ex.Message
+            If dbCommand IsNot Nothing Then dbCommand.Dispose()
+            objSettings.objDatabase.CloseConnection()
             bolRet = False
         End Try
         Return bolRet
@@ -163,7 +170,7 @@ Public Class clsDOLabelVersions
     Public Function CreateDefaultVersions() As Boolean
         Dim bolRet As Boolean = False
 
-        Dim dbCommand As SQLiteCommand
+        Dim dbCommand As SQLiteCommand = Nothing
 
         Dim strSQL As String = ""
         Try
@@ -215,6 +222,8 @@ Public Class clsDOLabelVersions
 
         Catch ex As Exception
             mstrError = ex.Message
+            If dbCommand IsNot Nothing Then dbCommand.Dispose()
+            objSettings.objDatabase.CloseConnection()
             Return False
 
         End Try
