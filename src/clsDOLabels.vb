@@ -128,8 +128,8 @@ Public Class clsDOLabels
     End Function
 
     ''' <summary>
-    ''' Returns False only when an exception reaches the outer handler; a read that fails twice
-    ''' still returns True, possibly with an empty dt.
+    ''' A missing Sheets table is created with the default sheets and the read is retried once.
+    ''' Any other read failure, or a failed retry, returns False with the message in strError.
     ''' </summary>
     Public Function LoadSheets() As Boolean
         Dim blnReturn As Boolean = False
@@ -148,11 +148,25 @@ Public Class clsDOLabels
                     mdt.Load(objReader)
                     Exit Do
                 Catch ex As Exception
+                    Dim blnExists As Boolean = True
+                    Try
+                        objCmd.CommandText = "Select count(*) From sqlite_master Where type='table' And name='Sheets'"
+                        blnExists = Convert.ToInt64(objCmd.ExecuteScalar()) > 0
+                    Catch
+                    End Try
+                    If blnExists Then
+                        objCmd.Dispose()
+                        objSettings.objDatabase.CloseConnection()
+                        Throw
+                    End If
                     If Not CreateDefaultSheets() Then
+                        objCmd.Dispose()
+                        objSettings.objDatabase.CloseConnection()
                         Throw New Exception("Couldn't create default sheets.")
                     End If
                     bytRetries += 1
                     If bytRetries = 1 Then
+                        objSettings.objDatabase.OpenConnection()
                         Continue Do
                     Else
                         Exit Do
@@ -209,6 +223,8 @@ Public Class clsDOLabels
                 intRows = objCmd.ExecuteNonQuery
             Catch ex As Exception
                 mstrError &= ex.Message
+                objCmd.Dispose()
+                objSettings.objDatabase.CloseConnection()
                 Throw New Exception(mstrError)
             End Try
 
@@ -263,7 +279,13 @@ Public Class clsDOLabels
             strSQL &= ", MarTop, MarBot, MarLeft, MarRight, PrintLabMar, PrintPageMar) VALUES ('Labels:3x10','Letter Sheet Labels: 3x10',11,8.5,"
             strSQL &= "10,3,0.14,0.3,0.9,2.5,0.5,0.25,0.25,0.25,'False','False'); "
             objCmd.CommandText = strSQL
-            intRows = objCmd.ExecuteNonQuery
+            Try
+                intRows = objCmd.ExecuteNonQuery
+            Catch ex As Exception
+                objCmd.Dispose()
+                objSettings.objDatabase.CloseConnection()
+                Throw
+            End Try
 
             objCmd.Dispose()
             objCmd = Nothing
