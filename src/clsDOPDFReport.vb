@@ -198,8 +198,8 @@ Public Class clsDOPDFReport
     End Property
 
     ''' <summary>
-    ''' Label width and height are assigned last because their setters subtract the current page
-    ''' margins, which must already hold the sheet's values. Page width and height may come before
+    ''' Label width and height are assigned last, after the page margins hold the sheet's values.
+    ''' Page width and height may come before
     ''' the margins, since each margin setter recomputes the usable area.
     ''' </summary>
     Private Function SetSheetProperties() As Boolean
@@ -366,7 +366,7 @@ Public Class clsDOPDFReport
         Set(ByVal Value As Single)
             msngLWinches = Value
             msngLW = msngLWinches * msngDPI
-            msngLWadj = msngLW - msngRM - msngLM
+            msngLWadj = msngLW
         End Set
     End Property
 
@@ -377,7 +377,7 @@ Public Class clsDOPDFReport
         Set(ByVal Value As Single)
             msngLHinches = Value
             msngLH = msngLHinches * msngDPI
-            msngLHadj = msngLH - msngTM - msngBM
+            msngLHadj = msngLH
         End Set
     End Property
 
@@ -724,8 +724,9 @@ Public Class clsDOPDFReport
                     lrecF = New RectangleF(lsngX, lsngY, msngLW, msngLH)
 
                     ' Reading past the end of pDT raises an exception. On a short last page the
-                    ' method returns False once the table runs out, after drawing the labels
+                    ' method returns True once the table runs out, after drawing the labels
                     ' before that point.
+                    If mintItems >= pDT.Rows.Count Then Return True
                     lobjDR = pDT.Rows(mintItems)
                     lintItem = CInt(lobjDR("ItemNum"))
                     lobjItem = New clsSQLItem
@@ -836,9 +837,8 @@ NextItem:
                         Else
                             Try
                                 ' PrintLogo catches its own errors and returns False, and that
-                                ' result is ignored here. A missing logo file sets mstrError, but
-                                ' the loop continues and the method returns True.
-                                PrintLogo(lsngX, lsngY, msngLW, msngLH)
+                                ' result raises the error here, so the method returns False.
+                                If PrintLogo(lsngX, lsngY, msngLW, msngLH) = False Then Throw New Exception(mstrError)
                             Catch excp As Exception
                                 mstrError = "problem with logo"
                                 Throw New Exception(mstrError)
@@ -882,6 +882,8 @@ NextItem:
             Else
                 objDoc.DrawString(lstrText, lobjFont, Drawing.Brushes.Black, lrecF, lobjSF)
             End If
+            lobjFont.Dispose()
+            lobjSF.Dispose()
 
             Return True
 
@@ -895,11 +897,12 @@ NextItem:
 
         Try
             Dim rc As Drawing.RectangleF = objDoc.PageRectangle
-            rc.Y = rc.Bottom
 
             ' display the page footer:
             If blnFooterPageOf Then
-                RenderParagraph(strFooterPageOf, mobjFontFooter, rc, rc)
+                Dim lstrFooter As String = String.Format(strFooterPageOf, objDoc.CurrentPage + 1, objDoc.Pages.Count)
+                rc.Y = rc.Bottom - objDoc.MeasureString(lstrFooter, mobjFontFooter, rc.Width).Height
+                RenderParagraph(lstrFooter, mobjFontFooter, rc, rc)
             End If
 
             Return True
@@ -939,8 +942,8 @@ NextItem:
             rc.Y = rc.Height - sngFooterInfoH - sngFooterInfoY
 
             ' display the page footer:
-            If blnFooterPageOf Then
-                RenderParagraph(strFooterInfo, mobjFontFooter, rc, rc)
+            If blnPrintInfo Then
+                RenderParagraph(strFooterInfo.Replace("[PageNo]", pintPage.ToString), mobjFontFooter, rc, rc)
             End If
 
             Return True
@@ -996,6 +999,7 @@ NextItem:
             lobjImg = Drawing.Image.FromFile(mstrLogoFile)
 
             objDoc.DrawImage(lobjImg, lrecF, Drawing.ContentAlignment.MiddleCenter, ImageSizeModeEnum.Scale)
+            lobjImg.Dispose()
 
             Return True
 
@@ -1276,10 +1280,9 @@ NextItem:
                 For lintCol = 1 To objSheet.intCols
                     lrecF = New RectangleF(lsngX, lsngY, msngLW, msngLH)
 
-                    If Not (mobjDoc Is Nothing) Then
-                        mobjDoc = Nothing
+                    If mobjDoc Is Nothing Then
+                        mobjDoc = New C1PdfDocument
                     End If
-                    mobjDoc = New C1PdfDocument
 
                     lobjBC.PrintRetailLabel(mobjDoc, lrecF, mobjSheet, mobjLabelData, True)
 
@@ -1340,7 +1343,7 @@ NextItem:
 
             LoadLabelData(lobjItem, CStr(pstrBCUnit))
 
-            lobjBC.PrintRetailLabel(mobjDoc, lrecF, mobjSheet, lobjLDData, True)
+            lobjBC.PrintRetailLabel(mobjDoc, lrecF, mobjSheet, mobjLabelData, True)
 
             Return True
 

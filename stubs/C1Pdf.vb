@@ -31,6 +31,12 @@ Namespace Global.C1.C1Pdf
         Public Sub Add(size As SizeF)
             mDoc.AddPage(size)
         End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return mDoc.CurrentPage + 1
+            End Get
+        End Property
     End Class
 
     Public Class C1PdfDocument
@@ -106,6 +112,13 @@ Namespace Global.C1.C1Pdf
                     p.Size = If(mLandscape <> (mSize.Width > mSize.Height), New SizeF(mSize.Height, mSize.Width), mSize)
                 End If
                 Return p
+            End Get
+        End Property
+
+        ' The index of the page that drawing goes on to: the last one.
+        Public ReadOnly Property CurrentPage As Integer
+            Get
+                Return mPages.Count - 1
             End Get
         End Property
 
