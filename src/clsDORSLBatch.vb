@@ -253,7 +253,7 @@ Public Class clsDORSLBatch
     Public Function LoadByBatchNum(ByVal pstrBatchNum As String) As Boolean
         Try
             ' A missing or unreadable file is recorded in strError by BatchFileExists, and
-            ' this function still returns True. It returns False only when the file was read
+            ' this function returns False. It also returns False when the file was read
             ' but its contents failed to load.
             If (BatchFileExists(pstrBatchNum)) Then
                 If (LoadFromXML()) Then
@@ -261,6 +261,8 @@ Public Class clsDORSLBatch
                 Else
                     Throw New Exception("problem loading file.")
                 End If
+            Else
+                Return False
             End If
             Return True
         Catch ex As Exception
@@ -645,10 +647,9 @@ Public Class clsDORSLBatch
                 pstrTemp = pstrTemp.Replace("[Customer]", mstrCustomer)
                 pstrTemp = pstrTemp.Replace("[Employee]", mstrEmployee)
                 pstrTemp = pstrTemp.Replace("[Batch#]", mstrBatchNum)
-                ' mstrBatchDesc is not assigned anywhere in this class, so [Batch] becomes an
-                ' empty string. [Batch#] is a different tag and is not touched by this
-                ' replace.
-                pstrTemp = pstrTemp.Replace("[Batch]", mstrBatchDesc)
+                ' [Batch] becomes the batch name loaded from the XML. [Batch#] is a different
+                ' tag and is not touched by this replace.
+                pstrTemp = pstrTemp.Replace("[Batch]", mstrBatch)
                 pstrTemp = pstrTemp.Replace("[Date]", Now.ToString)
                 ' Only [Page] is filled on this path, always with "1". [Page#] is left as
                 ' written, and carets stay in the text.
@@ -708,7 +709,7 @@ Public Class clsDORSLBatch
                     pstrTempX = pstrTempX.Replace("[Customer]", mstrCustomer)
                     pstrTempX = pstrTempX.Replace("[Employee]", mstrEmployee)
                     pstrTempX = pstrTempX.Replace("[Batch#]", mstrBatchNum)
-                    pstrTempX = pstrTempX.Replace("[Batch]", mstrBatchDesc)
+                    pstrTempX = pstrTempX.Replace("[Batch]", mstrBatch)
                     pstrTempX = pstrTempX.Replace("[Date]", Now.ToString)
                     ' [Page#] and [Page] both get the current page number. Each "^" becomes
                     ' two spaces, so one footer string can carry several segments on one line.
@@ -727,14 +728,14 @@ Public Class clsDORSLBatch
 
             Next
 
-            ' This rewrites the member field, not a copy. "...\DACLabelsRetail.pdf" with batch
-            ' 42 becomes "...\DACLabelsRetail42.pdf", and a second export on the same instance
-            ' gives "DACLabelsRetail4242.pdf". Every ".pdf" in the path is replaced.
-            mstrPDFFileName = mstrPDFFileName.Replace(".pdf", mstrBatchNum & ".pdf")
-            mobjPDF.objDoc.Save(mstrPDFFileName)
+            ' This builds a copy, not the member field. "...\DACLabelsRetail.pdf" with batch
+            ' 42 gives "...\DACLabelsRetail42.pdf", and a second export on the same instance
+            ' gives the same name. Every ".pdf" in the path is replaced.
+            Dim pstrPDFFileName As String = mstrPDFFileName.Replace(".pdf", mstrBatchNum & ".pdf")
+            mobjPDF.objDoc.Save(pstrPDFFileName)
             ' This opens the saved PDF with whatever program the shell associates with the
             ' file type.
-            System.Diagnostics.Process.Start(mstrPDFFileName)
+            System.Diagnostics.Process.Start(pstrPDFFileName)
             Return True
         Catch ex As Exception
             mstrError = ex.Message
