@@ -140,7 +140,7 @@ Public Class clsFTPUploadV5
 
     ''' <summary>
     ''' Same sequence as TestConnect, with the upload between connect and disconnect. Disconnect is
-    ''' reached only when every earlier step succeeded, because a failure throws past it.
+    ''' also attempted when the upload fails. An unlock or connect failure throws past it.
     ''' </summary>
     Public Function TestUpload(ByVal pstrPathFile As String, ByVal pstrFile As String, ByVal pstrRemoteFolder As String, ByRef pstrError As String, ByRef pstrLog As String, Optional ByVal pblnDebug As Boolean = False) As Boolean
         Try
@@ -172,6 +172,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage += "Failed to upload file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
             If DisconnectFromHost() Then
@@ -331,6 +332,7 @@ Public Class clsFTPUploadV5
                     mstrDATLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderOut.ToUpper & vbCrLf
                     mstrDATLog += mftp.LastErrorText
                     Try
+                        DisconnectFromHost()
 
                     Catch ex As Exception
 
@@ -417,9 +419,8 @@ Public Class clsFTPUploadV5
 
     ''' <summary>
     ''' The customer file is saved to the full path strCustomerPathFile, while the other DAT files
-    ''' go into strLocalImportPath under their remote names. A False from GetFile only omits the
-    ''' "downloaded" text. The function still returns True, so the caller logs a failure only when
-    ''' an exception escapes.
+    ''' go into strLocalImportPath under their remote names. A False from GetFile omits the
+    ''' "downloaded" text and makes the function return False, so the caller logs the failure.
     ''' </summary>
     Private Function DownloadCustsFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadCustsFile = False
@@ -436,7 +437,7 @@ Public Class clsFTPUploadV5
                 pstrMessage += strFile & " file downloaded."
             End If
 
-            DownloadCustsFile = True
+            DownloadCustsFile = (alreadySyncd <> 0)
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -455,7 +456,7 @@ Public Class clsFTPUploadV5
                 pstrMessage += strFile & " file downloaded. "
             End If
 
-            DownloadScansFile = True
+            DownloadScansFile = (alreadySyncd <> 0)
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -475,7 +476,7 @@ Public Class clsFTPUploadV5
                 pstrMessage += strFile & " file downloaded. "
             End If
 
-            DownloadItemsFile = True
+            DownloadItemsFile = (alreadySyncd <> 0)
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -866,15 +867,11 @@ goa:
                     Throw New Exception("")
                 Else
                     mstrDOLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
-                    ' The subfolder step sits inside this Else branch, so it runs only when a
-                    ' change to the DO folder was made. The subfolder name is strDOSRFilename
-                    ' without ".DOR" (X.DOR becomes X).
-                    Dim strFolderName As String
-                    strFolderName = objSettings.strDOSRFilename
-                    strFolderName = strFolderName.Replace(".DOR", "")
-                    blnFTP = mftp.ChangeRemoteDir(strFolderName)
                 End If
             End If
+            ' The subfolder step runs whether or not a change to the DO folder was made. The
+            ' subfolder name is strDOSRFilename without ".DOR" (X.DOR becomes X).
+            blnFTP = mftp.ChangeRemoteDir(objSettings.strDOSRFilename.Replace(".DOR", ""))
             strDir = mftp.GetCurrentRemoteDir()
             blnFTP = DownloadDOCustHistory(mstrDOLog, mftp)
             If Not blnFTP Then
@@ -1313,7 +1310,7 @@ goa:
             ' throws, so the result is False even when the history files arrived. After a ZIP
             ' download, the ZIP is left in pstrLocalPath.
             alreadySyncd = pftp.MGetFiles("S*.DOR", pstrLocalPath)
-            If alreadySyncd Then
+            If alreadySyncd > 0 Then
                 pstrMessage += "Control File downloaded: " & alreadySyncd & vbCrLf
                 DownloadDOCustomerHistory = True
             Else
@@ -1450,9 +1447,9 @@ goa:
     End Function
 
     ''' <summary>
-    ''' Assumes a connected session. pstrRemoteFolder is resolved relative to strHostDACFolder. The
-    ''' folder-change results are overwritten by PutFile, so only the upload result decides the
-    ''' return value.
+    ''' Assumes a connected session. pstrRemoteFolder is resolved relative to strHostDACFolder. A
+    ''' failed change into pstrRemoteFolder returns False without uploading. Otherwise the upload
+    ''' result decides the return value.
     ''' </summary>
     Public Function UploadFile(ByVal pstrPathFile As String, ByVal pstrFile As String, ByVal pstrRemoteFolder As String) As Boolean
         'FTP Control-
@@ -1473,6 +1470,11 @@ goa:
             End If
 
             UploadFile = mftp.ChangeRemoteDir(pstrRemoteFolder)
+            If Not UploadFile Then
+                mstrMessage += "Couldn't Change to Remote Directory: " & pstrRemoteFolder & vbCrLf
+                mstrMessageDetail = mftp.LastErrorText
+                Exit Function
+            End If
             ' PutFile takes the local path first and the remote name second.
             UploadFile = mftp.PutFile(pstrPathFile, pstrFile)
             If Not UploadFile Then
@@ -1572,8 +1574,8 @@ goa:
     End Function
 
     ''' <summary>
-    ''' The remote folder is always OUT under strHostDACFolder. Only the result of DeleteRemoteFile
-    ''' decides the return value.
+    ''' The remote folder is always OUT under strHostDACFolder. A failed change into OUT returns
+    ''' False without deleting. Otherwise the result of DeleteRemoteFile decides the return value.
     ''' </summary>
     Public Function DeleteFile(ByVal pstrFile As String) As Boolean
         'FTP Control-
@@ -1593,6 +1595,11 @@ goa:
             End If
 
             DeleteFile = mftp.ChangeRemoteDir("OUT")
+            If Not DeleteFile Then
+                mstrMessage += "Couldn't Change to Remote Directory: OUT" & vbCrLf
+                mstrMessageDetail = mftp.LastErrorText
+                Exit Function
+            End If
 
             DeleteFile = mftp.DeleteRemoteFile(pstrFile)
             If Not DeleteFile Then
