@@ -174,7 +174,7 @@ Public Class clsLANTAZOClass
     Public Function FillPH(ByVal pdr As DataRow) As Boolean
         Try
             mstrTopic = pdr(1)
-            If mstrTopic = "SC" Then
+            If mstrTopic = "IH" Then
                 mstrPHNo = pdr(3)
                 mstrProductHeading = pdr(4)
             Else
