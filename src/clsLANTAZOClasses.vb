@@ -217,6 +217,9 @@ Public Class clsLANTAZOClasses
                 If Not (InternalLoadClasses()) Then
                     Throw New Exception(mstrError)
                 End If
+                If Not (InternalLoadClassesFromFile(mstrClassPathFile)) Then
+                    Throw New Exception(mstrError)
+                End If
             End If
             Return True
 
@@ -400,7 +403,7 @@ Public Class clsLANTAZOClasses
                                             intDataLength = Val(strPHDTColumnLength(n))
                                             dr = dtProductHeadings.NewRow 'either product headings or brand
                                             isPH = True
-                                        Case "BRAND"
+                                        Case "BR"
                                             intDataLength = Val(strBrandDTColumnLength(n))
                                             dr = dtBrands.NewRow 'either product headings or brand
                                             isBrand = True
@@ -417,6 +420,7 @@ Public Class clsLANTAZOClasses
                                     Continue For
 
                                 Catch ex As Exception
+                                    If Not (isCat Or isSC Or isPC Or isPH Or isBrand) Then Continue Do
                                     strColumnData = "?"
                                     Continue For
                                 End Try
@@ -489,10 +493,9 @@ Public Class clsLANTAZOClasses
                     'add to the correct table
                     Dim j1 As String = objSettings.strCatsToExclude
                     If isCat Then
-                        ' Column 3 is checked against the exclusion setting with a substring test,
-                        ' not a list match. With "101,205", a category whose column 3 is "01" or
-                        ' "20" is also left out.
-                        If j1.IndexOf(dr(3).ToString) < 0 Then
+                        ' Column 3 is checked against the comma-separated exclusion setting as a
+                        ' list match. With "101,205", only categories "101" and "205" are left out.
+                        If Not IsExcludedCat(j1, dr(3).ToString) Then
                             dtCategories.Rows.Add(dr)
                         End If
                     Else
@@ -536,6 +539,13 @@ Public Class clsLANTAZOClasses
             Return False
         End Try
 
+    End Function
+
+    Private Function IsExcludedCat(ByVal pstrList As String, ByVal pstrCatNum As String) As Boolean
+        For Each strEntry As String In pstrList.Split(","c)
+            If strEntry.Trim <> "" AndAlso strEntry.Trim = pstrCatNum.Trim Then Return True
+        Next
+        Return False
     End Function
 
 #Region "Categories"
@@ -651,6 +661,7 @@ Public Class clsLANTAZOClasses
 
                 MyCommand.CommandText = strSQL
                 dr = MyCommand.ExecuteReader
+                Using dr
 
                 ' Its result is not checked. A column failure is only written to the log, and the
                 ' row copy below then fails and is reported through strError.
@@ -667,6 +678,7 @@ Public Class clsLANTAZOClasses
                     mdtCategories.Rows.Add(drNew)
 
                 End While
+                End Using
 
                 AddToLog(" Loaded: " & mdtCategories.Rows.Count)
 
