@@ -262,7 +262,7 @@ Public Class clsLANTAZOCustHistory
         Dim linterests As Boolean
 
         Dim intResult As Integer
-        Dim tfp As TextFieldParser
+        Dim tfp As TextFieldParser = Nothing
         Dim strSQL As String
         Dim strSQLBase As String
         Dim sConn As SQLiteCommand
@@ -441,6 +441,7 @@ Public Class clsLANTAZOCustHistory
             mstrError = ex.Message
             InternalLoadCustHistoryFromFile = False
             AddToLog("*** " & mstrError)
+            If tfp IsNot Nothing Then tfp.Dispose()
         End Try
     End Function
 
@@ -489,7 +490,7 @@ Public Class clsLANTAZOCustHistory
         Dim linterests As Boolean
 
         Dim intResult As Integer
-        Dim tfp As TextFieldParser
+        Dim tfp As TextFieldParser = Nothing
         Dim strSQL As String
         Dim strSQLBase As String
         Dim sConn As SQLiteCommand
@@ -628,6 +629,7 @@ Public Class clsLANTAZOCustHistory
             mstrError = ex.Message
             InternalLoadCustHistoryFromFile2 = False
             AddToLog("*** " & mstrError)
+            If tfp IsNot Nothing Then tfp.Dispose()
         End Try
     End Function
 
@@ -710,7 +712,7 @@ Public Class clsLANTAZOCustHistory
         InternalLoadAltCustHistoryFromFile = False  'Set the expected return value to False
 
         Dim intResult As Integer
-        Dim tfp As TextFieldParser
+        Dim tfp As TextFieldParser = Nothing
         Dim strSQL As String
         Dim strSQLBase As String
 
@@ -833,6 +835,7 @@ Public Class clsLANTAZOCustHistory
             mstrError = ex.Message
             InternalLoadAltCustHistoryFromFile = False
             AddToLog("*** " & mstrError)
+            If tfp IsNot Nothing Then tfp.Dispose()
 
         End Try
 
@@ -1228,15 +1231,15 @@ Public Class clsLANTAZOCustHistory
                     Case "Item"
                         ' H.Unit is added as a second key so that the rows for one item stay
                         ' together, in unit order.
-                        strSQL &= " ORDER BY I.Item, H.Unit "
+                        strSQL &= " ORDER BY I.Item" & If(mblnSortDesc, " DESC", "") & ", H.Unit "
                     Case "ItemNo"
-                        strSQL &= " ORDER BY H.ItemNo, H.Unit "
+                        strSQL &= " ORDER BY H.ItemNo" & If(mblnSortDesc, " DESC", "") & ", H.Unit "
                     Case Else
                         strSQL &= " ORDER BY " & QuoteSortColumn(mstrSortBy)
                 End Select
 
                 If mblnSortDesc Then
-                    mstrSortBy &= " DESC "
+                    strSQL &= " DESC "
                 End If
 
 
@@ -1297,15 +1300,15 @@ Public Class clsLANTAZOCustHistory
 
                 Select Case mstrSortBy
                     Case "Item"
-                        strSQL &= " ORDER BY I.Item, H.Unit "
+                        strSQL &= " ORDER BY I.Item" & If(mblnSortDesc, " DESC", "") & ", H.Unit "
                     Case "ItemNo"
-                        strSQL &= " ORDER BY H.ItemNo, H.Unit "
+                        strSQL &= " ORDER BY H.ItemNo" & If(mblnSortDesc, " DESC", "") & ", H.Unit "
                     Case Else
                         strSQL &= " ORDER BY " & QuoteSortColumn(mstrSortBy)
                 End Select
 
                 If mblnSortDesc Then
-                    mstrSortBy &= " DESC "
+                    strSQL &= " DESC "
                 End If
 
                 cmd.CommandText = strSQL
@@ -1457,15 +1460,15 @@ Public Class clsLANTAZOCustHistory
 
                 Select Case mstrSortBy
                     Case "Item"
-                        strSQL &= " ORDER BY I.Item, H.Unit "
+                        strSQL &= " ORDER BY I.Item" & If(mblnSortDesc, " DESC", "") & ", H.Unit "
                     Case "ItemNo"
-                        strSQL &= " ORDER BY H.ItemNo, H.Unit "
+                        strSQL &= " ORDER BY H.ItemNo" & If(mblnSortDesc, " DESC", "") & ", H.Unit "
                     Case Else
                         strSQL &= " ORDER BY " & QuoteSortColumn(mstrSortBy)
                 End Select
 
                 If mblnSortDesc Then
-                    mstrSortBy &= " DESC "
+                    strSQL &= " DESC "
                 End If
 
 
@@ -1537,15 +1540,15 @@ Public Class clsLANTAZOCustHistory
 
                 Select Case mstrSortBy
                     Case "Item"
-                        strSQL &= " ORDER BY I.Item, H.Unit "
+                        strSQL &= " ORDER BY I.Item" & If(mblnSortDesc, " DESC", "") & ", H.Unit "
                     Case "ItemNo"
-                        strSQL &= " ORDER BY H.ItemNo, H.Unit "
+                        strSQL &= " ORDER BY H.ItemNo" & If(mblnSortDesc, " DESC", "") & ", H.Unit "
                     Case Else
                         strSQL &= " ORDER BY " & QuoteSortColumn(mstrSortBy)
                 End Select
 
                 If mblnSortDesc Then
-                    mstrSortBy &= " DESC "
+                    strSQL &= " DESC "
                 End If
 
 
