@@ -229,6 +229,7 @@ Public Class clsLANTAZODeviceHistory
                         mstrHistoryDates += "," & dr.Item("EntryDt")
                     End If
                 Loop
+                dr.Close()
                 cm.Dispose()
                 cm = Nothing
             End Using
@@ -316,7 +317,7 @@ Public Class clsLANTAZODeviceHistory
                         cm.Parameters.AddWithValue("@ItemNum", rw.Item("ItemNum").ToString)
                         ' A sum over no lines is NULL, so items not ordered on that date get
                         ' DBNull instead of 0.
-                        rw.Item(32 + intDate) = cm.ExecuteScalar
+                        If mstrHistoryDates.Trim.Length > 0 Then rw.Item(32 + intDate) = cm.ExecuteScalar
                         strSQL = "Select sum(Qty) from orderlines L join orders O on (O.orderID = L.orderid) where O.custnum = @CustNum" &
                             " and O.OrderID = @OrderID and L.ItemNum = @ItemNum "   '10/16/2013
                         cm.CommandText = strSQL
