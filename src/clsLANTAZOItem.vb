@@ -405,7 +405,7 @@ Public Class clsLANTAZOItem
                 mstrPCNo = pobjSrcItem.mstrPCNo
                 mstrBrand = pobjSrcItem.mstrBrand
                 mstrPHNo = pobjSrcItem.mstrPHNo
-                mblnUseVersion2 = True
+                mblnUseVersion2 = pobjSrcItem.mblnUseVersion2
             Catch ex As Exception
                 mblnUseVersion2 = False
                 mstrQOHSSU = 0
@@ -415,7 +415,7 @@ Public Class clsLANTAZOItem
                 mstrBrand = 0
                 mstrPHNo = 0
             End Try
-            mblnNewItem = False
+            mblnNewItem = pobjSrcItem.mblnNewItem
             Return True
         Catch ex As Exception
             mstrError = ex.Message
