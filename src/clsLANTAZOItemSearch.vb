@@ -13,7 +13,7 @@ Public Class clsLANTAZOItemSearch
     ''' </summary>
     Public Sub CleanUp()
         Try
-            mdtHistory.Clear()
+            If mdtHistory IsNot objSettings.objItems.dt Then mdtHistory.Clear()
             mdtHistory = Nothing
         Catch ex As Exception
 
