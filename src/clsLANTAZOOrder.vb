@@ -625,6 +625,7 @@ Public Class clsLANTAZOOrder
                             objSettings.SaveSettings()
                         End If
                         'Now create the new order
+                        mstrOrderType = "O"
                         InternalLoadHeader(strLine)
                         statOrderIsNew += 1
                     ElseIf mstrRcdType = "I" Then
@@ -687,8 +688,8 @@ Public Class clsLANTAZOOrder
             'Create the new filename
             strReturn += mstrExportStatus
 
-            strComp = mstrCustNumber
             If mstrCustNumber = strNull Then mstrCustNumber = objSettings.strCustNo
+            strComp = mstrCustNumber
             If strComp.Trim.Length = 6 Then
                 strReturn += strComp
             Else
@@ -856,13 +857,12 @@ Public Class clsLANTAZOOrder
                     Case "Pre-book", "P"
                         'Add Pre-book to the start of the message.
                         If mstrMessage.IndexOf("SHIP ") = 0 Then
-                            'pad the string out after SHIP to the 15 characters
-                            mstrMessage = "SHIP " & mstrRoute.PadRight(6) & mstrMessage
+                            'already prefixed, leave the message as it is
                         Else
                             ' The prefix "SHIP " plus a 6-character route takes 11 of the 23
                             ' message characters, leaving 12 for the original message text. The
-                            ' result is stored back into mstrMessage, so each call adds the prefix
-                            ' again.
+                            ' result is stored back into mstrMessage, so later calls find the
+                            ' prefix and leave it.
                             mstrMessage = "SHIP " & mstrRoute.PadRight(6) & mstrMessage
                         End If
                 End Select
@@ -1319,7 +1319,7 @@ Public Class clsLANTAZOOrder
                     'Determine the dollars and the cents parts of the string
                     intDollars = Val(pstrValue.Substring(0, intDPos))
                     intLen = pstrValue.Length - 1 - intDollars.ToString.Length
-                    intCents = Val(pstrValue.Substring(intDPos + 1, intLen))
+                    intCents = Val(pstrValue.Substring(intDPos + 1, intLen).PadRight(2, "0"))
                 Else
                     ' Five digits without a point are taken as 3 dollar digits and 2 cent digits,
                     ' so "01250" splits into 012 and 50.
@@ -1336,13 +1336,13 @@ Public Class clsLANTAZOOrder
                         Else
                             'assume 3 dollars, cents
                             intDollars = Val(pstrValue.Substring(0, 3))
-                            intCents = Val(pstrValue.Substring(3, pstrValue.Length - 3))
+                            intCents = Val(pstrValue.Substring(3, pstrValue.Length - 3).PadRight(2, "0"))
                         End If
                     End If
 
                 End If
 
-                strLast = intDollars.ToString.PadLeft(3, "0") & intCents.ToString.PadRight(2, "0")
+                strLast = intDollars.ToString.PadLeft(3, "0") & intCents.ToString.PadLeft(2, "0")
             End If
 
             intLast = Val(strLast)
@@ -1519,15 +1519,15 @@ Public Class clsLANTAZOOrder
         Dim strTempfilespec As String = "OCSHPimp*.RC?"
 
         objDirectoryFiles = objDirectory.GetFiles(strTempfilespec)
-        ' Takes the name of the first entry listed in the RCV folder, whatever its type or name.
-        ' GetFileSystemInfos does not guarantee any order. An empty folder leaves the name blank.
-        For Each objFS In New DirectoryInfo(objSettings.strRCVPath).GetFileSystemInfos
+        ' Takes the name of the first OCSHPimp file found in the RCV folder.
+        ' GetFiles does not guarantee any order. If none is found the name stays blank.
+        For Each objFS In objDirectoryFiles
             strTempFilename = objFS.Name
             Exit For
         Next
         If strTempFilename = "" Then
             mstrError = "Processing was not successful. Try again."
-            Return False
+            Return ""
         End If
 
         Return strTempFilename
@@ -1542,7 +1542,10 @@ Public Class clsLANTAZOOrder
             'Create OS File in the sheets folder
             'Call function to write csv file with all the customer information.
             mstrNewFileName = objSettings.strRCVINIFilename.Replace(".INI", ".OS1")
-            WriteToFileCSV(mstrNewFileName, pdg)
+            If Not WriteToFileCSV(mstrNewFileName, pdg) Then
+                mstrMessage = mstrError
+                Return False
+            End If
 
             Return True
         Catch ex As Exception
@@ -1617,6 +1620,7 @@ Public Class clsLANTAZOOrder
             Next
         Catch ex As Exception
             mstrError = ex.Message
+            Throw
         Finally
             ' Close runs even after a write error, so a partly written file is still released.
             Try
