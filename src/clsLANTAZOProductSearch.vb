@@ -187,8 +187,9 @@ Public Class clsLANTAZOProductSearch
             End Select
 
             'Add FilterBy3 to Find
-            If mstrFilterBy3.Trim.Length > 0 AndAlso strFind.Trim.Length > 0 Then
-                strFind = strFind & " AND " & mstrFilterBy3
+            If mstrFilterBy3.Trim.Length > 0 Then
+                If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
+                strFind = strFind & mstrFilterBy3
             End If
 
             'sort by
