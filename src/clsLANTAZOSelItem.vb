@@ -150,7 +150,8 @@ Public Class clsLANTAZOSelItem
     End Property
     ''' <summary>
     ''' Reading this property has side effects. When the stored unit price is zero, it recalculates
-    ''' the price. That rewrites the price, unit price and extended strings as "N2" text.
+    ''' the price. That rewrites the price and unit price strings as "F2" text and the extended
+    ''' string as "N2" text.
     ''' </summary>
     Public Property strUP() As String
         Get
@@ -363,8 +364,8 @@ Public Class clsLANTAZOSelItem
             Else
                 sngExtndPrice = intQty * sngUP
             End If
-            mstrPrice = sngPrice.ToString("N2")
-            mstrUP = sngUP.ToString("N2")
+            mstrPrice = sngPrice.ToString("F2", Globalization.CultureInfo.InvariantCulture)
+            mstrUP = sngUP.ToString("F2", Globalization.CultureInfo.InvariantCulture)
             mstrExtended = sngExtndPrice.ToString("N2")
             Return True
         Catch ex As Exception
