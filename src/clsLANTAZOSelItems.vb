@@ -295,6 +295,7 @@ Public Class clsLANTAZOSelItems
                     datRow.Delete()
                 End If
                 datRow.Delete()
+                mdtItems.AcceptChanges()
             Catch ex As Exception
                 ' do nothing
             End Try
@@ -509,7 +510,7 @@ Public Class clsLANTAZOSelItems
                 If datRow Is Nothing Then
                     Throw New Exception("not found")
                 End If
-            Else
+            End If
                 ' Adds to the existing quantity. 2 on the line plus 3 gives 5, and at a regular
                 ' price of 1.20 the extended amount becomes "6.00".
                 datRow(enumDTColumns.inteColQty) = Val(datRow(enumDTColumns.inteColQty)) + Val(pstrQty)
@@ -521,7 +522,6 @@ Public Class clsLANTAZOSelItems
                 End If
                 datRow(enumDTColumns.inteColExtended) = sngNewExtended.ToString("N2")
 
-            End If
             ' AcceptChanges commits the edits and removes rows marked deleted, so they no longer
             ' count in Rows.
             mdtItems.AcceptChanges()
@@ -682,7 +682,11 @@ Public Class clsLANTAZOSelItems
                 objRow(enumDTColumns.inteColUM) = getUM(CStr(aryKey(1)), CStr(Val(aryKey(2))))
                 objRow(enumDTColumns.inteColPrice) = Val(pstrPrice)
                 objRow(enumDTColumns.inteColUP) = getRegularPrice(mstrCustNum.Trim & "," & aryKey(1).Trim, aryKey(2))
-                objRow(enumDTColumns.inteColExtended) = getExtendedPrice(pstrQty, CStr(objRow(enumDTColumns.inteColUP)))
+                If Val(pstrPrice) > 0 Then
+                    objRow(enumDTColumns.inteColExtended) = getExtendedPrice(pstrQty, CStr(Val(pstrPrice)))
+                Else
+                    objRow(enumDTColumns.inteColExtended) = getExtendedPrice(pstrQty, CStr(objRow(enumDTColumns.inteColUP)))
+                End If
                 objRow(enumDTColumns.inteColCR) = pstrCR
                 objRow(enumDTColumns.inteColItemDesc) = strReason
                 mdtItems.Rows.Add(objRow)
@@ -722,7 +726,7 @@ Public Class clsLANTAZOSelItems
             msngTotalOrder = 0
             Dim intCounter As Integer
             For intCounter = 0 To mdtItems.Rows.Count - 1
-                msngTotalOrder += Val(mdtItems.Rows(intCounter).Item(enumDTColumns.inteColExtended).ToString)
+                msngTotalOrder += Val(mdtItems.Rows(intCounter).Item(enumDTColumns.inteColExtended).ToString.Replace(",", ""))
             Next intCounter
             Return msngTotalOrder
         Catch ex As Exception
@@ -754,7 +758,7 @@ Public Class clsLANTAZOSelItems
         End Try
         Try
             ' set the key
-            Dim aryKey(3) As DataColumn
+            Dim aryKey(2) As DataColumn
             aryKey(0) = mdtItems.Columns(enumDTColumns.inteColWhseCd)
             aryKey(1) = mdtItems.Columns(enumDTColumns.inteColItem)
             aryKey(2) = mdtItems.Columns(enumDTColumns.inteColUnit)
@@ -832,7 +836,7 @@ Public Class clsLANTAZOSelItems
         End Try
         Try
             ' set the key
-            Dim aryKey(3) As DataColumn
+            Dim aryKey(2) As DataColumn
             aryKey(0) = mdtItems.Columns(enumDTColumns.inteColWhseCd)
             aryKey(1) = mdtItems.Columns(enumDTColumns.inteColItem)
             aryKey(2) = mdtItems.Columns(enumDTColumns.inteColUnit)
