@@ -164,7 +164,7 @@ Partial Public Class clsLANTAZOSettings
             Dim i As Integer = pstrPathFilename.LastIndexOf(IO.Path.DirectorySeparatorChar)
             Dim strPath As String = pstrPathFilename.Substring(0, i)
 
-            ' A failure to create the folder is swallowed, so the method still returns True.
+            ' A failure to create the folder is passed to the outer handler, so the method returns False.
             Try
                 If Directory.Exists(strPath) Then
                     'do nothing
@@ -172,7 +172,7 @@ Partial Public Class clsLANTAZOSettings
                     Directory.CreateDirectory(strPath)
                 End If
             Catch ex As Exception
-                'do nothing
+                Throw
             End Try
 
             If File.Exists(pstrPathFilename) Then
