@@ -242,17 +242,18 @@ Partial Public Class clsLANTAZOSettings
         'Returns:   True/False if cbo is loaded.
         'Date: 03/28/2011.
         Dim intCtr As Integer
+        Dim intSavedMode As Integer = intModeIndex
         Try
             mstrMessage = ""
 
             pcbo.Items.Clear()
             For intCtr = 0 To 2
                 ' strMode reads intModeIndex, so the loop sets it for each item. After the
-                ' loop intModeIndex stays at 2, and the mode held before the call is not
-                ' restored.
+                ' loop intModeIndex is set back to the mode held before the call.
                 intModeIndex = intCtr
                 pcbo.Items.Add(strMode)
             Next
+            intModeIndex = intSavedMode
             mstrMessage = "CBO loaded."
             Return True
         Catch excep As Exception
