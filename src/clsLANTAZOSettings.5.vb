@@ -33,6 +33,8 @@ Partial Public Class clsLANTAZOSettings
             End If
             If LoadRegistryValue(mstrRegNmMode, strTemp, strMode, mstrError) = False Then
                 Throw New Exception(mstrError)
+            Else
+                If strTemp <> "" Then mstrMode = strTemp
             End If
 
             If LoadRegistryValue(mstrRegNmSlsmnNo, strTemp, mstrSlsmnNo, mstrError) = False Then
