@@ -239,10 +239,11 @@ Partial Public Class clsLANTAZOSettings
             If IO.File.Exists(pstrPathFile) Then
                 'read the Host.ini file
                 If InternalLoadFromFile(pstrPathFile) Then
-                    ' The file is deleted only when loading reports True. Loading returns True
-                    ' whenever the file could be opened, even if reading stopped early on an
-                    ' error. So a partly read file is deleted too, and its remaining settings are
-                    ' not imported.
+                    ' The file is deleted only when loading reports True. Loading returns False
+                    ' when a line throws while being imported, so that file is kept; a line whose
+                    ' handler reports False is skipped. It still returns True if reading itself
+                    ' stopped early on a read error, so such a partly read file is deleted and its
+                    ' remaining settings are not imported.
                     IO.File.Delete(pstrPathFile)
                     Return True
                 Else
@@ -339,9 +340,10 @@ Partial Public Class clsLANTAZOSettings
                         End Select
                     Catch ex As Exception
                         ' An exception from any one line ends the whole read. Settings already
-                        ' applied from earlier lines stay set in memory. The method still returns
-                        ' True, because this catch does not record an error.
-                        Exit Do
+                        ' applied from earlier lines stay set in memory. The error is recorded
+                        ' and the method returns False.
+                        mstrError = "InternalLoadFromFile-" & ex.Message
+                        Return False
                     End Try
                 Loop
             Catch ex As Exception
