@@ -36,6 +36,7 @@ Partial Public Class clsLANTAZOSettings
                     If SetRegistryValueWithEncryption(mstrRegNmMode, strValue, mstrError) = False Then
                         Throw New Exception(mstrError)
                     End If
+                    mstrMode = strValue
                 Case "ModeIndex"
                     If SetRegistryValueWithEncryption(mstrRegNmModeIndex, strValue, mstrError) = False Then
                         Throw New Exception(mstrError)
