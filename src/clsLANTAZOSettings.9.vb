@@ -207,7 +207,7 @@ Partial Public Class clsLANTAZOSettings
             If LoadRegistryValue("MultItemAdd", strError, mstrMultItemAdd, mstrError) = False Then Throw New Exception(mstrError)
             'Set to default (strError = "") if absent in registry
             If strError <> "" Then
-                mstrMultItemAdd = "False"
+                mstrMultItemAdd = strError
             End If
 
             'Success
@@ -296,7 +296,9 @@ Partial Public Class clsLANTAZOSettings
             If LoadRegistryValue("LastOrderNumber", strError, mintLastOrderNumber, mstrError) = False Then Throw New Exception(mstrError)
 
             'Use the value loaded from the registry
-            mintLastOrderNumber = strError
+            If strError <> "" Then
+                mintLastOrderNumber = strError
+            End If
 
             'Success
             mstrMessage = "Settings loaded."
