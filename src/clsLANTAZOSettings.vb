@@ -333,8 +333,9 @@ Partial Public Class clsLANTAZOSettings
         Dim blnReturn As Boolean = False
 
         Try
-            ' A database failure is logged and kept in strError, but it does not stop the registry
-            ' load below.
+            ' A database failure is logged and kept in strError. The registry load below still
+            ' runs, but LoadAllSettings then returns False.
+            Dim blnDatabaseOK As Boolean = True
             Try
                 ' This local variable hides the objDatabase property. The initialized instance is
                 ' dropped after this block, and mobjDatabase is left as it was.
@@ -346,13 +347,12 @@ Partial Public Class clsLANTAZOSettings
             Catch ex As Exception
                 mstrError = "***: " & ex.Message
                 AddToLog(mstrError)
+                blnDatabaseOK = False
             End Try
 
-            ' The result is not checked here. LoadAllSettings still returns True when a registry
-            ' step fails, and the reason is left in strError.
-            InternalLoadFromRegistry()
-
-            blnReturn = True
+            ' LoadAllSettings returns False when a registry step fails, and the reason is left
+            ' in strError.
+            blnReturn = InternalLoadFromRegistry() And blnDatabaseOK
 
         Catch e As Exception
             blnReturn = False
