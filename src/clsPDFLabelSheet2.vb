@@ -303,6 +303,7 @@ Partial Public Class clsPDFLabelSheet2
 
         Dim strSQL As String
         Dim lngRecsReturned As Integer = 0
+        Dim blnRowFailed As Boolean = False
         Dim cnnDB As SQLiteConnection
         Dim rdoData As SQLiteDataReader
 
@@ -329,8 +330,8 @@ Partial Public Class clsPDFLabelSheet2
                     '  database into the object
 
                     Try
-                        ' The row is counted before its fields are read, so a row that fails
-                        ' part way still counts toward the one-row test.
+                        ' The row is counted before its fields are read. A row that fails part
+                        ' way makes the load return False.
                         lngRecsReturned = lngRecsReturned + 1
 
                         ' Load all properties
@@ -357,6 +358,7 @@ Partial Public Class clsPDFLabelSheet2
                         mblnPrintPageMargin = rdoData.Item("ShowPageMargin")
                     Catch ex As Exception
                         strError = ex.Message
+                        blnRowFailed = True
                     End Try
 
                 Loop
@@ -369,7 +371,7 @@ Partial Public Class clsPDFLabelSheet2
                 If Not cnnDB Is Nothing Then cnnDB.Dispose()
             End Try
 
-            If lngRecsReturned = 1 Then
+            If lngRecsReturned = 1 AndAlso Not blnRowFailed Then
                 '------------------------------------------
                 ' Successful - 1 row loaded
                 '------------------------------------------
@@ -442,7 +444,9 @@ Partial Public Class clsPDFLabelSheet2
             intPgHeight = Me.sngPgHeightPixels
             bmpPage = New Bitmap(intPgWidth, intPgHeight)
             grPage = Graphics.FromImage(bmpPage)
-            grPage.FillRectangle(New SolidBrush(Color.Bisque), intPgLeft, intPgTop, intPgWidth, intPgHeight)
+            Using brBisque As New SolidBrush(Color.Bisque)
+                grPage.FillRectangle(brBisque, intPgLeft, intPgTop, intPgWidth, intPgHeight)
+            End Using
             pnBlackOutline = New Pen(Color.Black, 1)
 
             ' Draw the Page edge
@@ -517,6 +521,11 @@ Partial Public Class clsPDFLabelSheet2
             strError = ex.Message
             Return strImgFile
 
+        Finally
+            If Not fntPrintfont Is Nothing Then fntPrintfont.Dispose()
+            If Not pnBlackOutline Is Nothing Then pnBlackOutline.Dispose()
+            If Not grPage Is Nothing Then grPage.Dispose()
+            If Not bmpPage Is Nothing Then bmpPage.Dispose()
         End Try
 
     End Function
