@@ -325,12 +325,12 @@ Public Class clsPDFReport2
 
     Public ReadOnly Property sngIndexCol1() As Single
         Get
-            sngIndexCol1 = Me.mintIndexCol1
+            sngIndexCol1 = Me.mintIndexCol1 * msngDPI
         End Get
     End Property
     Public ReadOnly Property sngIndexColWidth1() As Single
         Get
-            sngIndexColWidth1 = (Me.mintIndexCol2 - Me.mintIndexCol1)
+            sngIndexColWidth1 = (Me.mintIndexCol2 - Me.mintIndexCol1) * msngDPI
         End Get
     End Property
 
@@ -341,7 +341,7 @@ Public Class clsPDFReport2
     End Property
     Public ReadOnly Property sngIndexColWidth2() As Single
         Get
-            ' Column stops 2 to 5 are whole inches converted to points. Widths are differences of
+            ' Column stops 1 to 5 are whole inches converted to points. Widths are differences of
             ' consecutive stops, so the stops must increase: col2 = 2 and col3 = 4 give 144
             ' points.
             sngIndexColWidth2 = (Me.mintIndexCol3 - Me.mintIndexCol2) * msngDPI
@@ -625,10 +625,10 @@ Public Class clsPDFReport2
         Try
             Dim rc As RectangleF
             rc = objDoc.PageRectangle
-            rc.Y = rc.Bottom
+            rc.Y = rc.Height - 10
             ' Drawn only when blnFooterPageOf is True; otherwise this returns True without
             ' drawing.
-            If blnFooterPageOf Then Me.RenderParagraph(strFooterPageOf, mobjFontFooter, rc, rc)
+            If blnFooterPageOf Then Me.RenderParagraph(String.Format(strFooterPageOf, objDoc.CurrentPage + 1, objDoc.Pages.Count), mobjFontFooter, rc, rc)
             PrintFooter = True
         Catch ex As Exception
             mstrError = ex.Message
@@ -760,9 +760,10 @@ Public Class clsPDFReport2
             ' Same box rule as PrintLogo: the logo offsets and size apply to any file drawn here.
             ' PrintGraphicFromFileNew uses the given box instead.
             Dim rcW As New RectangleF(psngX + msngLogoX, psngY + msngLogoY, msngLogoW, msngLogoH)
-            Dim objImage = Image.FromFile(pstrFile)
+            Using objImage = Image.FromFile(pstrFile)
 
-            Me.objDoc.DrawImage(objImage, rcW, ContentAlignment.MiddleCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+                Me.objDoc.DrawImage(objImage, rcW, ContentAlignment.MiddleCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+            End Using
             PrintGraphicFromFile = True
         Catch ex As Exception
             mstrError = "PrintGraphic: " & ex.Message
@@ -773,9 +774,10 @@ Public Class clsPDFReport2
     Public Function PrintGraphicFromFileNew(ByVal pstrFile As String, ByVal psngX As Single, ByVal psngY As Single, ByVal psngW As Single, ByVal psngH As Single) As Object
         Try
             Dim rcW As New RectangleF(psngX, psngY, psngW, psngH)
-            Dim objImage = Image.FromFile(pstrFile)
+            Using objImage = Image.FromFile(pstrFile)
 
-            Me.objDoc.DrawImage(objImage, rcW, ContentAlignment.MiddleCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+                Me.objDoc.DrawImage(objImage, rcW, ContentAlignment.MiddleCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+            End Using
             PrintGraphicFromFileNew = True
         Catch ex As Exception
             mstrError = "PrintGraphicFromFileNew: " & ex.Message
@@ -1371,6 +1373,7 @@ Public Class clsPDFReport2
             ' A non-digit character throws inside EANtoBinary and ends here as False with
             ' mstrError set.
             sti = Me.EANtoBinary(pstrBC)
+            If sti.Length = 0 Then Throw New Exception("EAN13 needs to be 13 digits: " & pstrBC & ".")
 
             X = psngX
 
@@ -1792,7 +1795,7 @@ Public Class clsPDFReport2
                             objDoc.DrawLine(objPen, sngX, lngBCY1, sngX, lngBCY1 + lngBCH1)
                         End If
                         sngX = sngX + 1
-                        If sngX > lngBCW1 Then
+                        If sngX - lngBCX1 > lngBCW1 Then
                             Me.mstrError = "Barcode may not fit on the label"
                         End If
                     Next
@@ -2020,9 +2023,11 @@ Public Class clsPDFReport2
             objBMP.Dispose()
             Return pstrFilename
         Catch ex As Exception
-            ' On failure the requested name is still returned, so the result alone does not show
-            ' whether a file was written.
-            Return pstrFilename
+            ' On failure an empty string is returned and mstrError holds the message.
+            If objGraphics IsNot Nothing Then objGraphics.Dispose()
+            If objBMP IsNot Nothing Then objBMP.Dispose()
+            mstrError = ex.Message
+            Return ""
         End Try
     End Function
 
