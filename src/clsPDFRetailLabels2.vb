@@ -917,10 +917,11 @@ Public Class clsPDFRetailLabels2
                             End If
                     End Select
 
-                    Dim lobjFont As Font = New Font(lstrFont, lsngSize)
-                    If (lstrText.Trim.Length > 0) Then
-                        mobjPDF.PrintText(lstrText, lobjFont, lstrColor, lsngX, lsngY, lsngWidth, lsngHeight, lstrAlign)
-                    End If
+                    Using lobjFont As Font = New Font(lstrFont, lsngSize)
+                        If (lstrText.Trim.Length > 0) Then
+                            mobjPDF.PrintText(lstrText, lobjFont, lstrColor, lsngX, lsngY, lsngWidth, lsngHeight, lstrAlign)
+                        End If
+                    End Using
             End Select
 
             Return (True)
