@@ -51,7 +51,7 @@ Public Class clsSELTAVOFile
             ' it reaches the caller.
             datModified = CDate(strModified)
             'Compare only last modified DATE with today's date
-            If datModified = Today.Date Then
+            If datModified.Date = Today.Date Then
                 blnIsCurrent = True
             Else
                 blnIsCurrent = False
