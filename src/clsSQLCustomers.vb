@@ -228,6 +228,7 @@ Public Class clsSQLCustomers
 
                 cmd.CommandText = strSQL
                 rdr = cmd.ExecuteReader
+                Using rdr
                 ' Columns are added by name with no type, so every value here is copied in as a
                 ' string, unlike LoadCustomers.
                 LoadColumns(strColumnNames)
@@ -240,6 +241,7 @@ Public Class clsSQLCustomers
                     Next
                     mdt.Rows.Add(dr)
                 End While
+                End Using
                 AddToLog(" Loaded: " & mdt.Rows.Count)
                 cmd.Dispose()
                 cmd = Nothing
