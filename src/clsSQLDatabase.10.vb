@@ -313,7 +313,7 @@ Partial Public Class clsSQLDatabase
     Private Function InternalLoadItemsFromFile(ByVal pstrPathFile As String) As Boolean
         Dim blnSuccess As Boolean = False
         ' CHANGED FOR SQLITE
-        Dim objStreamReader As IO.StreamReader
+        Dim objStreamReader As IO.StreamReader = Nothing
         Dim strSQLHead As String = ""
         Dim strSQL As String = ""
         Dim lngRows As Integer = 0
@@ -573,6 +573,7 @@ Partial Public Class clsSQLDatabase
                         trans.Commit()
                     Catch ex As Exception
                         mstrError = ex.Message
+                        Throw
                     Finally
 
                     End Try
@@ -594,6 +595,7 @@ Partial Public Class clsSQLDatabase
         Catch ex As Exception
             mstrError = ex.Message
             blnSuccess = False
+            If objStreamReader IsNot Nothing Then objStreamReader.Dispose()
             AddToLog("*** " & mstrError)
         End Try
 
