@@ -5,7 +5,8 @@ Partial Public Class clsSQLDatabase
     ''' <summary>
     ''' Loads one SCANS row per non-blank fixed-width line, using the widths in
     ''' strSDTColumnLength(0) to (5), all inside one transaction. A row that fails to insert is
-    ''' logged and skipped; False comes back only when the file or the connection cannot be opened.
+    ''' counted as a problem and skipped; False comes back only when the file or the connection
+    ''' cannot be opened.
     ''' </summary>
     Private Function InternalLoadScansFromFile(ByVal pstrPathFile As String) As Boolean
         Dim rc As Boolean = False
@@ -18,7 +19,7 @@ Partial Public Class clsSQLDatabase
         Dim strSQL As String
         Dim strItemNum As String
         Dim strUPC As String
-        Dim tr As StreamReader
+        Dim tr As StreamReader = Nothing
 
         Try
             strSQLFields = ""
@@ -128,8 +129,8 @@ Partial Public Class clsSQLDatabase
                                     mintScanLines += 1
                                 Catch ex As Exception
                                     mstrError = ex.Message
-                                    mintProblemCustLines += 1
-                                    mstrProblemCustLines &= "*** " & strUPC & "-" & strItemNum & " " & vbCrLf
+                                    mintProblemScanLines += 1
+                                    mstrProblemScanLines &= "*** " & strUPC & "-" & strItemNum & " " & vbCrLf
                                 End Try
                             End If
                         Loop
@@ -156,6 +157,7 @@ Partial Public Class clsSQLDatabase
             rc = True
         Catch ex As Exception
             mstrError = ex.Message
+            If tr IsNot Nothing Then tr.Dispose()
             rc = False
             AddToLog("*** " & mstrError)
         End Try
@@ -397,7 +399,7 @@ Partial Public Class clsSQLDatabase
         Dim strSQL As String
         Dim strCustNum As String
         Dim strCustName As String
-        Dim tr As StreamReader
+        Dim tr As StreamReader = Nothing
 
         Try
             strSQLFields = ""
@@ -548,6 +550,7 @@ Partial Public Class clsSQLDatabase
             rc = True
         Catch ex As Exception
             mstrError = ex.Message
+            If tr IsNot Nothing Then tr.Dispose()
             rc = False
             AddToLog("*** " & mstrError)
         End Try
@@ -708,7 +711,7 @@ Partial Public Class clsSQLDatabase
     Private Function InternalLoadPricesFromFile(ByVal pstrPathFile As String) As Boolean
         Dim rc As Boolean = False
         Dim intCount As Integer
-        Dim fpPrices As FileIO.TextFieldParser
+        Dim fpPrices As FileIO.TextFieldParser = Nothing
         Dim strSQLFields As String
         Dim strSQLValues As String
         Dim arrFields() As String
@@ -820,6 +823,7 @@ Partial Public Class clsSQLDatabase
             rc = True
         Catch ex As Exception
             mstrError = ex.Message
+            If fpPrices IsNot Nothing Then fpPrices.Dispose()
             rc = False
             AddToLog("*** " & mstrError)
         End Try
