@@ -379,8 +379,8 @@ Partial Public Class clsSQLDatabase
                                         ' problem item lines; the loop then goes on.
                                         Throw New Exception(mstrError)
                                     Else
-                                        mintProblemHotListLines += 1
-                                        mstrProblemHotListLines = mstrProblemHotListLines & "*** " & currentRow(0).ToString & "-" & currentRow(1).ToString & " " & vbNewLine
+                                        mintProblemHotListItemLines += 1
+                                        mstrProblemHotListItemLines = mstrProblemHotListItemLines & "*** " & currentRow(0).ToString & "-" & currentRow(7).ToString & " " & vbNewLine
                                     End If
                                 End Try
 
