@@ -20,7 +20,7 @@ Partial Public Class clsSQLDatabase
         Dim strSQL2 As String
         Try
 
-            Dim objFile2 As New FileIO.TextFieldParser(pstrPathFile)
+            Using objFile2 As New FileIO.TextFieldParser(pstrPathFile)
 
             Dim intRet As Integer
             Dim SKU As Integer
@@ -130,6 +130,7 @@ Partial Public Class clsSQLDatabase
 
                 objFile2.Dispose()
 
+            End Using
             End Using
             Return True
         Catch ex As Exception
