@@ -360,18 +360,18 @@ Partial Public Class clsSQLDatabase
                             ' No token here is a prefix of another, so the order of these replaces
                             ' does not matter. A new token must keep that rule. For example, ":P"
                             ' would also match ":PH", ":PW" and the other page tokens.
-                            strSQL = strSQL.Replace(":PH", pobj.sngPgHeight)
-                            strSQL = strSQL.Replace(":PW", pobj.sngPgWidth)
-                            strSQL = strSQL.Replace(":PT", pobj.sngMarTop)
-                            strSQL = strSQL.Replace(":PB", pobj.sngMarBottom)
-                            strSQL = strSQL.Replace(":PL", pobj.sngMarLeft)
-                            strSQL = strSQL.Replace(":PR", pobj.sngMarRight)
+                            strSQL = strSQL.Replace(":PH", pobj.sngPgHeight.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            strSQL = strSQL.Replace(":PW", pobj.sngPgWidth.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            strSQL = strSQL.Replace(":PT", pobj.sngMarTop.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            strSQL = strSQL.Replace(":PB", pobj.sngMarBottom.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            strSQL = strSQL.Replace(":PL", pobj.sngMarLeft.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            strSQL = strSQL.Replace(":PR", pobj.sngMarRight.ToString(System.Globalization.CultureInfo.InvariantCulture))
                             strSQL = strSQL.Replace(":ROWS", pobj.intRows)
                             strSQL = strSQL.Replace(":COLS", pobj.intCols)
-                            strSQL = strSQL.Replace(":LW", pobj.sngLabWidth)
-                            strSQL = strSQL.Replace(":LH", pobj.sngLabHeight)
-                            strSQL = strSQL.Replace(":CS", pobj.sngColSpace)
-                            strSQL = strSQL.Replace(":RS", pobj.sngRowSpace)
+                            strSQL = strSQL.Replace(":LW", pobj.sngLabWidth.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            strSQL = strSQL.Replace(":LH", pobj.sngLabHeight.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            strSQL = strSQL.Replace(":CS", pobj.sngColSpace.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            strSQL = strSQL.Replace(":RS", pobj.sngRowSpace.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
                             cmdSQL.CommandText = strSQL
                             X = cmdSQL.ExecuteNonQuery
@@ -634,6 +634,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         sqlTransaction.Rollback()
+                        Throw
                     Finally
 
                     End Try
