@@ -195,6 +195,7 @@ Partial Public Class clsSQLDatabase
                         ' Commit comes only after every field row is in, so a failed insert also
                         ' undoes the LabelVersions row and no version is left without fields.
                         myTrans.Commit()
+                        ReturnValue = True
 
                     Catch ex As Exception
                         ' An insert failure keeps its message in mstrError and rolls back every
@@ -211,8 +212,6 @@ Partial Public Class clsSQLDatabase
                 mycommand = Nothing
 
             End Using
-
-            ReturnValue = True
 
         Catch ex As Exception
             ' Reached when opening the connection or starting the transaction fails; the method
@@ -375,6 +374,7 @@ Partial Public Class clsSQLDatabase
                         ' Commit comes only after all five field rows are in, so any failure also
                         ' undoes the LabelVersions row.
                         myTrans.Commit()
+                        ReturnValue = True
 
                     Catch ex As Exception
                         ' An insert failure keeps its message in mstrError and rolls back every
@@ -390,8 +390,6 @@ Partial Public Class clsSQLDatabase
                 mycommand = Nothing
 
             End Using
-
-            ReturnValue = True
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -584,6 +582,7 @@ Partial Public Class clsSQLDatabase
                         ' Commit comes only after all seven field rows are in, so any failure also
                         ' undoes the LabelVersions row.
                         myTrans.Commit()
+                        ReturnValue = True
 
                     Catch ex As Exception
                         ' An insert failure keeps its message in mstrError and rolls back every
@@ -599,8 +598,6 @@ Partial Public Class clsSQLDatabase
                 mycommand = Nothing
 
             End Using
-
-            ReturnValue = True
 
         Catch ex As Exception
             mstrError = ex.Message
