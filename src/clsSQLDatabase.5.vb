@@ -213,6 +213,7 @@ Partial Public Class clsSQLDatabase
                         ' Commit is reached only after all eight field inserts have succeeded. Any
                         ' exception before it jumps to the rollback.
                         sqlTran.Commit()
+                        AddRSLVersion6 = True
 
                     Catch ex As Exception
                         Me.mstrError = ex.Message
@@ -227,8 +228,6 @@ Partial Public Class clsSQLDatabase
                 cmdCustomer.Dispose()
                 cmdCustomer = Nothing
             End Using
-
-            AddRSLVersion6 = True
 
 
         Catch ex As Exception
@@ -411,6 +410,7 @@ Partial Public Class clsSQLDatabase
 
                         ' Commit is reached only after all seven field inserts have succeeded.
                         sqlTran.Commit()
+                        AddRSLVersion7 = True
 
                     Catch ex As Exception
                         Me.mstrError = ex.Message
@@ -423,8 +423,6 @@ Partial Public Class clsSQLDatabase
                 cmdCustomer.Dispose()
                 cmdCustomer = Nothing
             End Using
-
-            AddRSLVersion7 = True
 
         Catch ex As Exception
             Me.mstrError = ex.Message
@@ -591,6 +589,7 @@ Partial Public Class clsSQLDatabase
 
                         ' Commit is reached only after all six field inserts have succeeded.
                         sqlTran.Commit()
+                        AddRSLVersion8 = True
 
                     Catch ex As Exception
                         Me.mstrError = ex.Message
@@ -606,8 +605,6 @@ Partial Public Class clsSQLDatabase
                 cmdCustomer.Dispose()
                 cmdCustomer = Nothing
             End Using
-
-            AddRSLVersion8 = True
 
         Catch ex As Exception
             Me.mstrError = ex.Message
