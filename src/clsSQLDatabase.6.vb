@@ -181,10 +181,11 @@ Partial Public Class clsSQLDatabase
 
                         dbTrans.Commit()
                     Catch ex As Exception
-                        ' The message is kept in mstrError for the caller, but this failure is not
-                        ' passed to AddToLog.
+                        ' The message is kept in mstrError for the caller, and the failure is
+                        ' passed on to the outer Catch, which logs it.
                         mstrError = ex.Message
                         dbTrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 dbTrans.Dispose()
@@ -196,8 +197,8 @@ Partial Public Class clsSQLDatabase
             blnReturn = True
 
         Catch ex As Exception
-            ' This catches failures outside the inner Try, such as opening the connection or
-            ' starting the transaction. They are logged and the method returns False.
+            ' This catches failures such as opening the connection or starting the transaction,
+            ' and inner failures passed on after rollback. They are logged and the method returns False.
             mstrError = ex.Message
             AddToLog(" *** : AddRSLVersion9 " & mstrError)
             blnReturn = False
@@ -367,6 +368,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         dbTrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 dbTrans.Dispose()
@@ -519,6 +521,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         dbTrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 dbTrans.Dispose()
