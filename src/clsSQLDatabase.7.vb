@@ -247,6 +247,8 @@ Partial Public Class clsSQLDatabase
                         ' transaction, including the LabelVersions row.
                         mstrError = ex.Message
                         trans.Rollback()
+                        AddToLog(" *** : AddRSLVersion1 " & mstrError)
+                        Return False
                     End Try
                 End Using
 
@@ -495,6 +497,8 @@ Partial Public Class clsSQLDatabase
                         ' transaction, including the LabelVersions row.
                         mstrError = ex.Message
                         trans.Rollback()
+                        AddToLog(" *** : AddRSLVersion1 " & mstrError)
+                        Return False
                     End Try
                 End Using
 
@@ -792,6 +796,8 @@ Partial Public Class clsSQLDatabase
                         ' transaction, including the LabelVersions row.
                         mstrError = ex.Message
                         trans.Rollback()
+                        AddToLog(" *** : AddRSLVersion1 " & mstrError)
+                        Return False
                     End Try
                 End Using
 
