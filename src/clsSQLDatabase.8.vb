@@ -228,6 +228,7 @@ Partial Public Class clsSQLDatabase
                         mstrError = ex.Message
                         'This will undo the transaction
                         mySQLTrans.Rollback()
+                        Throw
                     End Try
 
                 End Using
@@ -433,6 +434,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             AddToLog(" *** : Couldn't create data table :" & mstrError)
             blnReturn = False
+            Return blnReturn
         End Try
 
         blnReturn = True
@@ -494,10 +496,10 @@ Partial Public Class clsSQLDatabase
             ' Each loader opens and scans the whole file on its own and keeps only its own class
             ' type. CLASSES must already exist; ClearClasses creates it.
             blnReturn = InternalLoadCatsFromFile(pstrPathFile)
-            blnReturn = InternalLoadSCsFromFile(pstrPathFile)
-            blnReturn = InternalLoadPCsFromFile(pstrPathFile)
-            blnReturn = InternalLoadBRsFromFile(pstrPathFile)
-            blnReturn = InternalLoadPHsFromFile(pstrPathFile)
+            blnReturn = InternalLoadSCsFromFile(pstrPathFile) And blnReturn
+            blnReturn = InternalLoadPCsFromFile(pstrPathFile) And blnReturn
+            blnReturn = InternalLoadBRsFromFile(pstrPathFile) And blnReturn
+            blnReturn = InternalLoadPHsFromFile(pstrPathFile) And blnReturn
 
 
             'Now build indexes 
@@ -531,7 +533,7 @@ Partial Public Class clsSQLDatabase
         ' the number is 2 characters and the name is 70-104. mintClassLines and
         ' mintProblemClassLines are added to here but not reset.
         Dim blnReturn As Boolean = False
-        Dim inFile As IO.StreamReader
+        Dim inFile As IO.StreamReader = Nothing
         Dim strLine As String
         Dim intResults As Integer = 0
 
@@ -643,6 +645,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnReturn = False
             AddToLog("*** " & mstrError)
+            If inFile IsNot Nothing Then inFile.Close()
 
         End Try
 
@@ -656,7 +659,7 @@ Partial Public Class clsSQLDatabase
         ' 73-107. Unlike IC and PC, each statement runs as its own command with no enclosing
         ' transaction. A bad line is logged with its SQL text, and the remaining lines still run.
         Dim blnReturn As Boolean = False
-        Dim inFile As IO.StreamReader
+        Dim inFile As IO.StreamReader = Nothing
         Dim strLine As String
         Dim intResults As Integer = 0
 
@@ -730,6 +733,7 @@ Partial Public Class clsSQLDatabase
 
                 ' The last split element follows the final line break and holds no statement.
                 For Each str In lines
+                    If str.Trim.Length = 0 Then Continue For
                     mySQLComm = mySQLConn.CreateCommand
 
                     Using mySQLComm
@@ -756,6 +760,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnReturn = False
             AddToLog("*** " & mstrError)
+            If inFile IsNot Nothing Then inFile.Close()
 
         End Try
 
@@ -769,7 +774,7 @@ Partial Public Class clsSQLDatabase
     ''' </summary>
     Private Function InternalLoadPCsFromFile(ByVal pstrPathFile As String) As Boolean
         Dim blnReturn As Boolean = False
-        Dim inFile As IO.StreamReader
+        Dim inFile As IO.StreamReader = Nothing
         Dim strLine As String
         Dim intResults As Integer = 0
 
@@ -869,6 +874,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnReturn = False
             AddToLog("*** " & mstrError)
+            If inFile IsNot Nothing Then inFile.Close()
 
         End Try
 
