@@ -11,7 +11,7 @@ Partial Public Class clsSQLDatabase
     ''' </summary>
     Private Function InternalLoadBRsFromFile(pstrPathFile As String) As Boolean
         Dim blnResult As Boolean = False
-        Dim objFile As StreamReader
+        Dim objFile As StreamReader = Nothing
         Dim lngLines As Integer = 0
         Dim strLine As String = ""
         Dim strInsertCheckProductBaseString As String = "INSERT INTO CLASSES " &
@@ -42,10 +42,10 @@ Partial Public Class clsSQLDatabase
                     Continue Do
                 End If
 
-                ' A BR line shorter than 96 characters throws here. The outer handler then ends
+                ' A BR line shorter than 104 characters throws here. The outer handler then ends
                 ' the load before any row is inserted.
                 strClassNum = strLine.Substring(68, 10)
-                strDataField = strLine.Substring(70, 26)
+                strDataField = strLine.Substring(78, 26)
                 ' The values go in as parameters, so these swaps are not needed for quoting. They
                 ' make the stored names read the same as those written by the text-built loader.
                 strDataField = strDataField.Replace(",", ".")
@@ -67,9 +67,9 @@ Partial Public Class clsSQLDatabase
                 Using transaction As SQLiteTransaction = con.BeginTransaction
                     Using cmd As SQLiteCommand = con.CreateCommand
 
-                        ' An exception stops the remaining rows, but the Commit below still runs,
-                        ' so rows inserted before it are kept. Only one problem line is counted,
-                        ' however many rows were left.
+                        ' An exception stops the remaining rows and is passed on, so the Commit
+                        ' below is skipped and rows inserted before it are rolled back. Only one
+                        ' problem line is counted, however many rows were left.
                         Try
                             cmd.CommandText = strInsertCheckProductBaseString
                             cmd.Parameters.Add("@T", DbType.String)
@@ -94,6 +94,7 @@ Partial Public Class clsSQLDatabase
                             mintProblemClassLines += 1
                             mintProbBRLines += 1
                             mstrProblemClassLines &= "*** " & strRecType & "-" & strClassNum & " " & vbCrLf
+                            Throw
                         End Try
                     End Using
 
@@ -107,6 +108,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnResult = False
             AddToLog("*** " & mstrError)
+            If objFile IsNot Nothing Then objFile.Dispose()
         End Try
 
         Return blnResult
@@ -119,7 +121,7 @@ Partial Public Class clsSQLDatabase
     ''' </summary>
     Private Function InternalLoadPHsFromFile(pstrPathFile As String) As Boolean
         Dim blnResult As Boolean = False
-        Dim objFile As StreamReader
+        Dim objFile As StreamReader = Nothing
         Dim lngLines As Integer = 0
         Dim strLine As String = ""
         Dim strInsertCheckProductBaseString As String = "INSERT INTO CLASSES " &
@@ -202,6 +204,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnResult = False
             AddToLog("*** " & mstrError)
+            If objFile IsNot Nothing Then objFile.Dispose()
         End Try
 
         Return blnResult
@@ -290,7 +293,7 @@ Partial Public Class clsSQLDatabase
                                         Case "IH"
                                             intLength = Val(strPHDTColumnLength(intCounter))
                                             blnPHBoundary = True
-                                        Case "BRAND"
+                                        Case "BRAND", "BR"
                                             intLength = Val(strBrandDTColumnLength(intCounter))
                                             blnBrandBoundary = True
                                         Case Else
@@ -679,6 +682,7 @@ Partial Public Class clsSQLDatabase
                 strSQL &= " )"
                 cmd.CommandText = strSQL
                 cmd.ExecuteNonQuery()
+                blnIndexesOK = True
 
                 cmd.Dispose()
                 cmd = Nothing
@@ -691,8 +695,6 @@ Partial Public Class clsSQLDatabase
             AddToLog(" *** : Couldn't create classType, ClsNum idex :" & mstrError)
             blnIndexesOK = False
         End Try
-
-        blnIndexesOK = True
 
         Return blnIndexesOK
 
@@ -795,6 +797,7 @@ Partial Public Class clsSQLDatabase
                                          "CatNum varchar(2), SCNum varchar(5), PCNum varchar(5), Brand varchar(10), PHNum varchar(4)); "
                 cmd.CommandText = strSQL
                 cmd.ExecuteNonQuery()
+                lngReturn = True
 
                 cmd.Dispose()
                 cmd = Nothing
@@ -806,8 +809,6 @@ Partial Public Class clsSQLDatabase
             AddToLog(" *** : Couldn't create data table :" & mstrError)
             lngReturn = False
         End Try
-
-        lngReturn = True
 
         Return lngReturn
 
