@@ -481,7 +481,7 @@ Public Class clsSQLItem
                 lstrColumns += ",CatNum,SCNum,PCNum,Brand,PHNum"
                 lstrSQL = "Select " + lstrColumns + " from ITEMS WHERE ItemNum = " + pintItemNum.ToString
                 lcmd.CommandText = lstrSQL
-                Dim ldr As SQLite.SQLiteDataReader = lcmd.ExecuteReader
+                Using ldr As SQLite.SQLiteDataReader = lcmd.ExecuteReader
                 LoadColumns(lstrColumns)
                 Dim ntwRow As DataRow
                 While ldr.Read
@@ -496,6 +496,7 @@ Public Class clsSQLItem
                     InternalFill(ntwRow)
                     mdt.Rows.Add(ntwRow)
                 End While
+                End Using
                 AddToLog(" Loaded: " & mdt.Rows.Count)
                 lcmd.Dispose() : lcmd = Nothing
             End Using
@@ -526,9 +527,8 @@ Public Class clsSQLItem
                 ' from those of the other load methods.
                 mdt.Load(ldr)
                 AddToLog(" Loaded: " & mdt.Rows.Count)
-                ' Properties are filled only when exactly one row came back. With several price
-                ' rows the fields keep earlier values, yet the method still returns True.
-                If mdt.Rows.Count = 1 Then
+                ' Properties are filled from the first row whenever at least one row came back.
+                If mdt.Rows.Count > 0 Then
                     InternalFill(mdt.Rows(0))
                 End If
                 lcmd.Dispose() : lcmd = Nothing
@@ -547,41 +547,41 @@ Public Class clsSQLItem
     ''' </summary>
     Private Function InternalFill(ByVal pdr As DataRow) As Boolean
         Try
-            ' When Whse is Nothing it falls back to "1", unlike the property default of "".
-            If (pdr("Whse") Is Nothing) Then mstrWhse = "1" Else mstrWhse = pdr("Whse")
-            If (pdr("ItemNum") Is Nothing) Then mstrItemNum = "000000" Else mstrItemNum = pdr("ItemNum")
-            If (pdr("Item") Is Nothing) Then mstrItem = "Not in File" Else mstrItem = pdr("Item")
-            If (pdr("UM1") Is Nothing) Then mstrUM1 = "" Else mstrUM1 = pdr("UM1")
-            If (pdr("UM2") Is Nothing) Then mstrUM2 = "" Else mstrUM2 = pdr("UM2")
-            If (pdr("UM3") Is Nothing) Then mstrUM3 = "" Else mstrUM3 = pdr("UM3")
-            If (pdr("UM4") Is Nothing) Then mstrUM4 = "" Else mstrUM4 = pdr("UM4")
-            If (pdr("U1SS") Is Nothing) Then mstrU1SS = "" Else mstrU1SS = pdr("U1SS")
-            If (pdr("U2SS") Is Nothing) Then mstrU2SS = "" Else mstrU2SS = pdr("U2SS")
-            If (pdr("U3SS") Is Nothing) Then mstrU3SS = "" Else mstrU3SS = pdr("U3SS")
-            If (pdr("U4SS") Is Nothing) Then mstrU4SS = "" Else mstrU4SS = pdr("U4SS")
-            If (pdr("QM1") Is Nothing) Then mstrQM1 = "" Else mstrQM1 = pdr("QM1")
-            If (pdr("QM2") Is Nothing) Then mstrQM2 = "" Else mstrQM2 = pdr("QM2")
-            If (pdr("QM3") Is Nothing) Then mstrQM3 = "" Else mstrQM3 = pdr("QM3")
-            If (pdr("QM4") Is Nothing) Then mstrQM4 = "" Else mstrQM4 = pdr("QM4")
-            If (pdr("UPC1") Is Nothing) Then mstrUPC1 = "" Else mstrUPC1 = pdr("UPC1")
-            If (pdr("UPC2") Is Nothing) Then mstrUPC2 = "" Else mstrUPC2 = pdr("UPC2")
-            If (pdr("UPC3") Is Nothing) Then mstrUPC3 = "" Else mstrUPC3 = pdr("UPC3")
-            If (pdr("UPC4") Is Nothing) Then mstrUPC4 = "" Else mstrUPC4 = pdr("UPC4")
-            If (pdr("RtlPak") Is Nothing) Then mstrRtlPak = "" Else mstrRtlPak = pdr("RtlPak")
-            If (pdr("GuReturn") Is Nothing) Then mstrGuReturn = "" Else mstrGuReturn = pdr("GuReturn")
-            If (pdr("SubItem") Is Nothing) Then mstrSubItem = "" Else mstrSubItem = pdr("SubItem")
-            If (pdr("QOH1") Is Nothing) Then mstrQOH1 = "" Else mstrQOH1 = pdr("QOH1")
-            If (pdr("QOH2") Is Nothing) Then mstrQOH2 = "" Else mstrQOH2 = pdr("QOH2")
-            If (pdr("QOH3") Is Nothing) Then mstrQOH3 = "" Else mstrQOH3 = pdr("QOH3")
-            If (pdr("QOH4") Is Nothing) Then mstrQOH4 = "" Else mstrQOH4 = pdr("QOH4")
-            If (pdr("Status") Is Nothing) Then mstrStatus = "" Else mstrStatus = pdr("Status")
-            If (pdr("StdSell") Is Nothing) Then mstrStdSell = "" Else mstrStdSell = pdr("StdSell")
-            If (pdr("SSUQOH") Is Nothing) Then mstrSSUQOH = "" Else mstrSSUQOH = pdr("SSUQOH")
-            If (pdr("CatNum") Is Nothing) Then mstrCatNum = "" Else mstrCatNum = pdr("CatNum")
-            If (pdr("SCNum") Is Nothing) Then mstrSCNum = "" Else mstrSCNum = pdr("SCNum")
-            If (pdr("PCNum") Is Nothing) Then mstrPCNum = "" Else mstrPCNum = pdr("PCNum")
-            If (pdr("Brand") Is Nothing) Then mstrBrand = "" Else mstrBrand = pdr("Brand")
-            If (pdr("PHNum") Is Nothing) Then mstrPHNum = "" Else mstrPHNum = pdr("PHNum")
+            ' When Whse is null it falls back to "1", unlike the property default of "".
+            If (pdr.IsNull("Whse")) Then mstrWhse = "1" Else mstrWhse = pdr("Whse")
+            If (pdr.IsNull("ItemNum")) Then mstrItemNum = "000000" Else mstrItemNum = pdr("ItemNum")
+            If (pdr.IsNull("Item")) Then mstrItem = "Not in File" Else mstrItem = pdr("Item")
+            If (pdr.IsNull("UM1")) Then mstrUM1 = "" Else mstrUM1 = pdr("UM1")
+            If (pdr.IsNull("UM2")) Then mstrUM2 = "" Else mstrUM2 = pdr("UM2")
+            If (pdr.IsNull("UM3")) Then mstrUM3 = "" Else mstrUM3 = pdr("UM3")
+            If (pdr.IsNull("UM4")) Then mstrUM4 = "" Else mstrUM4 = pdr("UM4")
+            If (pdr.IsNull("U1SS")) Then mstrU1SS = "" Else mstrU1SS = pdr("U1SS")
+            If (pdr.IsNull("U2SS")) Then mstrU2SS = "" Else mstrU2SS = pdr("U2SS")
+            If (pdr.IsNull("U3SS")) Then mstrU3SS = "" Else mstrU3SS = pdr("U3SS")
+            If (pdr.IsNull("U4SS")) Then mstrU4SS = "" Else mstrU4SS = pdr("U4SS")
+            If (pdr.IsNull("QM1")) Then mstrQM1 = "" Else mstrQM1 = pdr("QM1")
+            If (pdr.IsNull("QM2")) Then mstrQM2 = "" Else mstrQM2 = pdr("QM2")
+            If (pdr.IsNull("QM3")) Then mstrQM3 = "" Else mstrQM3 = pdr("QM3")
+            If (pdr.IsNull("QM4")) Then mstrQM4 = "" Else mstrQM4 = pdr("QM4")
+            If (pdr.IsNull("UPC1")) Then mstrUPC1 = "" Else mstrUPC1 = pdr("UPC1")
+            If (pdr.IsNull("UPC2")) Then mstrUPC2 = "" Else mstrUPC2 = pdr("UPC2")
+            If (pdr.IsNull("UPC3")) Then mstrUPC3 = "" Else mstrUPC3 = pdr("UPC3")
+            If (pdr.IsNull("UPC4")) Then mstrUPC4 = "" Else mstrUPC4 = pdr("UPC4")
+            If (pdr.IsNull("RtlPak")) Then mstrRtlPak = "" Else mstrRtlPak = pdr("RtlPak")
+            If (pdr.IsNull("GuReturn")) Then mstrGuReturn = "" Else mstrGuReturn = pdr("GuReturn")
+            If (pdr.IsNull("SubItem")) Then mstrSubItem = "" Else mstrSubItem = pdr("SubItem")
+            If (pdr.IsNull("QOH1")) Then mstrQOH1 = "" Else mstrQOH1 = pdr("QOH1")
+            If (pdr.IsNull("QOH2")) Then mstrQOH2 = "" Else mstrQOH2 = pdr("QOH2")
+            If (pdr.IsNull("QOH3")) Then mstrQOH3 = "" Else mstrQOH3 = pdr("QOH3")
+            If (pdr.IsNull("QOH4")) Then mstrQOH4 = "" Else mstrQOH4 = pdr("QOH4")
+            If (pdr.IsNull("Status")) Then mstrStatus = "" Else mstrStatus = pdr("Status")
+            If (pdr.IsNull("StdSell")) Then mstrStdSell = "" Else mstrStdSell = pdr("StdSell")
+            If (pdr.IsNull("SSUQOH")) Then mstrSSUQOH = "" Else mstrSSUQOH = pdr("SSUQOH")
+            If (pdr.IsNull("CatNum")) Then mstrCatNum = "" Else mstrCatNum = pdr("CatNum")
+            If (pdr.IsNull("SCNum")) Then mstrSCNum = "" Else mstrSCNum = pdr("SCNum")
+            If (pdr.IsNull("PCNum")) Then mstrPCNum = "" Else mstrPCNum = pdr("PCNum")
+            If (pdr.IsNull("Brand")) Then mstrBrand = "" Else mstrBrand = pdr("Brand")
+            If (pdr.IsNull("PHNum")) Then mstrPHNum = "" Else mstrPHNum = pdr("PHNum")
             Return True
         Catch ex As Exception
             mstrError = ex.Message : Return False
