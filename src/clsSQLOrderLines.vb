@@ -1073,7 +1073,7 @@ Public Class clsSQLOrderLines
             ElseIf strItem.Length < 13 Then
                 strItem = strItem.PadRight(13, " ")
             ElseIf strItem.Length <> 13 Then
-                strItem = strItem.Substring(1, pintLen)
+                strItem = strItem.Substring(0, pintLen)
             End If
 
             Return strItem
