@@ -247,10 +247,12 @@ Partial Public Class frmDEPmain
                         If Not SelectOrder() Then Throw New Exception(mstrError)
 
                         ' Cell 0 is compared with the text "true". A checked order is put on hold
-                        ' and an unchecked one is marked ready to send, so Space or Enter toggles
+                        ' and an unchecked one with items is marked ready to send, so Space or Enter toggles
                         ' the order's state.
                         If dgOrders.Rows(mintSelOrderRow).Cells(0).Value = "true" Then
                             HoldOrder()
+                        ElseIf dgOrders.Rows(mintSelOrderRow).Cells("LineCnt").Value.ToString() = "0" Then
+                            MsgBox("Add items to order before sending")
                         Else
                             CompleteOrder()
                         End If
@@ -378,7 +380,7 @@ Partial Public Class frmDEPmain
 
             objSettings.objSelOrder = New clsSQLOrder
 
-            objSettings.objSelOrder.LoadOrder(mstrSelOrderNo)
+            If Not objSettings.objSelOrder.LoadOrder(mstrSelOrderNo) Then Throw New Exception(objSettings.objSelOrder.strError)
 
             ExtendOrders.Dialog_Load(mstrSelOrderNo)
             ExtendOrders.Dispose()
@@ -505,6 +507,7 @@ Partial Public Class frmDEPmain
         Dim objHost As New frmLANTAZOHost
 
         objHost.ShowDialog()
+        objHost.Dispose()
         Me.RefreshUI()
     End Sub
 
@@ -512,6 +515,7 @@ Partial Public Class frmDEPmain
         Dim objCDev As New frmLANTAZOCollection
 
         objCDev.ShowDialog()
+        objCDev.Dispose()
 
         Me.RefreshUI()
     End Sub
@@ -520,6 +524,7 @@ Partial Public Class frmDEPmain
         Dim objMode As New frmLANTAZOMode
 
         objMode.ShowDialog()
+        objMode.Dispose()
         Me.RefreshUI()
     End Sub
 
@@ -527,6 +532,7 @@ Partial Public Class frmDEPmain
         Dim objHist As New frmLANTAZOHistory
 
         objHist.ShowDialog()
+        objHist.Dispose()
         Me.RefreshUI()
     End Sub
 
@@ -535,6 +541,7 @@ Partial Public Class frmDEPmain
 
         objInitial.mblnComingFromMain = True
         objInitial.ShowDialog()
+        objInitial.Dispose()
         Me.RefreshUI()
     End Sub
 
@@ -542,6 +549,7 @@ Partial Public Class frmDEPmain
         Dim objPass As New frmLANTAZOPassthrough
 
         objPass.ShowDialog()
+        objPass.Dispose()
         Me.RefreshUI()
     End Sub
 
