@@ -653,6 +653,9 @@ Cleanup:
 
     Private Sub txtCust_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCust.GotFocus
         ' Focusing the customer box switches entry back to the customer number.
+        If strField <> "Cust" Then
+            strData = ""
+        End If
         strField = "Cust"
         Me.LoadUI()
     End Sub
