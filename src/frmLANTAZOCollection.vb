@@ -60,9 +60,9 @@ Public Class frmLANTAZOCollection
             ' txtFilename and calls SetButtons(True).
             cboScanTypes.SelectedIndex = objSettings.intScanType
 
-            ' This runs after that handler, so on load the box always shows the CS3070 path,
-            ' whatever type is selected.
-            txtFilename.Text = objSettings.strPathFileLoadCS3070
+            ' This runs after that handler, so on load the box shows the CS3070 path only when
+            ' that type is selected.
+            If (cboScanTypes.SelectedIndex = 7) Then txtFilename.Text = objSettings.strPathFileLoadCS3070
 
             If (mclsBarCodes Is Nothing) Then mclsBarCodes = New clsSELTAVOBarcodes
 
@@ -509,7 +509,7 @@ Public Class frmLANTAZOCollection
                     Me.lbxCommMessages.Items.Add("")
                     ' The second argument of Substring is a length, not an end index. For "#12!"
                     ' the start is 0 and the length is 3, giving "#12".
-                    Me.lbxCommMessages.Items.Add(strData.Substring(intBarCodeStart, intStringEnd))
+                    Me.lbxCommMessages.Items.Add(strData.Substring(intBarCodeStart, intStringEnd - intBarCodeStart))
 
                 Else
                     'Didn't find a barcode just display
@@ -840,6 +840,10 @@ Public Class frmLANTAZOCollection
             mstrError = ex.Message
             strMessageBox(mstrError, 1)
         End Try
+    End Sub
+
+    Private Sub frmLANTAZOCollection_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
     End Sub
 
     Private Sub DetectScreenRotation(ByVal sender As Object, ByVal e As System.EventArgs)
