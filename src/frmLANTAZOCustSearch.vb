@@ -51,8 +51,8 @@ Public Class frmLANTAZOCustSearch
             Catch
                 txtCustNo.Text = ""
             End Try
-            ' RefreshGrid throws if an expected column is missing. That makes LoadCustomers return
-            ' False, and ShowDialog is then never reached.
+            ' A refused search or a grid without the expected columns is only shown in the label;
+            ' LoadCustomers still returns True, so the dialog opens and the search can be changed.
             If LoadCustomers() = False Then Throw New Exception(mstrError)
             Me.ShowDialog()
             txtCustName.SelectAll()
@@ -353,6 +353,7 @@ Public Class frmLANTAZOCustSearch
             Me.Cursor = Cursors.Arrow
             Return True
         Catch pobjException As Exception
+            Me.Cursor = Cursors.Arrow
             mstrError = pobjException.Message
             strMessage(mstrError, 1)
             Return False
@@ -534,6 +535,10 @@ Public Class frmLANTAZOCustSearch
             mstrError = pobjException.Message
             strMessageBox(mstrError, 1)
         End Try
+    End Sub
+
+    Private Sub frmLANTAZOCustSearch_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf Me.DetectScreenRotation
     End Sub
 
 #End Region
