@@ -99,7 +99,7 @@ Public Class frmLANTAZOHistory
     Private Function SelectOrder() As Boolean
         'Get primary key of selected row.
         Try
-            If mintSelOrderRow < 0 Then
+            If mintSelOrderRow < 0 Or mintSelOrderRow >= dgOrders.Rows.Count Then
                 mintSelOrderRow = dgOrders.Rows.Count - 1
             End If
             Dim lngRow As Integer = mintSelOrderRow
@@ -573,6 +573,9 @@ Public Class frmLANTAZOHistory
             strMessageBox(mstrError, 1)
         End Try
 
+    End Sub
+    Private Sub frmLANTAZOHistory_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
     End Sub
 
 End Class
