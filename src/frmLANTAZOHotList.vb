@@ -282,7 +282,12 @@ Exitproc:
             ' The first click, going from 0 to 1, creates the order line. Later clicks update the
             ' quantity of the existing line.
             If intCurrentQty = 0 Then
-                AddItemLine(dgItems("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                Try
+                    AddItemLine(dgItems("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                Catch ex As Exception
+                    dgItems("Qty", pintRow).Value = intCurrentQty
+                    Throw
+                End Try
             Else
                 UpdateItemLine(dgItems("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
             End If
@@ -505,7 +510,7 @@ Exitproc:
 
     ''' <summary>
     ''' The quantity arrives as text and is converted with CInt. Errors are shown in the label and
-    ''' not passed back, so the calling Perform function still returns True.
+    ''' passed back, so the calling Perform function returns False.
     ''' </summary>
     Private Sub AddItemLine(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
         Try
@@ -524,6 +529,7 @@ Exitproc:
         Catch ex As Exception
             mstrError = ex.Message
             strMessage(mstrError, 1)
+            Throw
 
         End Try
     End Sub
