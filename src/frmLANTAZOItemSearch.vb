@@ -419,12 +419,12 @@ Public Class frmLANTAZOItemSearch
             btnFind.Cursor = Cursors.WaitCursor
 
             LoadGrid()
-            ' The boxes are cleared after each search, but txtStatus is not. The LoadGrid calls
-            ' made after a quantity change then filter by the status alone if one was entered.
-            ' Otherwise they find no criteria and keep the current binding.
+            ' The boxes are cleared after each search, including txtStatus. The LoadGrid calls
+            ' made after a quantity change then find no criteria and keep the current binding.
             txtItem.Text = ""
             txtItemNo.Text = ""
             txtUPC.Text = ""
+            txtStatus.Text = ""
             btnFind.Cursor = Cursors.Arrow
             Return True
         Catch ex As Exception
@@ -501,16 +501,21 @@ Public Class frmLANTAZOItemSearch
 
             ' A quantity of 0 (or null) before the click means the order has no line for this item
             ' yet.
-            If intQty = 0 Then
-                ' This is only a warning. The item is added whether or not it is a
-                ' guaranteed-return item.
-                If objSettings.objSelOrder.intType = 1 And dg.Item("GuReturn", pintRow).Value = "N" Then
-                    MsgBox("This item is not a guaranteed return item.")
+            Try
+                If intQty = 0 Then
+                    ' This is only a warning. The item is added whether or not it is a
+                    ' guaranteed-return item.
+                    If objSettings.objSelOrder.intType = 1 And dg.Item("GuReturn", pintRow).Value = "N" Then
+                        MsgBox("This item is not a guaranteed return item.")
+                    End If
+                    AddItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                Else
+                    UpdateItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
                 End If
-                AddItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
-            Else
-                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
-            End If
+            Catch ex As Exception
+                dg.Item("Qty", pintRow).Value = intQty
+                Throw
+            End Try
 
             dg.Update()
 
@@ -575,11 +580,16 @@ Public Class frmLANTAZOItemSearch
             dg.Item("Qty", pintRow).Value = intNewQty
 
             ' Reaching zero removes the order line instead of updating it to zero.
-            If intNewQty = 0 Then
-                DeleteItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit)
-            Else
-                UpdateItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
-            End If
+            Try
+                If intNewQty = 0 Then
+                    DeleteItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit)
+                Else
+                    UpdateItemLine(dg.Item("ItemNum", pintRow).Value, mstrDefaultUnit, intNewQty)
+                End If
+            Catch ex As Exception
+                dg.Item("Qty", pintRow).Value = intQty
+                Throw
+            End Try
 
             dg.Update()
             Try
@@ -701,13 +711,13 @@ Public Class frmLANTAZOItemSearch
     End Function
 
     Private Sub AddItemLine(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
+        ' The quantity comes in as text and is converted with CInt. A failed add is passed to
+        ' the caller with the order lines' own error text.
+        If Not objSettings.objSelOrder.objLines.AddItem(pstrItemNo, CInt(pstrQty), pstrUnit) Then
+            Throw New Exception(objSettings.objSelOrder.objLines.strError)
+        End If
         Try
 
-            ' The quantity comes in as text and is converted with CInt. A failed add shows the
-            ' order lines' own error text.
-            If Not objSettings.objSelOrder.objLines.AddItem(pstrItemNo, CInt(pstrQty), pstrUnit) Then
-                Throw New Exception(objSettings.objSelOrder.objLines.strError)
-            End If
             ' The grid is reloaded before the parent refreshes. The reload follows the filter
             ' rules described at strFilter.
             LoadGrid()
@@ -721,11 +731,11 @@ Public Class frmLANTAZOItemSearch
     End Sub
 
     Private Sub UpdateItemLine(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
+        If Not objSettings.objSelOrder.objLines.UpdateQty(pstrItemNo, CInt(pstrQty), pstrUnit) Then
+            Throw New Exception(objSettings.objSelOrder.objLines.strError)
+        End If
         Try
 
-            If Not objSettings.objSelOrder.objLines.UpdateQty(pstrItemNo, CInt(pstrQty), pstrUnit) Then
-                Throw New Exception(objSettings.objSelOrder.objLines.strError)
-            End If
             LoadGrid()
             frmParent.PlaySound("QtyUpdated")
             frmParent.RefreshGridNew()
@@ -817,7 +827,7 @@ Public Class frmLANTAZOItemSearch
 
     Private Sub btnHelp_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHelp.MouseLeave
         Try
-            strMessage("")
+            lblMessage.Text = ""
         Catch ex As Exception
             strMessage("")
         End Try
