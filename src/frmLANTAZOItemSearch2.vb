@@ -862,6 +862,10 @@ Public Class frmLANTAZOItemSearch2
     ''' </summary>
     Private Function ProcessKeyPress(ByVal pChar As Char) As Boolean
         Try
+            ' A key that is not a digit is taken back off strData if the caller appended it.
+            If (pChar < "0"c Or pChar > "9"c) And strData.Length > 0 Then
+                If strData(strData.Length - 1) = pChar Then strData = strData.Substring(0, strData.Length - 1)
+            End If
             Select Case pChar
                 Case Is = Chr(13)
                     ProcessKeyPress = True
@@ -1110,6 +1114,8 @@ Public Class frmLANTAZOItemSearch2
     ''' keypad "6" updates the line to 6.
     ''' </summary>
     Private Sub ProcessEnter()
+        Dim strUndoCol As String = ""
+        Dim intUndoQty As Integer = 0
         Try
             lblMessage.Text = ""
             Dim strTemp As String = ""
@@ -1169,6 +1175,10 @@ Public Class frmLANTAZOItemSearch2
                     End Select
             End Select
             If Not intCurrentQty = intQty Then blnUndo = True
+            If strUnit Like "[1-4]" Or strStdSell Like "[1-4]" Then
+                strUndoCol = "U" & IIf(strUnit Like "[1-4]", strUnit, strStdSell) & "Qty"
+                intUndoQty = intCurrentQty
+            End If
 
             ' Going from 0 to 0 only shows a message; 0 to n adds a line; n to 0 deletes it; n to
             ' m updates it. The guaranteed-return warning for order type 1 does not stop the add.
@@ -1190,6 +1200,7 @@ Public Class frmLANTAZOItemSearch2
             Else
                 Call UpdateItemLine(dg.Item("ItemNum", mintCurrrentRow).Value, strUnit, intQty)
             End If
+            strUndoCol = ""
             ' RefreshLineDetail runs after the line call so the unit boxes show the values from
             ' the reloaded or edited grid.
             Call dg.Update()
@@ -1216,13 +1227,14 @@ Public Class frmLANTAZOItemSearch2
             blnSSU = True
 
         Catch ex As Exception
+            If strUndoCol <> "" Then dg.Item(strUndoCol, mintCurrrentRow).Value = intUndoQty
             lblMessage.Text = ex.Message
         End Try
 
     End Sub
     ''' <summary>
     ''' Sets the keypad quantity for unit 1 and otherwise follows the same steps as ProcessEnter.
-    ''' Exceptions here are discarded without a message.
+    ''' Exceptions here are shown on the message line.
     ''' </summary>
     Private Sub btnU1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnU1.Click
         Try
@@ -1317,7 +1329,7 @@ Public Class frmLANTAZOItemSearch2
             blnSSU = True
 
         Catch ex As Exception
-
+            lblMessage.Text = ex.Message
         End Try
 
     End Sub
@@ -1415,7 +1427,7 @@ Public Class frmLANTAZOItemSearch2
             blnSSU = True
 
         Catch ex As Exception
-
+            lblMessage.Text = ex.Message
         End Try
 
     End Sub
@@ -1513,7 +1525,7 @@ Public Class frmLANTAZOItemSearch2
             blnSSU = True
 
         Catch ex As Exception
-
+            lblMessage.Text = ex.Message
         End Try
 
     End Sub
@@ -1594,6 +1606,10 @@ Public Class frmLANTAZOItemSearch2
             End If
             ' Reloading runs the search again; see the note in Find about cleared boxes.
             Call Me.LoadGrid()
+            ' The reload may list rows in another order, so the current row is found again by item#.
+            For Each dgRow As DataGridViewRow In dg.Rows
+                If Convert.ToString(dgRow.Cells("ItemNum").Value) = pstrItemNo Then mintCurrrentRow = dgRow.Index
+            Next
             Call frmParent.PlaySound("Enter")
             Call frmParent.RefreshGridNew()
             Call frmParent.UpdatePrices()
@@ -1601,6 +1617,7 @@ Public Class frmLANTAZOItemSearch2
         Catch ex As Exception
             mstrError = ex.Message
             strMessage(mstrError, 1)
+            Throw
         End Try
     End Sub
     Private Sub UpdateItemLine(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
@@ -1617,6 +1634,7 @@ Public Class frmLANTAZOItemSearch2
         Catch ex As Exception
             mstrError = ex.Message
             strMessage(mstrError, 1)
+            Throw
         End Try
     End Sub
     Private Sub UpdateItemUnit(ByVal pstrItemNo As String, ByVal pstrUnit As String, ByVal pstrQty As String)
