@@ -64,7 +64,10 @@ Public Class frmLANTAZOLineReason
             lblItem.Text = objSettings.objSelOrder.objLines.objSelLine.strItem & " : " & objSettings.objSelOrder.objLines.objSelLine.strItemDesc.Trim
             mstrCurReason = objSettings.objSelOrder.objLines.objSelLine.strCR
             mstrChgReason = ""
-            LoadUI()
+            If Not LoadUI() Then
+                btnSave.Enabled = False
+                lblMessage.Text = mstrError
+            End If
             Location = New Point(frmParent.Width - 420, frmParent.Height - 470)
             ' Uses the parent's size only, e.g. a parent 1000 wide and a dialog 385 wide give X =
             ' 595.
