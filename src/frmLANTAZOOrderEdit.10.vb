@@ -148,6 +148,7 @@ Partial Public Class frmLANTAZOOrderEdit
                 lblMessage.Text = pstrMessage
             End If
         End If
+        lblMessage.ForeColor = ocolor
 
     End Sub
 
@@ -221,11 +222,10 @@ Partial Public Class frmLANTAZOOrderEdit
             Else
                 blnJALRANIA = False
                 strValue = ""
-                ' Integer division by eight through CInt, which rounds half to even: 17 items
-                ' gives 2.125 → 2, so the buttons land on 0, 2, 4 … 16; 20 items gives 2.5 → 2 and
-                ' 28 gives 3.5 → 4. With 28 items, Purple works out to 32, past the end of the
-                ' list.
-                IntInc = CInt(IntLen / 8)
+                ' Integer division of one less than the item count by eight, so Purple, eight
+                ' steps in, stays inside the list: 17 items gives 2, so the buttons land on 0, 2,
+                ' 4 … 16; 20 items gives 2 and 28 gives 3. With 28 items, Purple works out to 24.
+                IntInc = (IntLen - 1) \ 8
                 lngWhite = 0
                 lngPink = lngWhite + IntInc
                 lngYellow = lngPink + IntInc
