@@ -359,7 +359,7 @@ next01:
                 Case Chr(13) : e.Handled = True : Exit Sub
                 Case Chr(8) : Exit Sub
                 Case "0" To "9"
-                    If strCustNo.Length >= intMaxChars Then
+                    If strCustNo.Length - txtCustNo.SelectionLength >= intMaxChars Then
                         PlayBeep() : e.Handled = True
                         strMessage(strFieldName & " cannot be greater than " & intMaxChars.ToString & " numbers.", 0)
                         Exit Sub
@@ -412,6 +412,9 @@ next01:
                 If intIndex >= 0 Then
                     cboCustomer.SelectedIndex = intIndex
                 Else
+                    ' Unbinding clears the selection, which raises SelectedIndexChanged with no
+                    ' text; the flag keeps that from being reported as an error.
+                    mblnLoading = True : cboCustomer.DataSource = Nothing : mblnLoading = False
                     cboCustomer.Items.Clear()
                     Dim strName As String = ""
                     strName = objSettings.objCustomers.objSelCustomer.strCustomer
@@ -423,6 +426,7 @@ next01:
                     cboCustomer.SelectedIndex = 0
                 End If
             Else
+                mblnLoading = True : cboCustomer.DataSource = Nothing : mblnLoading = False
                 cboCustomer.Items.Clear()
 
                 strNotInFileName = "Not In File"
@@ -457,7 +461,7 @@ next01:
             intIndex = -1
 
             If objSettings.objCustomers.objSelCustomer.strNum <> strNull Then
-                intIndex = cboCustomer.FindString(objSettings.objCustomers.objSelCustomer.strNum)
+                intIndex = cboCustomer.FindString(objSettings.objCustomers.objSelCustomer.strCustomer & ":" & objSettings.objCustomers.objSelCustomer.strNum)
                 If intIndex >= 0 Then
                     cboCustomer.SelectedIndex = intIndex
                 Else
