@@ -3,8 +3,8 @@ Partial Public Class frmLANTAZOOrderEdit
 
     Private Sub btnDC_Click(sender As Object, e As System.EventArgs) Handles btnDC.Click
         Try
-            ' Only a Win32Exception from Process.Start is shown. Any other failure, such as an
-            ' unset link, reaches the outer Catch and is dropped without a message.
+            ' A Win32Exception from Process.Start is shown directly. Any other failure, such as an
+            ' unset link, reaches the outer Catch and is reported at level 1.
             Dim sitepath = strDCSite
             Try
                 System.Diagnostics.Process.Start(sitepath)
@@ -17,7 +17,8 @@ Partial Public Class frmLANTAZOOrderEdit
             End Try
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
         End Try
     End Sub
     Private Sub btnPortal_Click(sender As Object, e As System.EventArgs) Handles btnPortal.Click
@@ -388,7 +389,7 @@ Partial Public Class frmLANTAZOOrderEdit
     Private Sub txtItemNo_Validated(sender As Object, e As System.EventArgs) Handles txtItemNo.Validated
         Dim strItem As String = txtItemNo.Text.Trim
         If strItem.Length = 0 Then Exit Sub
-        If ValidateItem2() Then ValidateQty()
+        ValidateItem2()
     End Sub
 
 #Region "OrderForm Stuff"
