@@ -18,11 +18,11 @@ Partial Public Class frmLANTAZOOrderEdit
                     Me.cboItemUnit.Items.Add("1-" & pobjItem.strUM1)
                 Case "3"
                     Me.cboItemUnit.Items.Add("1-" & pobjItem.strUM1)
-                    Me.cboItemUnit.Items.Add("2-" & pobjItem.strUM1)
+                    Me.cboItemUnit.Items.Add("2-" & pobjItem.strUM2)
                 Case "4"
                     Me.cboItemUnit.Items.Add("1-" & pobjItem.strUM1)
-                    Me.cboItemUnit.Items.Add("2-" & pobjItem.strUM1)
-                    Me.cboItemUnit.Items.Add("3-" & pobjItem.strUM1)
+                    Me.cboItemUnit.Items.Add("2-" & pobjItem.strUM2)
+                    Me.cboItemUnit.Items.Add("3-" & pobjItem.strUM3)
             End Select
             If Me.cboUnit.SelectedItem = "Unit 1" Then
                 Me.cboItemUnit.SelectedIndex = 0
@@ -456,6 +456,9 @@ Partial Public Class frmLANTAZOOrderEdit
                 If Me.mintSelItemRow < 0 Then
                     Me.mintSelItemRow = 0
                 End If
+                If Me.mintSelItemRow >= Me.dgLines.Rows.Count Then
+                    Me.mintSelItemRow = Me.dgLines.Rows.Count - 1
+                End If
                 Me.dgLines.CurrentCell = Me.dgLines.Rows(Me.mintSelItemRow).Cells("Item")
                 ' All three branches lock the order type. Once an order has any lines, its type
                 ' cannot be changed here.
@@ -516,10 +519,9 @@ Partial Public Class frmLANTAZOOrderEdit
                 Case Chr(8)
                     Exit Sub
                 Case "0" To "9"
-                    ' The length is checked before the new digit is added, so a 16th digit is
-                    ' still accepted. Input is blocked only once the box already holds 16 or more
-                    ' characters.
-                    If strTemp.Length > intMaxLen Then
+                    ' The length is checked before the new digit is added, so input is blocked
+                    ' once the box already holds the maximum number of characters.
+                    If strTemp.Length >= intMaxLen Then
                         PlayBeep()
                         e.Handled = True
                         strMessage(strMsg & " cannot be greater than " & intMaxLen.ToString & " numbers.", 0)
