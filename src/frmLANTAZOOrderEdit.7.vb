@@ -35,7 +35,7 @@ Partial Public Class frmLANTAZOOrderEdit
                 End Try
                 ' Each line is rounded to two decimals before it is added, so the total is a sum
                 ' of rounded amounts; for example, an extended value of 2.499 adds 2.50.
-                sngOrdTot = CSng(sngOrdTot + Val(sngPrice.ToString("N2")))
+                sngOrdTot = CSng(sngOrdTot + Val(sngPrice.ToString("F2", System.Globalization.CultureInfo.InvariantCulture)))
             Next i
             ' The label is hidden when every line is priced, and its text is reset.
             If intBadLines > 0 Then
@@ -90,7 +90,7 @@ Partial Public Class frmLANTAZOOrderEdit
             frmItemSearch2 = Nothing
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -139,9 +139,8 @@ Partial Public Class frmLANTAZOOrderEdit
     End Sub
 
     ''' <summary>
-    ''' Returns False only when an exception is raised. Device result codes 1, 2 and others are
-    ''' shown as status text, but the function still returns True, so callers treat them as a
-    ''' successful clear.
+    ''' Returns False when an exception is raised. Device result codes 1, 2 and others are
+    ''' raised as exceptions, shown as error text, and the function returns False.
     ''' </summary>
     Private Function Clear() As Boolean
         Dim lngComPort As Long
@@ -157,11 +156,11 @@ Partial Public Class frmLANTAZOOrderEdit
                 Case 0
                     strMessage("Data clear successfully!", modLANTAZOGlobals.MsgType.Information)
                 Case 1
-                    strMessage("Could not initialize the device at comm port " & lngComPort, modLANTAZOGlobals.MsgType.Information)
+                    Throw New Exception("Could not initialize the device at comm port " & lngComPort)
                 Case 2
-                    strMessage("Could not clear the data on the device at comm port " & lngComPort, modLANTAZOGlobals.MsgType.Information)
+                    Throw New Exception("Could not clear the data on the device at comm port " & lngComPort)
                 Case Else
-                    strMessage("Could not clear the data on the device at comm port " & lngComPort, modLANTAZOGlobals.MsgType.Information)
+                    Throw New Exception("Could not clear the data on the device at comm port " & lngComPort)
             End Select
             Return True
         Catch ex As Exception
