@@ -440,7 +440,7 @@ Public Class frmLANTAZOOrderLine
                         strMessage(strFriendlyName & " cannot be greater than " & intMaxLength.ToString & " digits.", 0)
                         Exit Sub
                     End If
-                    If strTextBox.IndexOf(".") > 0 Then
+                    If strTextBox.IndexOf(".") >= 0 Then
                         Beep()
                         e.Handled = True
                         strMessage(strFriendlyName & " can only have one decimal point.", 0)
@@ -559,9 +559,6 @@ Public Class frmLANTAZOOrderLine
         Try
             lblMessage.Text = ""
             Me.Cursor = Cursors.WaitCursor
-            ' This flag decides whether Dialog_Load copies mobjItem back into the caller's
-            ' reference.
-            mblnSAved = True
             If ValidateQty() = False Then Throw New Exception(mstrError)
             mobjItem.strQty = mintChgQty.ToString
             If ValidatePrice() = False Then Throw New Exception(mstrError)
@@ -581,6 +578,9 @@ Public Class frmLANTAZOOrderLine
                 ' changed.
                 mobjItem.strUnit = Val(cboUnit.Text)
             End If
+            ' This flag decides whether Dialog_Load copies mobjItem back into the caller's
+            ' reference.
+            mblnSAved = True
             Me.Cursor = Cursors.Arrow
             Me.Close()
         Catch ex As Exception
@@ -704,5 +704,8 @@ Public Class frmLANTAZOOrderLine
 #End Region
     Private Sub frmLANTAZOOrderLine_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
+    End Sub
+    Private Sub frmLANTAZOOrderLine_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler SystemEvents.DisplaySettingsChanged, AddressOf Me.DetectScreenRotation
     End Sub
 End Class
