@@ -70,8 +70,8 @@ Public Class frmLANTAZOOrderView
                 strMessage("*** Order Not Loaded:" & pstrOrderID)
             End If
 
-            ' When any tab fails, ShowDialog is skipped and the failure text is left in
-            ' lblMessage.
+            ' When any tab fails, ShowDialog is skipped and the failure text is shown in a
+            ' message box.
             If Not LoadUI() Then Throw New Exception(mstrError)
 
             ' This blocks until the form closes, so Dialog_Load returns only after Exit.
@@ -80,8 +80,10 @@ Public Class frmLANTAZOOrderView
         Catch ex As Exception
             mstrError = ex.Message
 
-            lblMessage.Text = mstrError
+            strMessageBox(mstrError, 1)
         End Try
+
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
 
     End Sub
 
