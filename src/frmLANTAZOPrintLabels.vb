@@ -172,6 +172,7 @@ Public Class frmLANTAZOPrintLabels
                 MsgBox("Could not reload data, try again later.")
             End If
         Catch ex As Exception
+            mstrError = ex.Message
             AddToLog("Couldn't reload: " & mstrError)
         End Try
     End Sub
@@ -256,6 +257,7 @@ Public Class frmLANTAZOPrintLabels
             dg.DataSource = mcls.objLabelVersions.dtRetailData
             Return True
         Catch ex As Exception
+            mstrError = ex.Message
             AddToLog("Couldn't load SO: " & mstrError)
             Return False
         End Try
@@ -346,7 +348,7 @@ Public Class frmLANTAZOPrintLabels
 
 
             If Not mcls.ExportToPDF() Then
-                mstrMessage += "Could not export the labels.  " & mcls.strError
+                mstrMessage = "Could not export the labels.  " & mcls.strError
                 Throw New Exception(mstrMessage)
             End If
 
