@@ -36,6 +36,7 @@ Public Class frmLANTAZOQty
     ''' Digits entered so far, kept as text. It is cleared on load and after each Enter.
     ''' </summary>
     Public strData As String = ""
+    Dim mblnEnterFailed As Boolean = False
 
     ' Display messages
     Private Sub strMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
@@ -305,64 +306,68 @@ Public Class frmLANTAZOQty
     End Sub
 
     Private Sub btn1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn1.KeyPress
-        ' The key character is appended before ProcessKeyPress, which then enforces the
+        ' A digit key character is appended before ProcessKeyPress, which then enforces the
         ' three-digit limit on the combined text.
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btn2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn2.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btn3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn3.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btn4_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn4.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btn5_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn5.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btn6_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn6.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btn7_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn7.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btn8_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn8.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btn9_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn9.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btn0_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btn0.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btnEnter_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btnEnter.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData &= e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
     Private Sub btnBack_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles btnBack.KeyPress
-        strData &= e.KeyChar
+        If e.KeyChar = Chr(8) Then
+            ProcessBack()
+        ElseIf e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then
+            strData &= e.KeyChar
+        End If
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 
@@ -506,6 +511,7 @@ Public Class frmLANTAZOQty
     Private Sub btnEnter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnter.Click
         Try
             ProcessEnter()
+            If mblnEnterFailed Then Exit Sub
             ' Dropped so that the next load creates a new item object, which is then loaded again
             ' anyway.
             mobjItem = Nothing ' destroy this object
@@ -520,6 +526,7 @@ Public Class frmLANTAZOQty
         Dim strQty As String
         Dim strUnit As String
         Try
+            mblnEnterFailed = False
             lblMessage.Text = ""
             strMessage = ""
             strQty = ""
@@ -620,6 +627,7 @@ Public Class frmLANTAZOQty
             LoadUI()
             blnSSU = True
         Catch ex As Exception
+            mblnEnterFailed = True
             lblMessage.Text = ex.Message
         End Try
     End Sub
@@ -718,9 +726,9 @@ Public Class frmLANTAZOQty
                             strUM1 = "SSU"
                     End Select
                 Case 1
-                    ' On credit orders a unit below the standard sell unit shows its own name even
+                    ' On credit and quote orders a unit below the standard sell unit shows its own name even
                     ' without the "Y" flag. This matches the credit list built in PopulateUnitCBO.
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.strStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.strStdSell) Then
                         strUM1 = mobjItem.strUM1
                     Else
                         If mobjItem.strU1SS = "Y" Then
@@ -730,7 +738,7 @@ Public Class frmLANTAZOQty
                         End If
                     End If
                 Case 2
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.strStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.strStdSell) Then
                         strUM1 = mobjItem.strUM2
                     Else
                         If mobjItem.strU2SS = "Y" Then
@@ -741,7 +749,7 @@ Public Class frmLANTAZOQty
 
                     End If
                 Case 3
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.strStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.strStdSell) Then
                         strUM1 = mobjItem.strUM3
                     Else
                         If mobjItem.strU3SS = "Y" Then
@@ -751,7 +759,7 @@ Public Class frmLANTAZOQty
                         End If
                     End If
                 Case 4
-                    If mstrOrderType = "1" And pintUnit < Val(mobjItem.strStdSell) Then
+                    If (mstrOrderType = "1" Or mstrOrderType = "5") And pintUnit < Val(mobjItem.strStdSell) Then
                         strUM1 = mobjItem.strUM4
                     Else
                         If mobjItem.strU4SS = "Y" Then
