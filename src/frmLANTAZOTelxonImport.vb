@@ -120,8 +120,8 @@ Public Class frmLANTAZOTelxonImport
             intFinis = strData.IndexOf("!")
             If intStart >= 0 And intFinis >= 0 Then
                lbxCommMessages.Items.Add("")
-               lbxCommMessages.Items.Add(strData.Substring(intStart, intFinis))
-               ProcessOrders(strData.Substring((intStart), intFinis))
+               lbxCommMessages.Items.Add(strData.Substring(intStart, intFinis - intStart))
+               ProcessOrders(strData.Substring((intStart), intFinis - intStart))
             Else
                lbxCommMessages.Items.Add(strData)
             End If
@@ -152,7 +152,7 @@ Public Class frmLANTAZOTelxonImport
          dtLin.Columns.Add("Item")
          dtLin.Columns.Add("Quantity")
 
-         Dim intIndex As Integer = 1
+         Dim intIndex As Integer = 0
          Dim intLineIndex As Integer = 1
          Dim pdr As DataRow
          Dim astrLine() As Char = pstrLine.ToCharArray
@@ -168,6 +168,7 @@ Public Class frmLANTAZOTelxonImport
                ' after any other field just closes it.
                Case "&" 'ends stuff
                   If mblnOrdMsg Then
+                     intIndex += 1
                      pdr = dtHdr.NewRow
                      pdr("Index") = intIndex
                      pdr("Salesrep") = mstrSalesrep
@@ -247,6 +248,7 @@ Public Class frmLANTAZOTelxonImport
                   ' values gathered so far. bAddNeeded keeps it to one header per call.
                   If bAddNeeded Then
                      bAddNeeded = False
+                     intIndex += 1
                      pdr = dtHdr.NewRow
                      pdr("Index") = intIndex
                      pdr("Salesrep") = mstrSalesrep
@@ -338,8 +340,8 @@ Public Class frmLANTAZOTelxonImport
    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
       Try
 
-         ' The port is closed before any files are written. Errors from saving are swallowed, and
-         ' the form still closes with OK.
+         ' The port is closed before any files are written. If an order cannot be saved, the
+         ' error is shown and the form stays open.
          If mclsTelxon.isClosed(mstrError) Then
          Else
             mclsTelxon.CloseCom(mstrError)
@@ -349,7 +351,10 @@ Public Class frmLANTAZOTelxonImport
          ' Writes one order file for each header row shown in the grid.
          For I As Integer = 0 To dgOrdHdr.Rows.Count() - 1
             Dim pdr As DataGridViewRow = dgOrdHdr.Rows(I)
-            SaveOrder(pdr)
+            If Not SaveOrder(pdr) Then
+               MsgBox(mstrError)
+               Exit Sub
+            End If
 
          Next
 
