@@ -14,6 +14,7 @@ Public Class frmLANTAZOVoidsReport
     Private mstrError As String = ""
     Private mstrSearchData As String = ""
     Private mintCurrrentRow As Integer = 0
+    Private mblnLineFailed As Boolean = False
 
     Private Sub frmLANTAZOVoidsReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -32,7 +33,9 @@ Public Class frmLANTAZOVoidsReport
             ' changes in the parent are not seen by this form.
             mstrDefaultUnit = CStr(frmParent.cboUnit.SelectedIndex)
 
-            LoadGrid()
+            If LoadGrid() = False Then
+                strMessage(mstrError, 1)
+            End If
 
             Me.Location = New Point(20, 20)
         Catch ex As Exception
@@ -117,8 +120,7 @@ Public Class frmLANTAZOVoidsReport
 
             Return True
         Catch ex As Exception
-            ' Failure is recorded only in mstrError. The Load handler ignores the return value, so
-            ' nothing is displayed.
+            ' Failure is recorded in mstrError. The Load handler displays it when False is returned.
             mstrError = ex.Message
             Return False
         End Try
@@ -214,12 +216,22 @@ Public Class frmLANTAZOVoidsReport
 
             dg.Item("Qty", pintRow).Value = lintNewValue
 
-            ' Going from 0 to 1 creates the order line, and every later click updates it. Both use
-            ' the unit captured from the parent at load, not this row's Unit cell.
+            ' Going from 0 to 1 creates the order line with the unit captured from the parent at
+            ' load. Later clicks use that unit too, unless the row's Unit cell holds a unit other
+            ' than the standard sell unit (set by a unit click), which the line then has.
+            Dim lstrUnit As String = strLineUnit(pintRow)
+
+            mblnLineFailed = False
             If lintCurrentValue = 0 Then
                 AddItemLine(CStr(dg.Item("ItemNum", pintRow).Value), mstrDefaultUnit, CStr(lintNewValue))
             Else
-                UpdateItemLine(CStr(dg.Item("ItemNum", pintRow).Value), mstrDefaultUnit, CStr(lintNewValue))
+                UpdateItemLine(CStr(dg.Item("ItemNum", pintRow).Value), lstrUnit, CStr(lintNewValue))
+            End If
+
+            ' The order line was not changed, so the grid keeps the previous quantity.
+            If mblnLineFailed Then
+                dg.Item("Qty", pintRow).Value = lintCurrentValue
+                Return False
             End If
 
             dg.Update()
@@ -291,9 +303,9 @@ Public Class frmLANTAZOVoidsReport
 
             ' A quantity of zero deletes the order line instead of updating it.
             If lintNewValue = 0 Then
-                DeleteItemLine(CStr(dg.Item("ItemNum", pintRow).Value), mstrDefaultUnit)
+                DeleteItemLine(CStr(dg.Item("ItemNum", pintRow).Value), strLineUnit(pintRow))
             Else
-                UpdateItemLine(CStr(dg.Item("ItemNum", pintRow).Value), mstrDefaultUnit, CStr(lintNewValue))
+                UpdateItemLine(CStr(dg.Item("ItemNum", pintRow).Value), strLineUnit(pintRow), CStr(lintNewValue))
             End If
 
             dg.Update()
@@ -318,6 +330,18 @@ Public Class frmLANTAZOVoidsReport
             strMessage(mstrError, 1)
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' The unit of the row's order line: the row's Unit cell when it differs from StdSell (a unit
+    ''' click set it), otherwise the unit the line was added with.
+    ''' </summary>
+    Private Function strLineUnit(ByVal pintRow As Integer) As String
+        If Not dg.Item("Unit", pintRow).Value Is System.DBNull.Value AndAlso Val(dg.Item("Unit", pintRow).Value) > 0 _
+            AndAlso Val(dg.Item("Unit", pintRow).Value) <> Val(dg.Item("StdSell", pintRow).Value) Then
+            Return CStr(dg.Item("Unit", pintRow).Value)
+        End If
+        Return mstrDefaultUnit
     End Function
 
     Private Function PerformUpdateUnit(ByVal pintRow As Integer, ByVal pintCol As Integer) As Boolean
@@ -436,6 +460,7 @@ Public Class frmLANTAZOVoidsReport
         Try
             ' On failure the order lines' own error text becomes the message shown.
             If objSettings.objSelOrder.objLines.AddItem(pstrItemNo, CInt(pstrQty), pstrUnit) = False Then
+                mblnLineFailed = True
                 Throw New Exception(objSettings.objSelOrder.objLines.strError)
             Else
                 LoadGrid()
@@ -452,6 +477,7 @@ Public Class frmLANTAZOVoidsReport
 
         Try
             If objSettings.objSelOrder.objLines.UpdateQty(pstrItemNo, CInt(pstrQty), pstrUnit) = False Then
+                mblnLineFailed = True
                 Throw New Exception(objSettings.objSelOrder.objLines.strError)
             Else
                 LoadGrid()
