@@ -359,6 +359,7 @@ Module modLANTAZOGlobals
         Dim tstrBarcode As String
         Dim pobjItem As clsLANTAZOItem
         Dim pint As Integer
+        Dim blnFound As Boolean = False
         Try
             tstrBarcode = pstrBarcode
             pobjItem = New clsLANTAZOItem
@@ -369,13 +370,15 @@ Module modLANTAZOGlobals
             If (objSettings.blnMultipleWarehouse) Then
                 If (objSettings.objSelOrder.objLines.FindWhseItem(objSettings.strWarehouse(0), tstrBarcode, pstrUnit)) Then
                     pobjLine = objSettings.objSelOrder.objLines.objSelLine
+                    blnFound = True
                 End If
             Else ''single warehouse...
                 If (objSettings.objSelOrder.objLines.FindWhseItem(objSettings.strWarehouse(0), tstrBarcode, pstrUnit)) Then
                     pobjLine = objSettings.objSelOrder.objLines.objSelLine
+                    blnFound = True
                 End If
             End If
-            If (Not (pobjItem.strItemNum = strNull)) Then ''Item found in items file
+            If (blnFound) Then ''Item found in items file
                 Return True
             Else ''Not found in items file
                 mstrError = "Item not in items file"
