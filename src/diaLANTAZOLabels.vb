@@ -239,6 +239,7 @@ Public Class diaLANTAZOLabels
             End If
 
         Catch ex As Exception
+            mstrError = ex.Message
             AddToLog("Couldn't reload: " & mstrError)
         End Try
     End Sub
@@ -788,7 +789,7 @@ Public Class diaLANTAZOLabels
             mcls.blnExcludeLogo = chkExcLogo.Checked
             mcls.blnExcludeRetail = chkExcRetail.Checked
             If Not mcls.ExportToPDF() Then
-                mstrMessage += "Could not export the labels.  " & mcls.strError
+                mstrMessage = "Could not export the labels.  " & mcls.strError
                 Throw New Exception(mstrMessage)
             End If
 

@@ -381,7 +381,7 @@ Partial Public Class frmLANTAZOOrderEdit
             If objSettings.ExportToPDF(objSettings.strPDFOrder) Then
             Else
 
-                mstrMessage += "Could not export " & objSettings.strPDFOrder & "."
+                mstrMessage = "Could not export " & objSettings.strPDFOrder & "."
             End If
 
             If mstrMessage.Length > 0 Then MsgBox(mstrMessage)

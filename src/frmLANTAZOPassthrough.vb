@@ -132,7 +132,7 @@ Public Class frmLANTAZOPassthrough
                     LoadDataFromUINoPrefix()
                 End If
                 If objSettings.ExportToPDF(objSettings.strPDFFilename) = False Then
-                    mstrMessage += "Could not export the scan sheet.  " & objSettings.strError
+                    mstrMessage = "Could not export the scan sheet.  " & objSettings.strError
                 End If
             End If
             If mstrMessage.Length > 0 Then MsgBox(mstrMessage)
