@@ -135,6 +135,12 @@ Public Class clsDOLabelVersions
                     If intLoop >= 1 Then
                         Throw
                     End If
+                    ' CreateDefaultVersions drops the table first, so it runs only when the table
+                    ' is missing. Any other query error is passed on.
+                    dbCommand.CommandText = "Select count(*) from sqlite_master where type = 'table' and name = 'Versions'"
+                    If CInt(dbCommand.ExecuteScalar()) > 0 Then
+                        Throw
+                    End If
                     'Try to create the table
                     If Not CreateDefaultVersions() Then
                         'Give up
