@@ -788,7 +788,7 @@ NextItem:
                             Exit For
                         Else
                             Try
-                                PrintLogo(lsngX, lsngY, msngLW, msngLH)
+                                If PrintLogo(lsngX, lsngY, msngLW, msngLH) = False Then Throw New Exception(mstrError)
                             Catch excp As Exception
                                 mstrError = "problem with logo"
                                 Throw New Exception(mstrError)
@@ -1019,6 +1019,7 @@ NextItem:
             lobjImg = Drawing.Image.FromFile(pstrFile)
 
             objDoc.DrawImage(lobjImg, lrecF, Drawing.ContentAlignment.MiddleCenter, ImageSizeModeEnum.Scale)
+            lobjImg.Dispose()
 
             Return True
 

@@ -745,9 +745,10 @@ Public Class clsPDFReport2
             ' by msngLogoH points. At (100, 50) with the defaults it starts at (110, 140) and is
             ' 20 × 20. The image is scaled to fit and centred.
             Dim rcW As New RectangleF(psngX + msngLogoX, psngY + msngLogoY, msngLogoW, msngLogoH)
-            Dim objImage = Image.FromFile(mstrLogoFile)
+            Using objImage = Image.FromFile(mstrLogoFile)
 
-            Me.objDoc.DrawImage(objImage, rcW, ContentAlignment.MiddleCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+                Me.objDoc.DrawImage(objImage, rcW, ContentAlignment.MiddleCenter, C1.C1Pdf.ImageSizeModeEnum.Scale)
+            End Using
             PrintLogo = True
         Catch ex As Exception
             mstrError = "problem with logo: " & ex.Message
