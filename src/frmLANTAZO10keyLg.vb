@@ -152,8 +152,8 @@ Public Class frmLANTAZO10keyLg
 
     ''' <summary>
     ''' Enter moves to the parent quantity box if it is enabled. Otherwise the quantity is forced to
-    ''' 1 and the parent validates the item, then the quantity. Back deletes one digit, and the
-    ''' keypad decimal key toggles Each.
+    ''' 1 and the parent validates the item, which also validates the quantity. Back deletes one
+    ''' digit, and the keypad decimal key toggles Each.
     ''' </summary>
     Private Sub ProcessKeyDown(ByVal pKey As System.Windows.Forms.Keys)
         Dim strPrevious As String
@@ -171,7 +171,6 @@ Public Class frmLANTAZO10keyLg
                     Else
                         frmParent.txtQty.Text = "1"
                         frmParent.ValidateItem2()
-                        frmParent.ValidateQty()
                     End If
                 Case Keys.Back
                     Me.ProcessBack()

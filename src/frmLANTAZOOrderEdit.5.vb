@@ -35,7 +35,8 @@ Partial Public Class frmLANTAZOOrderEdit
             End Try
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
         End Try
     End Sub
     Private Sub btnEmail_Click(sender As Object, e As System.EventArgs) Handles btnEmail.Click
@@ -52,7 +53,8 @@ Partial Public Class frmLANTAZOOrderEdit
             End Try
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
         End Try
     End Sub
     Private Sub btnInfobate_Click(sender As Object, e As System.EventArgs) Handles btnInfobate.Click
@@ -69,7 +71,8 @@ Partial Public Class frmLANTAZOOrderEdit
             End Try
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
         End Try
     End Sub
     Private Sub dgDO_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgDO.CellClick
