@@ -937,11 +937,11 @@ Public Class frmLANTAZOPassthrough
                 Case 0
                     strMessage("Data clear successfully!")
                 Case 1
-                    strMessage("Could not initialize the device at comm port " & lngComPort)
+                    Throw New Exception("Could not initialize the device at comm port " & lngComPort)
                 Case 2
-                    strMessage("Could not clear the data on the device at comm port " & lngComPort)
+                    Throw New Exception("Could not clear the data on the device at comm port " & lngComPort)
                 Case Else
-                    strMessage("Could not clear the data on the device at comm port " & lngComPort)
+                    Throw New Exception("Could not clear the data on the device at comm port " & lngComPort)
             End Select
 
             ProcessReturnCode("C", lngRCode)
