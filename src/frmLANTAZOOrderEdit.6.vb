@@ -629,7 +629,7 @@ Partial Public Class frmLANTAZOOrderEdit
                 ' Only digits and Backspace are allowed, so Val never sees a sign or a decimal
                 ' point from typed input.
                 Case "0" To "9"
-                    If strTemp.Length >= intMaxLen Then
+                    If strTemp.Length - Me.txtQty.SelectionLength >= intMaxLen Then
                         PlayBeep()
                         e.Handled = True
                         strMessage(strMsg & " cannot be greater than " & intMaxLen.ToString & " numbers.", 0)

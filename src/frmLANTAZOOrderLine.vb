@@ -277,7 +277,7 @@ Public Class frmLANTAZOOrderLine
                     e.Handled = True
                 Case ChrW(Keys.Back)
                 Case "0"c To "9"c
-                    If strTextBox.Length >= intMaxLength Then
+                    If strTextBox.Length - txtQty.SelectionLength >= intMaxLength Then
                         Beep()
                         e.Handled = True
                         strMessage(strFriendlyName & " cannot be greater than " & intMaxLength.ToString & " digits.", 0)
