@@ -11,8 +11,8 @@ Partial Public Class clsSQLDatabase
     ''' <summary>
     ''' Adds one layout version named "DO RSL 1-UP 1 1/8 by  1 7/8" for the given sheet, with seven
     ''' field placements, all in one transaction. Nothing checks for an existing version of this
-    ''' name, so each call adds another LabelVersions row. Returns False only when opening the
-    ''' connection or the outer block throws.
+    ''' name, so each call adds another LabelVersions row. Returns False when an insert fails or
+    ''' the connection cannot be opened.
     ''' </summary>
     Public Function AddRSL1UP118by178(ByVal pintSheetID As Integer, ByVal pintLabWidthPixels As Single) As Boolean
         AddRSL1UP118by178 = False
@@ -185,6 +185,7 @@ Partial Public Class clsSQLDatabase
                         ' Commit only after every row succeeded, so a sheet never gets a version
                         ' with only some of its fields.
                         transactionTemp.Commit()
+                        AddRSL1UP118by178 = True
 
                     Catch ex As Exception
                         ' Any failed insert lands here. The rollback also removes the
@@ -198,9 +199,6 @@ Partial Public Class clsSQLDatabase
                 commandTemp.Dispose()
                 commandTemp = Nothing
             End Using
-            ' Reached once the connection closes, whether the inner block committed or rolled
-            ' back.
-            AddRSL1UP118by178 = True
         Catch ex As Exception
             ' Only failures outside the transaction block, such as opening the connection, are
             ' logged.
@@ -388,6 +386,7 @@ Partial Public Class clsSQLDatabase
 
                         ' All eight rows are committed together, or none are.
                         transactionTemp.Commit()
+                        AddRSLVersion1 = True
 
                     Catch ex As Exception
                         ' The rollback also removes the new LabelVersions row. The message is kept
@@ -401,8 +400,6 @@ Partial Public Class clsSQLDatabase
                 commandTemp.Dispose()
                 commandTemp = Nothing
             End Using
-            ' Set once the connection closes, whether the inner block committed or rolled back.
-            AddRSLVersion1 = True
         Catch ex As Exception
             mstrError = ex.Message
             AddToLog(" *** : AddRSLVersion1 " & mstrError)
@@ -581,6 +578,7 @@ Partial Public Class clsSQLDatabase
 
                         ' All seven rows are committed together, or none are.
                         transactionTemp.Commit()
+                        AddRSLVersion2 = True
 
                     Catch ex As Exception
                         ' The rollback also removes the new LabelVersions row. The message is kept
@@ -594,10 +592,8 @@ Partial Public Class clsSQLDatabase
                 commandTemp.Dispose()
                 commandTemp = Nothing
             End Using
-            AddRSLVersion2 = True
         Catch ex As Exception
-            ' Only failures outside the transaction block are logged, and only those make the
-            ' method return False.
+            ' Only failures outside the transaction block are logged.
             mstrError = ex.Message
             AddToLog(" *** : AddRSLVersion2 " & mstrError)
             AddRSLVersion2 = False
