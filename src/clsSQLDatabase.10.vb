@@ -797,7 +797,7 @@ Partial Public Class clsSQLDatabase
                 Dim objSQLCmd As SQLiteCommand = objConn.CreateCommand()
                 ' If the table does not exist, the DROP fails and is only logged. The CREATE below
                 ' still runs, so this also works on a new database. Each step has its own Try, and
-                ' the function always returns True.
+                ' the function returns True once the CREATE succeeds.
                 strSQL = "DROP Table ScanS "
                 objSQLCmd.CommandText = strSQL
                 objSQLCmd.ExecuteNonQuery()
@@ -820,6 +820,7 @@ Partial Public Class clsSQLDatabase
                 strSQL = "CREATE TABLE SCANS (UPC varchar(15) NOT NULL , ItemNum varchar(6) NOT NULL , Unit varchar(1) NOT NULL , EffDt varchar(8), Seqno varchar(3), Status varchar(1)); "
                 objSQLCmd.CommandText = strSQL
                 objSQLCmd.ExecuteNonQuery()
+                blnSuccess = True
                 objSQLCmd.Dispose()
                 objSQLCmd = Nothing
             End Using
@@ -828,7 +829,6 @@ Partial Public Class clsSQLDatabase
             AddToLog(" *** : Couldn't create data table :" & mstrError)
             blnSuccess = False
         End Try
-        blnSuccess = True
         Return blnSuccess
     End Function
 

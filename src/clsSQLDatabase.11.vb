@@ -351,6 +351,7 @@ Partial Public Class clsSQLDatabase
                     "Slsrep Varchar(6)); "
                 cmd.CommandText = strSQL
                 cmd.ExecuteNonQuery()
+                blnOK = True
                 cmd.Dispose()
                 cmd = Nothing
             End Using
@@ -360,7 +361,6 @@ Partial Public Class clsSQLDatabase
             blnOK = False
         End Try
 
-        blnOK = True
         Return blnOK
     End Function
     ''' <summary>
