@@ -219,6 +219,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage += "Failed to download file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
             If DisconnectFromHost() Then
@@ -266,6 +267,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage += "Failed to delete file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
             If DisconnectFromHost() Then
@@ -639,6 +641,7 @@ Public Class clsFTPUploadV5
                 If Not blnFTP Then
                     mstrDOLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
@@ -756,6 +759,7 @@ goa:
                 If Not blnFTP Then
                     mstrDOLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
@@ -864,6 +868,7 @@ goa:
                 If Not blnFTP Then
                     mstrDOLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
@@ -1091,6 +1096,7 @@ goa:
                 If Not blnFTP Then
                     mstrDOLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
@@ -1208,6 +1214,7 @@ goa:
                 If Not blnFTP Then
                     mstrDOSRLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOSRLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOSRLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
@@ -1553,6 +1560,7 @@ goa:
             If Not DownloadFile Then
                 mstrMessage += "Invalid Remote Directory: DEVICES" & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                Exit Function
             Else
                 mstrMessage += "Changed to remote directory: " & mftp.GetCurrentRemoteDir & vbCrLf
             End If
