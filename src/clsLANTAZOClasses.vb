@@ -809,6 +809,7 @@ Public Class clsLANTAZOClasses
                     mdtSalesClasses.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtSalesClasses.Rows.Count)
 
@@ -884,6 +885,7 @@ Public Class clsLANTAZOClasses
                     mdtSalesClasses.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtSalesClasses.Rows.Count)
 
@@ -1013,6 +1015,7 @@ Public Class clsLANTAZOClasses
                     mdtProductClasses.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtProductClasses.Rows.Count)
 
@@ -1143,6 +1146,7 @@ Public Class clsLANTAZOClasses
                     mdtBrands.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtBrands.Rows.Count)
 
@@ -1271,6 +1275,7 @@ Public Class clsLANTAZOClasses
                     mdtProductHeadings.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtProductHeadings.Rows.Count)
 
