@@ -158,7 +158,7 @@ Public Class clsLANTAZOClass
     Public Function FillBrand(ByVal pdr As DataRow) As Boolean
         Try
             mstrTopic = pdr(1)
-            If mstrTopic = "??" Then
+            If mstrTopic = "BR" Then
                 mstrBrand = pdr(3)
                 mstrBrandDesc = pdr(4)
             Else
