@@ -1129,6 +1129,7 @@ Public Class clsSQLOrder
             End Try
 
             Try
+                Dim strMsg As String = mstrMessage
                 Select Case mintType
                     Case 0  ' orders
 
@@ -1140,12 +1141,12 @@ Public Class clsSQLOrder
                         ' For type 3 the message is prefixed with "SHIP " and the six-character
                         ' ship date, or with "SHIP 000000" when the ship date is not six
                         ' characters. The prefix takes 11 of the 23 message characters, leaving 12
-                        ' for the user's text. It is written into mstrMessage itself, so each
-                        ' further call adds another prefix.
+                        ' for the user's text. It goes into strMsg only, so mstrMessage keeps
+                        ' the user's text and each call writes a single prefix.
                         If strShipDate.Trim.Length = 6 Then
-                            mstrMessage = "SHIP " & strShipDate & mstrMessage
+                            strMsg = "SHIP " & strShipDate & mstrMessage
                         Else
-                            mstrMessage = "SHIP 000000" & mstrMessage
+                            strMsg = "SHIP 000000" & mstrMessage
                         End If
 
                     Case 4
@@ -1156,10 +1157,10 @@ Public Class clsSQLOrder
                 End Select
                 ' Longer messages are cut to 23 characters and shorter ones are padded, so the
                 ' field width stays fixed.
-                If mstrMessage.Length > mintMessageLength Then
-                    strField = mstrMessage.Substring(0, mintMessageLength)
+                If strMsg.Length > mintMessageLength Then
+                    strField = strMsg.Substring(0, mintMessageLength)
                 Else
-                    strField = mstrMessage
+                    strField = strMsg
                 End If
                 strField = strField.PadRight(mintMessageLength)
 
