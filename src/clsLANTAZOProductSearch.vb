@@ -24,7 +24,7 @@ Public Class clsLANTAZOProductSearch
         Dim ex As Exception
 
         Try
-            mdtHistory.Clear()
+            If mdtHistory IsNot objSettings.objItems.dt Then mdtHistory.Clear()
             mdtHistory = Nothing
         Catch ex
         End Try
