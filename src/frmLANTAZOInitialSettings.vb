@@ -632,6 +632,10 @@ Public Class frmLANTAZOInitialSettings
             strMessageBox(mstrError, 1)
         End Try
     End Sub
+    Private Sub frmLANTAZOInitialSettings_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
+    End Sub
+
     Private Sub DetectScreenRotation(ByVal sender As Object, ByVal e As EventArgs)
         Try
             strMessage("Screen Rotation Detected: " & gobjSettings.Orientation, 0)

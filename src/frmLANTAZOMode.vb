@@ -765,6 +765,10 @@ Public Class frmLANTAZOMode
         End Try
     End Sub
 
+    Private Sub frmLANTAZOMode_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
+    End Sub
+
     Private Sub DetectScreenRotation(ByVal sender As Object, ByVal e As EventArgs)
         Try
             Dim bnds As Rectangle

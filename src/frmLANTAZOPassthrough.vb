@@ -1131,6 +1131,10 @@ Public Class frmLANTAZOPassthrough
         End Try
 
     End Sub
+    Private Sub frmLANTAZOPassthrough_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
+    End Sub
+
     Private Sub DetectScreenRotation(ByVal sender As Object, ByVal e As EventArgs)
         Try
             strMessage("Screen Rotation Detected: " & gobjSettings.Orientation())

@@ -765,6 +765,10 @@ Public Class frmLANTAZOTelxonImport
       End Try
    End Sub
 
+   Private Sub frmLANTAZOTelxonImport_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+      RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
+   End Sub
+
    Private Sub DetectScreenRotation(ByVal sender As Object, ByVal e As System.EventArgs)
       Try
          strMessage("Screen Rotation Detected: " & gobjSettings.Orientation(), 0)
