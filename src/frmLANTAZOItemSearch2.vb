@@ -50,8 +50,7 @@ Public Class frmLANTAZOItemSearch2
     Public strData As String = ""
     ''' <summary>
     ''' Index of the grid row that the keypad and unit buttons act on. It indexes the grid as
-    ''' currently sorted, so a reload that returns rows in a different order changes which item it
-    ''' points at.
+    ''' currently sorted, so AddItemLine and UpdateItemLine find the item again after their reload.
     ''' </summary>
     Private mintCurrrentRow As Integer = 0
     Private mstrItemNum As String = ""
@@ -1237,6 +1236,7 @@ Public Class frmLANTAZOItemSearch2
     ''' Exceptions here are shown on the message line.
     ''' </summary>
     Private Sub btnU1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnU1.Click
+        Dim intUndoQty As Integer = -1
         Try
             lblMessage.Text = ""
             Dim strTemp As String = ""
@@ -1296,6 +1296,7 @@ Public Class frmLANTAZOItemSearch2
                     End Select
             End Select
             If Not intCurrentQty = intQty Then blnUndo = True
+            intUndoQty = intCurrentQty
 
             If intCurrentQty = 0 Then
                 If intQty = 0 Then
@@ -1311,6 +1312,7 @@ Public Class frmLANTAZOItemSearch2
             Else
                 Call UpdateItemLine(dg.Item("ItemNum", mintCurrrentRow).Value, strUnit, intQty)
             End If
+            intUndoQty = -1
             Call dg.Update()
 
             Call RefreshLineDetail()
@@ -1329,6 +1331,7 @@ Public Class frmLANTAZOItemSearch2
             blnSSU = True
 
         Catch ex As Exception
+            If intUndoQty >= 0 Then dg.Item("U1Qty", mintCurrrentRow).Value = intUndoQty
             lblMessage.Text = ex.Message
         End Try
 
@@ -1338,6 +1341,7 @@ Public Class frmLANTAZOItemSearch2
     ''' Same as btnU1_Click for unit 2; code "0" is used when StdSell is "2".
     ''' </summary>
     Private Sub btnU2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnU2.Click
+        Dim intUndoQty As Integer = -1
         Try
             lblMessage.Text = ""
             Dim strTemp As String = ""
@@ -1394,6 +1398,7 @@ Public Class frmLANTAZOItemSearch2
                     End Select
             End Select
             If Not intCurrentQty = intQty Then blnUndo = True
+            intUndoQty = intCurrentQty
 
             If intCurrentQty = 0 Then
                 If intQty = 0 Then
@@ -1409,6 +1414,7 @@ Public Class frmLANTAZOItemSearch2
             Else
                 Call UpdateItemLine(dg.Item("ItemNum", mintCurrrentRow).Value, strUnit, intQty)
             End If
+            intUndoQty = -1
             Call dg.Update()
 
             Call RefreshLineDetail()
@@ -1427,6 +1433,7 @@ Public Class frmLANTAZOItemSearch2
             blnSSU = True
 
         Catch ex As Exception
+            If intUndoQty >= 0 Then dg.Item("U2Qty", mintCurrrentRow).Value = intUndoQty
             lblMessage.Text = ex.Message
         End Try
 
@@ -1436,6 +1443,7 @@ Public Class frmLANTAZOItemSearch2
     ''' Same as btnU1_Click for unit 3; code "0" is used when StdSell is "3".
     ''' </summary>
     Private Sub btnU3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnU3.Click
+        Dim intUndoQty As Integer = -1
         Try
             lblMessage.Text = ""
             Dim strTemp As String = ""
@@ -1492,6 +1500,7 @@ Public Class frmLANTAZOItemSearch2
                     End Select
             End Select
             If Not intCurrentQty = intQty Then blnUndo = True
+            intUndoQty = intCurrentQty
 
             If intCurrentQty = 0 Then
                 If intQty = 0 Then
@@ -1507,6 +1516,7 @@ Public Class frmLANTAZOItemSearch2
             Else
                 Call UpdateItemLine(dg.Item("ItemNum", mintCurrrentRow).Value, strUnit, intQty)
             End If
+            intUndoQty = -1
             Call dg.Update()
 
             Call RefreshLineDetail()
@@ -1525,6 +1535,7 @@ Public Class frmLANTAZOItemSearch2
             blnSSU = True
 
         Catch ex As Exception
+            If intUndoQty >= 0 Then dg.Item("U3Qty", mintCurrrentRow).Value = intUndoQty
             lblMessage.Text = ex.Message
         End Try
 
@@ -1627,6 +1638,9 @@ Public Class frmLANTAZOItemSearch2
                 Throw New Exception(objSettings.objSelOrder.objLines.strError)
             End If
             Call Me.LoadGrid()
+            For Each dgRow As DataGridViewRow In dg.Rows
+                If Convert.ToString(dgRow.Cells("ItemNum").Value) = pstrItemNo Then mintCurrrentRow = dgRow.Index
+            Next
 
             Call frmParent.PlaySound("QtyUpdated")
             Call frmParent.RefreshGridNew()
