@@ -64,10 +64,13 @@ Public Class OrdersTests
 
     ''' The main grid lists the order; Space, a click in column 0 and Enter toggle it between
     ''' ready and held; the context menu's Edit, Edit Selected and Create New open the order screen, and
-    ''' Delete marks the order deleted.
+    ''' Delete marks the order deleted; Space on an order with no lines leaves it unsent.
     <Fact>
     Public Sub MainGridTogglesEditsAndDeletesOrders()
         Dim intID As Integer = NewOrder()
+        objSettings.objSelOrder = New clsSQLOrder With {.strCustNum = CustNum}
+        Assert.True(objSettings.objSelOrder.SaveOrder())
+        Dim intEmpty As Integer = objSettings.objSelOrder.intOrderID
         Dim lstOpened As New List(Of String)
         Using ans As New ModalAnswerer(Function(dia)
                                            If TypeOf dia Is frmLANTAZOOrderEdit Then lstOpened.Add(objSettings.objSelOrder.intOrderID.ToString)
@@ -107,6 +110,12 @@ Public Class OrdersTests
                 Application.DoEvents()
                 Assert.Equal(9L, Status(intID))
                 Assert.DoesNotContain(dg.Rows.Cast(Of DataGridViewRow), Function(r) CInt(r.Cells(5).Value) = intID)
+
+                Dim intSeen As Integer = ans.Texts.Count
+                dg.CurrentCell = dg.Rows(RowOf(dg, 5, intEmpty)).Cells(0)
+                Raise(dg, "OnKeyDown", New KeyEventArgs(Keys.Space))
+                Assert.Equal(0L, Status(intEmpty))
+                Assert.Contains("Add items to order before sending", String.Join(" ", ans.Texts.Skip(intSeen)))
             End Using
         End Using
     End Sub
