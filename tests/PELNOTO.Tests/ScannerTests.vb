@@ -323,7 +323,7 @@ Public Class ScannerTests
     End Sub
 
     ''' Job 4: opening the screen reads the device's text into the header and line grids, and
-    ''' Import writes the order file into the export folder.
+    ''' Import writes each order's file, with only its own lines, into the export folder.
     <Fact>
     Public Sub TelxonImportWritesOrderFile()
         objSettings.strColDevPort = "2"
@@ -333,21 +333,25 @@ Public Class ScannerTests
             File.Delete(strOld)
         Next
         Dim strFile As String = "H000345" & CStr(objSettings.intLastOrderNumber + 1).PadLeft(6, "0"c) & "O99999999.ORD"
-        clsTelxon.LoadData("Connected^#V1&S000012&C000345&R01&MRUSH&I000123&Q5&I456789&Q12&!^")
+        Dim strFile2 As String = "H000678" & strFile.Substring(7)
+        clsTelxon.LoadData("Connected^#V1&S000012&C000345&R01&MRUSH&I000123&Q5&I456789&Q12&C000678&MNEXT&I000777&Q3&!^")
         Using ans As New ModalAnswerer(DialogResult.OK), frm As New frmLANTAZOTelxonImport
             frm.Show()
             Application.DoEvents()
             frm.TabControl1.SelectedTab = frm.TabPage2
             Application.DoEvents()
-            Assert.Equal(1, frm.dgOrdHdr.Rows.Count)
-            Assert.Equal(2, frm.dgOrdLines.Rows.Count)
+            Assert.Equal(2, frm.dgOrdHdr.Rows.Count)
+            Assert.Equal(3, frm.dgOrdLines.Rows.Count)
             frm.OK_Button.PerformClick()
             Assert.Empty(ans.Texts)
         End Using
-        Assert.Equal({strFile}, Directory.GetFiles(strExport, "H*.ORD").Select(Function(f) Path.GetFileName(f)).ToArray)
+        Assert.Equal({strFile, strFile2}, Directory.GetFiles(strExport, "H*.ORD").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
         Assert.Equal({"W" & objSettings.strDefaultWarehouse,
                       "H00001200000345  " & "RUSH".PadRight(23) & Space(6) & "01".PadRight(6) & Space(22) & "D",
                       "I000123       0005 0000000  ",
                       "I456789       0012 0000000  "}, File.ReadAllLines(Path.Combine(strExport, strFile)))
+        Assert.Equal({"W" & objSettings.strDefaultWarehouse,
+                      "H00001200000678  " & "NEXT".PadRight(23) & Space(6) & "01".PadRight(6) & Space(22) & "D",
+                      "I000777       0003 0000000  "}, File.ReadAllLines(Path.Combine(strExport, strFile2)))
     End Sub
 End Class
