@@ -224,7 +224,8 @@ Public Class LabelTests
         ' The 27 quantity codes are images: one line each after the list's two header lines.
         Assert.Equal(27, Poppler("pdfimages", strPdf).Trim.Split(CChar(vbLf)).Length - 2)
     End Sub
-    ''' A labels PDF that cannot be written is reported as such on the labels dialog.
+    ''' A labels PDF that cannot be written is reported as such on the labels dialog, once
+    ''' however often OK is pressed.
     <Fact>
     Public Sub LabelsDialogReportsALabelsPdfThatCannotBeWritten()
         Dim strPdf = Path.Combine(objSettings.strRetailLabelsPath, "clsPDFRetailLabels.pdf")
@@ -239,6 +240,8 @@ Public Class LabelTests
                     Application.DoEvents()
                     frm.OK_Button.PerformClick()
                     Assert.StartsWith("Could not export the labels.", frm.lblMessage.Text)
+                    frm.OK_Button.PerformClick()
+                    Assert.Equal(1, Text.RegularExpressions.Regex.Matches(frm.lblMessage.Text, "Could not export the labels\.").Count)
                 End Using
             End Using
         Finally
