@@ -318,11 +318,12 @@ Public Class HistoryTests
         Assert.Equal("1/3", strLine)
     End Sub
 
-    ''' The voids report lists the customer's void items; a Qty click adds the item to the order.
+    ''' The voids report lists the customer's void items; a Qty click adds the item to the order,
+    ''' and later Qty clicks raise that line, also after a Unit click has changed its unit.
     <Fact>
     Public Sub VoidsReportAddsAVoidItem()
         Dim restore = ImportData()
-        Dim strItems As String = "", strLine As String = ""
+        Dim strItems As String = "", strLine As String = "", strTwo As String = "", strUnit As String = "", strGrid As String = ""
         Try
             WithOrderScreen(Sub(frm) frm.btnVoids.PerformClick(),
                             Sub(frmH As frmLANTAZOVoidsReport)
@@ -330,12 +331,21 @@ Public Class HistoryTests
                                 strItems = String.Join(",", dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ItemNum").Value))
                                 Raise(dg, "CellClick", "Qty", 0)
                                 strLine = OrderLine("000102")
+                                Raise(dg, "CellClick", "Qty", 0)
+                                strTwo = OrderLine("000102")
+                                Raise(dg, "CellClick", "Unit", 0)
+                                Raise(dg, "CellClick", "Qty", 0)
+                                strUnit = OrderLine("000102")
+                                strGrid = dg("Qty", 0).Value & "/" & dg("Unit", 0).Value
                             End Sub)
         Finally
             restore()
         End Try
         Assert.Equal("000102", strItems)
         Assert.Equal("1/0", strLine)
+        Assert.Equal("2/0", strTwo)
+        Assert.Equal("3/3", strUnit)
+        Assert.Equal("3/3", strGrid)
     End Sub
 
     ''' A database made new has CUSTHIST.LastPurch, so the second customer history loads before
