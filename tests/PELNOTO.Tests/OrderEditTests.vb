@@ -313,8 +313,8 @@ Public Class OrderEditTests
 
     ''' On a credit order the Qty cell changes the quantity or deletes with 0, the UM cell changes
     ''' the unit, the CR cell changes the line's reason, the menu's Edit changes quantity, price and
-    ''' reason on the line edit screen (a Cancel there after typing leaves the line), the menu's
-    ''' Delete and Delete Line delete; totals follow.
+    ''' reason on the line edit screen (a Cancel there after typing, or a close after a refused Save,
+    ''' leaves the line), the menu's Delete and Delete Line delete; totals follow.
     <Fact>
     Public Sub LinesAreChangedAndDeletedFromTheGrid()
         OnNewOrder(Sub(frm)
@@ -360,6 +360,19 @@ Public Class OrderEditTests
                                                             l.txtQty.Text = "9"
                                                             l.btnCancel.PerformClick()
                                                         End Sub)
+                       ClickCell(frm, "Item", 1)
+                       OnDialog(Of frmLANTAZOOrderLine)(Sub() frm.EditToolStripMenuItem.PerformClick(),
+                                                        Sub(l)
+                                                            l.txtQty.Focus()
+                                                            l.txtQty.Text = "4"
+                                                            l.txtNewPrice.Focus()
+                                                            l.txtNewPrice.Text = "9999"
+                                                            l.btnSave.PerformClick()
+                                                            Assert.Equal("Price can't be greater than 999.99", l.lblMessage.Text)
+                                                            l.Close()
+                                                        End Sub)
+                       Assert.Equal({"2", "0"}, {CStr(DbScalar("SELECT Qty FROM OrderLines WHERE ItemNum = '100001' AND OrderID = " & frm.txtRemoteOrderNo.Text)),
+                                                 CStr(DbScalar("SELECT Price FROM OrderLines WHERE ItemNum = '100001' AND OrderID = " & frm.txtRemoteOrderNo.Text))})
                        Assert.Equal({"4", "2"}, GridColumn(frm, "Qty"))
                        Assert.Equal({"O", "O"}, GridColumn(frm, "CR"))
                        Assert.Equal("60.00", frm.lblOrdTot.Text)
