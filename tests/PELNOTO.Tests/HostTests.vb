@@ -232,12 +232,14 @@ Public Class HostTests
         End Using
     End Sub
 
-    ''' Update Products downloads CLASSES.DAT (classes on) and ITEMS.DAT and imports both.
+    ''' Update Products downloads CLASSES.DAT (classes on) and ITEMS.DAT and imports both, brand
+    ''' names included.
     <Fact>
     Public Sub UpdateProductsImportsClassesAndItems()
         Dim strDAC As String = UseCustomerHost()
         objSettings.blnDACClasses = True
-        File.WriteAllLines(Path.Combine(strDAC, "OUT", "CLASSES.DAT"), {Fixed(strCatDTColumnLengths, "", "IC", "", "10", "Hardware")})
+        File.WriteAllLines(Path.Combine(strDAC, "OUT", "CLASSES.DAT"), {Fixed(strCatDTColumnLengths, "", "IC", "", "10", "Hardware"),
+                                                                       Fixed(strBrandDTColumnLengths, "", "BR", "", "ACME", "Acme Tools")})
         File.WriteAllLines(Path.Combine(strDAC, "OUT", "ITEMS.DAT"), {ItemLine("123456", "Snow Shovel"), ItemLine("123457", "Ice Scraper")})
         Using frm As frmDEPmain = NewMain()
             Using ans As New ModalAnswerer(DialogResult.OK)
@@ -245,6 +247,7 @@ Public Class HostTests
                 Assert.Empty(ans.Texts)
             End Using
             Assert.Equal("Hardware", CStr(DbScalar("SELECT ClsName FROM CLASSES WHERE ClassType = 'IC' AND ClsNum = '10'")))
+            Assert.Equal("Acme Tools", CStr(DbScalar("SELECT ClsName FROM CLASSES WHERE ClassType = 'BR' AND ClsNum = 'ACME'")))
             Assert.Equal(2L, Count("SELECT count(*) FROM ITEMS"))
             Assert.Equal("Snow Shovel", CStr(DbScalar("SELECT Item FROM ITEMS WHERE ItemNum = '123456'")))
             Assert.Equal("2", frm.lblItemCnt.Text)
@@ -388,7 +391,8 @@ Public Class HostTests
         Assert.Equal("101", objSettings.strRCVCode)
     End Sub
 
-    ''' A send the host refuses shows the host's reason and leaves the order among the current ones.
+    ''' A send the host refuses, or with no IN folder on the host, shows the host's reason and leaves
+    ''' the order among the current ones.
     <Fact>
     Public Sub SendAllCheckedShowsWhyTheHostRefused()
         Dim strDAC As String = UseCustomerHost()
@@ -413,6 +417,15 @@ Public Class HostTests
         Finally
             Directory.Delete(strBlock)
         End Try
+        Directory.Delete(Path.Combine(strDAC, "IN"), True)
+        Using frm As frmDEPmain = NewMain()
+            Using ans As New ModalAnswerer(DialogResult.OK)
+                frm.btnExport.PerformClick()
+                Assert.Contains("Could not send file.", ans.Texts.Last)
+            End Using
+        End Using
+        Assert.NotEqual(2L, Count("SELECT status FROM ORDERS WHERE OrderID = " & intOrderID))
+        Assert.False(File.Exists(Path.Combine(strDAC, objSettings.strRCVFilename)))
     End Sub
 
 #End Region
