@@ -144,12 +144,12 @@ Partial Public Class frmDEPmain
 
             blnResult = ftp.LoginAfterConnectOnly()
             If Not blnResult Then Throw New System.Exception(ftp.LastErrorText)
-            Dim s1 As String
-            s1 = ftp.GetCurrentRemoteDir()
+            Dim strRemoteDir As String
+            strRemoteDir = ftp.GetCurrentRemoteDir()
 
             ' The names are compared without regard to case, and the folder change is skipped when
             ' login already lands in the data folder.
-            If s1.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
+            If strRemoteDir.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
                 blnResult = ftp.ChangeRemoteDir(objSettings.strHostDACFolder.ToUpper)
             End If
 
@@ -367,10 +367,10 @@ Partial Public Class frmDEPmain
             blnResult = ftp.LoginAfterConnectOnly()
             If Not blnResult Then Throw New System.Exception(ftp.LastErrorText)
 
-            Dim s1 As String
-            s1 = ftp.GetCurrentRemoteDir()
+            Dim strRemoteDir As String
+            strRemoteDir = ftp.GetCurrentRemoteDir()
 
-            If s1.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
+            If strRemoteDir.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
                 blnResult = ftp.ChangeRemoteDir(objSettings.strHostDACFolder.ToUpper)
             End If
 
@@ -494,10 +494,10 @@ Partial Public Class frmDEPmain
             blnResult = ftp.LoginAfterConnectOnly()
             If Not blnResult Then Throw New System.Exception(ftp.LastErrorText)
 
-            Dim s1 As String
-            s1 = ftp.GetCurrentRemoteDir()
+            Dim strRemoteDir As String
+            strRemoteDir = ftp.GetCurrentRemoteDir()
 
-            If s1.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
+            If strRemoteDir.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
                 blnResult = ftp.ChangeRemoteDir(objSettings.strHostDACFolder.ToUpper)
             End If
 
@@ -739,10 +739,10 @@ Partial Public Class frmDEPmain
             blnResult = ftp.LoginAfterConnectOnly()
             If Not blnResult Then Throw New System.Exception(ftp.LastErrorText)
 
-            Dim s1 As String
-            s1 = ftp.GetCurrentRemoteDir()
+            Dim strRemoteDir As String
+            strRemoteDir = ftp.GetCurrentRemoteDir()
 
-            If s1.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
+            If strRemoteDir.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
                 blnResult = ftp.ChangeRemoteDir(objSettings.strHostDACFolder.ToUpper)
             End If
 
