@@ -369,7 +369,7 @@ Partial Public Class frmDEPmain
     Private Sub EditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditToolStripMenuItem.Click
         Try
             strMessage("", 0)
-            Dim ExtendOrders As New frmLANTAZOOrderEdit
+            Dim frmOrderEdit As New frmLANTAZOOrderEdit
 
             ' Any order already held in objSettings.objSelOrder is cleaned up before a new one
             ' replaces it.
@@ -382,9 +382,9 @@ Partial Public Class frmDEPmain
 
             If Not objSettings.objSelOrder.LoadOrder(mstrSelOrderNo) Then Throw New Exception(objSettings.objSelOrder.strError)
 
-            ExtendOrders.Dialog_Load(mstrSelOrderNo)
-            ExtendOrders.Dispose()
-            ExtendOrders = Nothing
+            frmOrderEdit.Dialog_Load(mstrSelOrderNo)
+            frmOrderEdit.Dispose()
+            frmOrderEdit = Nothing
 
             ' Reloading the grid rebuilds its rows, so the edited order is selected again by its
             ' number.
@@ -413,7 +413,7 @@ Partial Public Class frmDEPmain
             strMessage("", 0)
             If Not SelectOrder() Then Throw New Exception(mstrError)
 
-            Dim objOrders As New frmLANTAZOOrderEdit
+            Dim frmOrderEdit As New frmLANTAZOOrderEdit
 
             If Not objSettings.objSelOrder Is Nothing Then
                 objSettings.objSelOrder.Cleanup()
@@ -423,9 +423,9 @@ Partial Public Class frmDEPmain
 
             If Not objSettings.objSelOrder.LoadOrder(mstrSelOrderNo) Then Throw New Exception(objSettings.objSelOrder.strError)
 
-            objOrders.Dialog_Load(mstrSelOrderNo)
-            objOrders.Dispose()
-            objOrders = Nothing
+            frmOrderEdit.Dialog_Load(mstrSelOrderNo)
+            frmOrderEdit.Dispose()
+            frmOrderEdit = Nothing
 
             If Not LoadGrid() Then Throw New Exception(mstrError)
 

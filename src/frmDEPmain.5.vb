@@ -137,11 +137,11 @@ Partial Public Class frmDEPmain
             objSettings.objSelOrder = New clsSQLOrder
 
             'Call form to get the customer
-            Dim aForm As New frmLANTAZOOrderEdit
+            Dim frmOrderEdit As New frmLANTAZOOrderEdit
 
             ' Cleared before the dialog so no earlier selection carries into the new order.
             mstrSelOrderNo = ""
-            aForm.Dialog_Load_New()
+            frmOrderEdit.Dialog_Load_New()
 
             'Reload grid
             If LoadGrid() = False Then
