@@ -174,7 +174,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - RefreshUI : " + mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshUI : " + mstrError)
             strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -598,7 +598,7 @@ Partial Public Class frmDEPmain
             mblnDebug = True
             mstrError = ex.Message
             strMessage("Connection could not be established. " + mstrError, 0)
-            objEvents.WriteToLog(500, "Start - TestCnn : " + mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Start - TestCnn : " + mstrError)
             strMessageBox(mstrError, 1)
         Finally
             btnTestCnn.Cursor = Cursors.Arrow
@@ -621,7 +621,7 @@ Partial Public Class frmDEPmain
             Return False
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Start - RefreshCNN E : " + mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Start - RefreshCNN E : " + mstrError)
             strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -634,7 +634,7 @@ Partial Public Class frmDEPmain
             picCnnOffline.Visible = Not (pbln)
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Start - RefreshCNN E : " + mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Start - RefreshCNN E : " + mstrError)
             strMessageBox(mstrError, 1)
         End Try
     End Sub

@@ -48,7 +48,7 @@ Partial Public Class frmDEPmain
         Catch ex As Exception
 
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - Customer Update : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Customer Update : " & mstrError)
             Call strMessageBox(mstrError, 1)
             ' Every failed load clears auto-load. This is what stops RefreshItemUI, which has no
             ' try counter, from re-running a failing item load each time it refreshes.
@@ -241,7 +241,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - RefreshCustUI : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshCustUI : " & mstrError)
             Call strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -297,7 +297,7 @@ Partial Public Class frmDEPmain
         Catch ex As Exception
 
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - Class Update : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Class Update : " & mstrError)
             Call strMessageBox(mstrError, 1)
             btnItemUpdate.Cursor = Windows.Forms.Cursors.Arrow
             mblnAutoLoadFiles = False
@@ -424,7 +424,7 @@ Partial Public Class frmDEPmain
         Catch ex As Exception
 
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - Item Update : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Item Update : " & mstrError)
             Call strMessageBox(mstrError, 1)
             btnItemUpdate.Cursor = Windows.Forms.Cursors.Arrow
             mblnAutoLoadFiles = False
@@ -541,7 +541,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - RefreshCustUI : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshCustUI : " & mstrError)
             Call strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -622,7 +622,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - RefreshItemUI : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshItemUI : " & mstrError)
             Call strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -670,7 +670,7 @@ Partial Public Class frmDEPmain
         Catch ex As Exception
 
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - Scan Update : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Scan Update : " & mstrError)
             Call strMessageBox(mstrError, 1)
             btnScanUpdate.Cursor = Windows.Forms.Cursors.Arrow
             mblnAutoLoadFiles = False

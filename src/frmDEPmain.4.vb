@@ -44,7 +44,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - RefreshScanUI : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshScanUI : " & mstrError)
             strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -119,7 +119,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - Price Update : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Price Update : " & mstrError)
             strMessageBox(mstrError, 1)
             btnPriceUpdate.Cursor = Cursors.Arrow
             'Put a flag here to prevent looping with a broken db connection.
@@ -438,7 +438,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - RefreshPriceUI : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshPriceUI : " & mstrError)
             strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -489,7 +489,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - Alt Price Update : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Alt Price Update : " & mstrError)
             strMessageBox(mstrError, 1)
             btnPriceUpdate.Cursor = Cursors.Arrow
             'Put a flag here to prevent looping with a broken db connection.
@@ -782,7 +782,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - RefreshPriceUI : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshPriceUI : " & mstrError)
             strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -835,7 +835,7 @@ Partial Public Class frmDEPmain
 
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - DO Updates : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - DO Updates : " & mstrError)
             strMessageBox(mstrError, 1)
         End Try
     End Sub

@@ -115,7 +115,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - RefreshDOUI : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshDOUI : " & mstrError)
             strMessageBox(mstrError, 1)
             ' Returns False only when an exception escapes. A stale file still returns True.
             Return False
