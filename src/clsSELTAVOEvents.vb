@@ -133,10 +133,10 @@ Public Class clsSELTAVOEvents
             If mblnWriteToLog = True Then
                 ' Event ID 400 is written as a warning and 500 as an error. Every other ID is
                 ' written as information.
-                If pintEventID = 400 Then
+                If pintEventID = genuEventLog.inteDEWarning Then
                     Call objEventLog.WriteEntry(pstrMessage, EventLogEntryType.Warning, pintEventID)
                 Else
-                    If pintEventID = 500 Then
+                    If pintEventID = genuEventLog.inteDEError Then
                         Call objEventLog.WriteEntry(pstrMessage, EventLogEntryType.Error, pintEventID)
                     Else
                         Call objEventLog.WriteEntry(pstrMessage, EventLogEntryType.Information, pintEventID)
