@@ -249,7 +249,7 @@ Partial Public Class frmDEPmain
                         ' Cell 0 is compared with the text "true". A checked order is put on hold
                         ' and an unchecked one with items is marked ready to send, so Space or Enter toggles
                         ' the order's state.
-                        If dgOrders.Rows(mintSelOrderRow).Cells(0).Value = "true" Then
+                        If dgOrders.Rows(mintSelOrderRow).Cells(enumGridColumns.inteColSend).Value = "true" Then
                             HoldOrder()
                         ElseIf dgOrders.Rows(mintSelOrderRow).Cells("LineCnt").Value.ToString() = "0" Then
                             MsgBox("Add items to order before sending")
@@ -288,13 +288,13 @@ Partial Public Class frmDEPmain
                 ' Column index 5 is read as the order number here and in SelectOrder, but
                 ' FindOrder matches on the "OrderID" column by name. Reordering the grid columns
                 ' changes which value these positional reads return.
-                mstrSelOrderNo = dgOrders.Rows(hti.RowIndex).Cells(5).Value
+                mstrSelOrderNo = dgOrders.Rows(hti.RowIndex).Cells(enumGridColumns.inteColOrderNo).Value
                 mintSelOrderRow = hti.RowIndex
                 mintSelOrderCol = hti.ColumnIndex
 
                 ' Only a click on the checkbox column changes an order's state. An order whose
                 ' LineCnt is "0" cannot be marked to send this way.
-                If hti.Type = DataGridViewHitTestType.Cell And hti.ColumnIndex = 0 Then
+                If hti.Type = DataGridViewHitTestType.Cell And hti.ColumnIndex = enumGridColumns.inteColSend Then
                     If dgOrders.Rows(mintSelOrderRow).Cells(mintSelOrderCol).Value = "true" Then
                         HoldOrder()
                     ElseIf dgOrders.Rows(mintSelOrderRow).Cells("LineCnt").Value.ToString() = "0" Then
@@ -456,7 +456,7 @@ Partial Public Class frmDEPmain
                 mintSelOrderRow = intSelRow
                 ' The column is fixed at 5 so that the order number is read from the same cell
                 ' that the mouse handler uses.
-                mintSelOrderCol = 5
+                mintSelOrderCol = enumGridColumns.inteColOrderNo
                 mstrSelOrderNo = dgOrders.Rows(mintSelOrderRow).Cells(mintSelOrderCol).Value
             End If
 

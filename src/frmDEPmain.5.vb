@@ -171,7 +171,7 @@ Partial Public Class frmDEPmain
             For Each aRow As DataGridViewRow In dgOrders.Rows
                 ' Column 0 is the Send checkbox. One checked row is enough to go on, and an empty
                 ' grid gives the same message as a grid with nothing checked.
-                If aRow.Cells(0).Value = "true" Then
+                If aRow.Cells(enumGridColumns.inteColSend).Value = "true" Then
                     blnFound = True
                     Exit For
                 End If
