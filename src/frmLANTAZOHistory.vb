@@ -131,7 +131,7 @@ Public Class frmLANTAZOHistory
         For inteIndex As Integer = 0 To dgOrders.Rows.Count - 1
             ' Counts ticks in column 0, the Selected column. A cell holding True counts as
             ' ticked.
-            If dgOrders.Rows.Item(inteIndex).Cells(0).Value = True Then
+            If dgOrders.Rows.Item(inteIndex).Cells(enumGridColumns2.inteColSelect).Value = True Then
                 inteSelected += 1
             End If
         Next
@@ -366,7 +366,7 @@ Public Class frmLANTAZOHistory
                     ' non-numeric order number makes CInt throw, which ends the loop and skips
                     ' both the summary and the reload.
                     For chr As Integer = 0 To dgOrders.Rows.Count - 1
-                        If dgOrders.Rows.Item(chr).Cells(0).Value = "True" Then
+                        If dgOrders.Rows.Item(chr).Cells(enumGridColumns2.inteColSelect).Value = "True" Then
                             mstrSelOrderNo = CStr(dgOrders.Rows(chr).Cells(enumGridColumns2.inteColOrderNo).Value)
                             If Not mobjSQLOrders.CopyOrder(CInt(mstrSelOrderNo)) Then
                                 strMsg &= "*** Couldn't Copy order " & mstrSelOrderNo & vbCrLf
@@ -422,7 +422,7 @@ Public Class frmLANTAZOHistory
                 If MsgBox("Are you sure you want to delete the SELECTED orders?  Click OK to delete all selected orders, cancel to return without deleting.", MsgBoxStyle.OkCancel, "" & gstrAppName & " - Delete SELECTED Orders?") = MsgBoxResult.Ok Then
                     strMsg = ""
                     For chr As Integer = 0 To dgOrders.Rows.Count - 1
-                        If dgOrders.Rows.Item(chr).Cells(0).Value = "True" Then
+                        If dgOrders.Rows.Item(chr).Cells(enumGridColumns2.inteColSelect).Value = "True" Then
                             mstrSelOrderNo = CStr(dgOrders.Rows(chr).Cells(enumGridColumns2.inteColOrderNo).Value)
                             If Not mobjSQLOrders.DeleteOrder(CInt(mstrSelOrderNo)) Then
                                 strMsg &= "*** Couldn't delete order " & mstrSelOrderNo & vbCrLf
