@@ -360,7 +360,7 @@ Public Class frmLANTAZOHistory
             inteSelected = 0
             inteSelected = countSelected()
             If inteSelected > 0 Then
-                If MsgBox("Are you sure you want to copy the SELECTED orders?  Click OK to copy all selected orders, cancel to return without copying.", MsgBoxStyle.OkCancel, "" & gstrAppName & " - Copy SELECTED Orders?") = MsgBoxResult.Ok Then
+                If MsgBox("Are you sure you want to copy the SELECTED orders?  Click OK to copy all selected orders, cancel to return without copying.", MsgBoxStyle.OkCancel, gstrAppName & " - Copy SELECTED Orders?") = MsgBoxResult.Ok Then
                     strMsg = ""
                     ' Each order is tried in turn and a failure is only added to the summary. A
                     ' non-numeric order number makes CInt throw, which ends the loop and skips
@@ -419,7 +419,7 @@ Public Class frmLANTAZOHistory
             ' Unlike copy, cancelling here does not throw. It leaves strMsg empty, reloads the
             ' grid and returns True.
             If inteSelected > 0 Then
-                If MsgBox("Are you sure you want to delete the SELECTED orders?  Click OK to delete all selected orders, cancel to return without deleting.", MsgBoxStyle.OkCancel, "" & gstrAppName & " - Delete SELECTED Orders?") = MsgBoxResult.Ok Then
+                If MsgBox("Are you sure you want to delete the SELECTED orders?  Click OK to delete all selected orders, cancel to return without deleting.", MsgBoxStyle.OkCancel, gstrAppName & " - Delete SELECTED Orders?") = MsgBoxResult.Ok Then
                     strMsg = ""
                     For chr As Integer = 0 To dgOrders.Rows.Count - 1
                         If dgOrders.Rows.Item(chr).Cells(enumGridColumns2.inteColSelect).Value = "True" Then
@@ -542,10 +542,10 @@ Public Class frmLANTAZOHistory
         If pstrMessage.Trim.Length = 0 Then Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Error")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Error")
         Else
             lblMessage.Text = pstrMessage
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Message")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Message")
         End If
     End Sub
     Private Sub InitTabletEvents()
