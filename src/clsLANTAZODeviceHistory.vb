@@ -77,15 +77,15 @@ Public Class clsLANTAZODeviceHistory
     Private Function FilterItems() As Boolean
         Try
             Dim strFilter, strValue, strPHNum As String
-            Dim blnVendantDB As Boolean
+            Dim blnSLFolder As Boolean
             strValue = ""
             strFilter = ""
             strPHNum = ""
-            blnVendantDB = False
+            blnSLFolder = False
             ' On this host the columns are compared as numbers, so the value goes through Val:
             ' "12AB" gives 12 and non-numeric text gives 0. Otherwise the value is quoted text
             ' with single quotes doubled.
-            If objSettings.strHostDACFolder.StartsWith("\SupplyLogic") Then blnVendantDB = True
+            If objSettings.strHostDACFolder.StartsWith("\SupplyLogic") Then blnSLFolder = True
             ' Only the text before the first colon is used, so "A12:Towels" filters on "A12".
             strValue = mstrFilterBy.Trim.Split(":"c)(0)
             Select Case mintFilterBy
@@ -93,7 +93,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "CatNum = " & Val(strValue) & " "
                         Else
                             strPHNum += "CatNum = '" & strValue.Replace("'", "''") & "' "
@@ -103,7 +103,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "SCNum = " & Val(strValue) & " "
                         Else
                             strPHNum += "SCNum = '" & strValue.Replace("'", "''") & "' "
@@ -113,7 +113,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "PCNum = " & Val(strValue) & " "
                         Else
                             strPHNum += "PCNum = '" & strValue.Replace("'", "''") & "' "
@@ -123,7 +123,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "PHNum = " & (Val(strValue)) & " "
                         Else
                             strPHNum += "PHNum = '" & strValue.Replace("'", "''") & "' "
@@ -133,7 +133,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "Brand = " & Val(strValue) & " "
                         Else
                             strPHNum += "Brand = '" & strValue.Replace("'", "''") & "' "
@@ -148,7 +148,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "CatNum = " & Val(strValue) & " "
                         Else
                             strPHNum += "CatNum = '" & strValue.Replace("'", "''") & "' "
@@ -158,7 +158,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "SCNum = " & Val(strValue) & " "
                         Else
                             strPHNum += "SCNum = '" & strValue.Replace("'", "''") & "' "
@@ -168,7 +168,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "PCNum = " & Val(strValue) & " "
                         Else
                             strPHNum += "PCNum = '" & strValue.Replace("'", "''") & "' "
@@ -178,7 +178,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "PHNum = " & (Val(strValue)) & " "
                         Else
                             strPHNum += "PHNum = '" & strValue.Replace("'", "''") & "' "
@@ -188,7 +188,7 @@ Public Class clsLANTAZODeviceHistory
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
                         If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
+                        If blnSLFolder Then
                             strPHNum += "Brand = " & Val(strValue) & " "
                         Else
                             strPHNum += "Brand = '" & strValue.Replace("'", "''") & "' "

@@ -68,11 +68,11 @@ Public Class clsLANTAZOProductSearch
         Dim strFindItem As String = ""
         Dim strFindValue As String = ""
         Dim strFind As String = ""
-        Dim blnDACFolder As Boolean = False
+        Dim blnSLFolder As Boolean = False
 
         Try
 
-            If objSettings.strHostDACFolder.StartsWith("\SupplyLogic") = True Then blnDACFolder = True
+            If objSettings.strHostDACFolder.StartsWith("\SupplyLogic") = True Then blnSLFolder = True
 
             'Filter By
             strFindValue = mstrFilterBy.Trim.Split(":")(0).Replace("'", "''")
@@ -81,7 +81,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "CatNum = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "CatNum = '" & strFindValue & "' "
@@ -91,7 +91,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "SCNum = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "SCNum = '" & strFindValue & "' "
@@ -101,7 +101,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "PCNum = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "PCNum = '" & strFindValue & "' "
@@ -111,7 +111,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "PHNum = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "PHNum = '" & strFindValue & "' "
@@ -121,7 +121,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "Brand = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "Brand = '" & strFindValue & "' "
@@ -138,7 +138,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "CatNum = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "CatNum = '" & strFindValue & "' "
@@ -148,7 +148,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "SCNum = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "SCNum = '" & strFindValue & "' "
@@ -158,7 +158,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "PCNum = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "PCNum = '" & strFindValue & "' "
@@ -168,7 +168,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "PHNum = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "PHNum = '" & strFindValue & "' "
@@ -178,7 +178,7 @@ Public Class clsLANTAZOProductSearch
                     If strFindValue.Length > 0 Then
                         strFindValue = strFindValue.ToUpper
                         If strFind.Trim.Length > 0 Then strFind = strFind & " AND "
-                        If blnDACFolder = True Then
+                        If blnSLFolder = True Then
                             strFind = strFind & "Brand = " & Val(strFindValue) & " "
                         Else
                             strFind = strFind & "Brand = '" & strFindValue & "' "
