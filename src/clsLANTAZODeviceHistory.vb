@@ -76,11 +76,11 @@ Public Class clsLANTAZODeviceHistory
     ''' </summary>
     Private Function FilterItems() As Boolean
         Try
-            Dim strFilter, strValue, strPHNum As String
+            Dim strFilter, strValue, strWhere As String
             Dim blnSLFolder As Boolean
             strValue = ""
             strFilter = ""
-            strPHNum = ""
+            strWhere = ""
             blnSLFolder = False
             ' On this host the columns are compared as numbers, so the value goes through Val:
             ' "12AB" gives 12 and non-numeric text gives 0. Otherwise the value is quoted text
@@ -92,112 +92,112 @@ Public Class clsLANTAZODeviceHistory
                 Case 1 'Catalog
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "CatNum = " & Val(strValue) & " "
+                            strWhere += "CatNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "CatNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "CatNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 2 'SubCat
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "SCNum = " & Val(strValue) & " "
+                            strWhere += "SCNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "SCNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "SCNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 3 'ProdCat
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "PCNum = " & Val(strValue) & " "
+                            strWhere += "PCNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "PCNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "PCNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 4 'ProdHier
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "PHNum = " & (Val(strValue)) & " "
+                            strWhere += "PHNum = " & (Val(strValue)) & " "
                         Else
-                            strPHNum += "PHNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "PHNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 5 'Brand
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "Brand = " & Val(strValue) & " "
+                            strWhere += "Brand = " & Val(strValue) & " "
                         Else
-                            strPHNum += "Brand = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "Brand = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case Else
-                    strPHNum = ""
+                    strWhere = ""
             End Select
             strValue = mstrFilterBy2.Trim.Split(":"c)(0)
             Select Case mintFilterBy2
                 Case 1 'Catalog
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "CatNum = " & Val(strValue) & " "
+                            strWhere += "CatNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "CatNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "CatNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 2 'SubCat
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "SCNum = " & Val(strValue) & " "
+                            strWhere += "SCNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "SCNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "SCNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 3 'ProdCat
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "PCNum = " & Val(strValue) & " "
+                            strWhere += "PCNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "PCNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "PCNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 4 'ProdHier
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "PHNum = " & (Val(strValue)) & " "
+                            strWhere += "PHNum = " & (Val(strValue)) & " "
                         Else
-                            strPHNum += "PHNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "PHNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 5 'Brand
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
                         If blnSLFolder Then
-                            strPHNum += "Brand = " & Val(strValue) & " "
+                            strWhere += "Brand = " & Val(strValue) & " "
                         Else
-                            strPHNum += "Brand = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "Brand = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
             End Select
             ' An empty clause switches LoadHistoryOrders to the items the customer has ordered
             ' before.
-            If Not LoadHistoryOrders(strPHNum) Then Throw New Exception(mstrError)
+            If Not LoadHistoryOrders(strWhere) Then Throw New Exception(mstrError)
             FilterItems = True
         Catch ex As Exception
             mstrError = ex.Message
