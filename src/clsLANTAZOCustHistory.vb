@@ -259,7 +259,7 @@ Public Class clsLANTAZOCustHistory
     Private Function InternalLoadCustHistoryFromFile(ByVal pstrPathFile As String) As Boolean
         InternalLoadCustHistoryFromFile = False  'Set the expected return value to False
 
-        Dim linterests As Boolean
+        Dim blnHasLastPurch As Boolean
 
         Dim intResult As Integer
         Dim tfp As TextFieldParser = Nothing
@@ -277,7 +277,7 @@ Public Class clsLANTAZOCustHistory
             intResult = 0
 
             Dim strCustomer As String = ""
-            linterests = False
+            blnHasLastPurch = False
             ' The customer number is taken from the file path. A file named C001234.OSH under
             ' strDOSRPath gives "001234". This works only when strDOSRPath has no trailing
             ' backslash, because the "\C" left after removing the folder is what gets stripped.
@@ -331,13 +331,13 @@ Public Class clsLANTAZOCustHistory
                                 ' of the file. Rows read before that point store LastPurch as
                                 ' NULL. A 16-field row read after it makes currentrow(16) throw,
                                 ' and the catch below stores an empty string instead.
-                                If Not linterests And currentrow.Length = 17 Then
+                                If Not blnHasLastPurch And currentrow.Length = 17 Then
                                     strSQL = "INSERT INTO CustHist " &
                                 "(CustNum, Whse, CatNo, SCNo, PCNo, Brand, PHNo, ItemNo, Item, SSU, Unit, Sellable, YTDQty, TotInv, MinQty, MaxQty, AvgQty, LastPurch) " &
                                 "VALUES " &
                                 "(:CN,:W,:Cat,:SC,:PC,:B,:PH,:IN,:IM,:SSU,:U,:SE,:YTD,:TI,:MIN,:MAX,:AVG,:LP); "
                                     strSQLBase = strSQL
-                                    linterests = True
+                                    blnHasLastPurch = True
                                 End If
 
 
@@ -384,7 +384,7 @@ Public Class clsLANTAZOCustHistory
                                                 sConn.Parameters.AddWithValue(":MIN", currentrow(13))
                                                 sConn.Parameters.AddWithValue(":MAX", currentrow(14))
                                                 sConn.Parameters.AddWithValue(":AVG", currentrow(15))
-                                                If linterests Then
+                                                If blnHasLastPurch Then
                                                     Try
                                                         sConn.Parameters.AddWithValue(":LP", currentrow(16))
 
@@ -487,7 +487,7 @@ Public Class clsLANTAZOCustHistory
     Private Function InternalLoadCustHistoryFromFile2(ByVal pstrPathFile As String) As Boolean
         InternalLoadCustHistoryFromFile2 = False  'Set the expected return value to False
 
-        Dim linterests As Boolean
+        Dim blnHasLastPurch As Boolean
 
         Dim intResult As Integer
         Dim tfp As TextFieldParser = Nothing
@@ -505,7 +505,7 @@ Public Class clsLANTAZOCustHistory
             intResult = 0
 
             Dim strCustomer As String = ""
-            linterests = False
+            blnHasLastPurch = False
             strCustomer = pstrPathFile
             strCustomer = strCustomer.Replace(objSettings.strDOSRPath, "")
             strCustomer = strCustomer.Replace(IO.Path.DirectorySeparatorChar & "C", "")
@@ -542,13 +542,13 @@ Public Class clsLANTAZOCustHistory
                                 mintProblemLines += 1
 
                             Else
-                                If Not linterests And currentrow.Length = 17 Then
+                                If Not blnHasLastPurch And currentrow.Length = 17 Then
                                     strSQL = "INSERT INTO CustHist " &
                                 "(CustNum, Whse, CatNo, SCNo, PCNo, Brand, PHNo, ItemNo, Item, SSU, Unit, Sellable, YTDQty, TotInv, MinQty, MaxQty, AvgQty, LastPurch) " &
                                 "VALUES " &
                                 "(:CN,:W,:Cat,:SC,:PC,:B,:PH,:IN,:IM,:SSU,:U,:SE,:YTD,:TI,:MIN,:MAX,:AVG,:LP); "
                                     strSQLBase = strSQL
-                                    linterests = True
+                                    blnHasLastPurch = True
                                 End If
 
 
@@ -585,7 +585,7 @@ Public Class clsLANTAZOCustHistory
                                                 sConn.Parameters.AddWithValue(":MIN", currentrow(13))
                                                 sConn.Parameters.AddWithValue(":MAX", currentrow(14))
                                                 sConn.Parameters.AddWithValue(":AVG", currentrow(15))
-                                                If linterests Then
+                                                If blnHasLastPurch Then
                                                     Try
                                                         sConn.Parameters.AddWithValue(":LP", currentrow(16))
 
