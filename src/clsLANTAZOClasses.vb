@@ -491,11 +491,11 @@ Public Class clsLANTAZOClasses
 
 
                     'add to the correct table
-                    Dim j1 As String = objSettings.strCatsToExclude
+                    Dim strCatsToExclude As String = objSettings.strCatsToExclude
                     If isCat Then
                         ' Column 3 is checked against the comma-separated exclusion setting as a
                         ' list match. With "101,205", only categories "101" and "205" are left out.
-                        If Not IsExcludedCat(j1, dr(3).ToString) Then
+                        If Not IsExcludedCat(strCatsToExclude, dr(3).ToString) Then
                             dtCategories.Rows.Add(dr)
                         End If
                     Else
