@@ -390,7 +390,7 @@ Again:
         Dim tstrSQL As String = ""
         Dim tcmdDB As SQLiteCommand = Nothing
         Try
-            Dim tintRentn As Integer = 0
+            Dim tintRows As Integer = 0
             objSettings.objDatabase.OpenConnection()
             tcmdDB = objSettings.objDatabase.objConn.CreateCommand()
             ' A failed drop, for example when the table does not exist, is tolerated. Its message
@@ -398,7 +398,7 @@ Again:
             Try
                 tstrSQL = "DROP TABLE [VersionData] "
                 tcmdDB.CommandText = tstrSQL
-                tintRentn = tcmdDB.ExecuteNonQuery()
+                tintRows = tcmdDB.ExecuteNonQuery()
             Catch ex As Exception
                 mstrError = ex.Message
             End Try
@@ -407,7 +407,7 @@ Again:
                 ' Arial, size 10, Black, format 'None' and Bold 'False'.
                 tstrSQL = "CREATE TABLE [VersionData] ([VersionID] INTEGER  NOT NULL,[DataName] Varchar(50) NOT NULL,[BarcodeType] VARCHAR(20) NOT NULL Default 'None',[FontName] varchar(20) Default 'Arial',[FontSize] integer NOT NULL Default 10,[FontColor] varchar(20) Default 'Black',[POSX] integer NOT NULL Default 1,[POSY] integer NOT NULL Default 1,[Example] varchar(100) NOT NULL Default 'X',[Format] varchar(20) NOT NULL Default 'None',[Bold] varchar(10) Default 'False'); "
                 tcmdDB.CommandText = tstrSQL
-                tintRentn = tcmdDB.ExecuteNonQuery()
+                tintRows = tcmdDB.ExecuteNonQuery()
             Catch ex As Exception
                 mstrError &= ex.Message
                 Throw New Exception(mstrError)
@@ -417,61 +417,61 @@ Again:
             ' keeps BarcodeType 'None'.
             tstrSQL = "Insert Into VersionData (VersionID, DataName, BarcodeType, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'BC-Item#','EAN8',110,5,20,'651900')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'BC-Item#-1st',8,10,45,'6519')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'BC-Item#-2nd',8,45,45,'0009')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Item',8,1,1,'Item Description')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Item#ZF',10,120,20,'000001')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Retail',8,120,35,'4.50')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Unit1-UM',6,145,35,'PAK')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Retail Pak',6,120,50,'20 Pack')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
 
             ' Version 2 repeats the version 1 fields value for value.
             tstrSQL = "Insert Into VersionData (VersionID, DataName, BarcodeType, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'BC-Item#','EAN8',110,5,20,'651900')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'BC-Item#-1st',8,10,45,'6519')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'BC-Item#-2nd',8,45,45,'0009')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Item',8,1,1,'Item Description')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Item#ZF',10,120,20,'000001')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Retail',8,120,35,'4.50')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Unit1-UM',6,145,35,'PAK')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Retail Pak',6,120,50,'20 Pack')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
 
             tcmdDB.Dispose()
             tcmdDB = Nothing
             objSettings.objDatabase.CloseConnection()
             ' Only the row count of the last insert is checked, because a failing earlier insert
             ' would already have thrown into the catch.
-            If tintRentn = 1 Then
+            If tintRows = 1 Then
                 Return True
             Else
                 Return False
