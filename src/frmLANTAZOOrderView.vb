@@ -11,9 +11,9 @@ Public Class frmLANTAZOOrderView
     ''' </summary>
     Private Sub strMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
 
-        Dim mintColor As Color = Color.Black
+        Dim clrMessage As Color = Color.Black
         If pintColor > 0 Then
-            mintColor = Color.Red
+            clrMessage = Color.Red
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = "Error : " & pstrMessage
             End If
@@ -31,7 +31,7 @@ Public Class frmLANTAZOOrderView
     ''' </summary>
     Private Sub strMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
 
-        Dim mintColor As Color = Color.Black
+        Dim clrMessage As Color = Color.Black
         If pstrMessage.Trim.Length = 0 Then Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
