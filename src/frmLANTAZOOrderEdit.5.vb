@@ -196,7 +196,7 @@ Partial Public Class frmLANTAZOOrderEdit
     Private Function LoadHotListScreen() As Boolean
         'Purpose: Open Hot List form to search for items to add
 
-        Dim blnTop As Boolean = False
+        Dim blnShown As Boolean = False
 
         Try
             strMessage("", 0)
@@ -210,21 +210,21 @@ Partial Public Class frmLANTAZOOrderEdit
                 frmHotList.Close()
                 frmHotList = Nothing
                 ' True only once the modal dialog has returned without an exception.
-                blnTop = True
+                blnShown = True
             Catch ex As Exception
                 ' Errors from the dialog are shown at level 0 and give False. The caller then
                 ' reports its own level-1 message.
                 strMessage(ex.Message, 0)
             End Try
         Catch ex As Exception
-            blnTop = False
+            blnShown = False
             mstrError = ex.Message
             strMessage(mstrError, 1)
         Finally
             ' The cursor is restored even when the dialog throws.
             dgDO.Cursor = Cursors.Arrow
         End Try
-        Return blnTop
+        Return blnShown
     End Function
 
 
@@ -241,7 +241,7 @@ Partial Public Class frmLANTAZOOrderEdit
     Private Function LoadVoidsReport() As Boolean
         'Purpose: Open Voids Report form
 
-        Dim blnTop As Boolean = False
+        Dim blnShown As Boolean = False
 
         Try
             strMessage("", 0)
@@ -253,19 +253,19 @@ Partial Public Class frmLANTAZOOrderEdit
                 frmVoidsReport.ShowDialog()
                 frmVoidsReport.Close()
                 frmVoidsReport = Nothing
-                blnTop = True
+                blnShown = True
             Catch ex As Exception
                 strMessage(ex.Message, 0)
             End Try
         Catch ex As Exception
-            blnTop = False
+            blnShown = False
             mstrError = ex.Message
             strMessage(mstrError, 1)
         Finally
             ' The cursor is restored even when the dialog throws.
             dgDO.Cursor = Cursors.Arrow
         End Try
-        Return blnTop
+        Return blnShown
     End Function
 
     ''' <summary>
