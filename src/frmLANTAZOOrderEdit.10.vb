@@ -191,7 +191,7 @@ Partial Public Class frmLANTAZOOrderEdit
             blnJALRANIA = False
 
             strValue = "0070,0117,0347,0431,0575,0850,1172,1375" 'JALRANIA
-            Dim lstrSeparators As String() = strValue.Split(","c)
+            Dim lstrPrefixes As String() = strValue.Split(","c)
             lngWhite = 0
             lngPink = 0
             lngYellow = 0
@@ -207,18 +207,18 @@ Partial Public Class frmLANTAZOOrderEdit
             If objSettings.objAuthServer.strCompany = "JALRANIA" Then
                 blnJALRANIA = True
                 strValue = "0070,0117,0347,0431,0575,0850,1172,1375" 'JALRANIA
-                lstrSeparators = strValue.Split(","c)
+                lstrPrefixes = strValue.Split(","c)
                 lngWhite = 0
                 ' FindString returns the first item that starts with the prefix, or -1 if none
                 ' does. A -1 index clears the category selection instead of moving it.
-                lngPink = Me.cboCategories.FindString(lstrSeparators(0))
-                lngYellow = Me.cboCategories.FindString(lstrSeparators(1))
-                lngGreen = Me.cboCategories.FindString(lstrSeparators(2))
-                lngTan = Me.cboCategories.FindString(lstrSeparators(3))
-                lngBlue = Me.cboCategories.FindString(lstrSeparators(4))
-                lngGray = Me.cboCategories.FindString(lstrSeparators(5))
-                lngOrange = Me.cboCategories.FindString(lstrSeparators(6))
-                lngPurple = Me.cboCategories.FindString(lstrSeparators(7))
+                lngPink = Me.cboCategories.FindString(lstrPrefixes(0))
+                lngYellow = Me.cboCategories.FindString(lstrPrefixes(1))
+                lngGreen = Me.cboCategories.FindString(lstrPrefixes(2))
+                lngTan = Me.cboCategories.FindString(lstrPrefixes(3))
+                lngBlue = Me.cboCategories.FindString(lstrPrefixes(4))
+                lngGray = Me.cboCategories.FindString(lstrPrefixes(5))
+                lngOrange = Me.cboCategories.FindString(lstrPrefixes(6))
+                lngPurple = Me.cboCategories.FindString(lstrPrefixes(7))
             Else
                 blnJALRANIA = False
                 strValue = ""
