@@ -176,7 +176,6 @@ Partial Public Class frmLANTAZOOrderEdit
             Dim IntLen As Integer
             Dim IntInc As Integer
             Dim strValue As String
-            Dim blnJALRANIA As Boolean = False
             Dim lngWhite As Integer
             Dim lngPink As Integer
             Dim lngYellow As Integer
@@ -188,7 +187,6 @@ Partial Public Class frmLANTAZOOrderEdit
             Dim lngPurple As Integer
 
             IntLen = Me.cboCategories.Items.Count
-            blnJALRANIA = False
 
             strValue = "0070,0117,0347,0431,0575,0850,1172,1375" 'JALRANIA
             Dim lstrPrefixes As String() = strValue.Split(","c)
@@ -205,7 +203,6 @@ Partial Public Class frmLANTAZOOrderEdit
             ' Only this company code uses the fixed prefix list. Every other company spreads the
             ' nine colours evenly across the category list.
             If objSettings.objAuthServer.strCompany = "JALRANIA" Then
-                blnJALRANIA = True
                 strValue = "0070,0117,0347,0431,0575,0850,1172,1375" 'JALRANIA
                 lstrPrefixes = strValue.Split(","c)
                 lngWhite = 0
@@ -220,7 +217,6 @@ Partial Public Class frmLANTAZOOrderEdit
                 lngOrange = Me.cboCategories.FindString(lstrPrefixes(6))
                 lngPurple = Me.cboCategories.FindString(lstrPrefixes(7))
             Else
-                blnJALRANIA = False
                 strValue = ""
                 ' Integer division of one less than the item count by eight, so Purple, eight
                 ' steps in, stays inside the list: 17 items gives 2, so the buttons land on 0, 2,
