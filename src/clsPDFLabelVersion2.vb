@@ -718,14 +718,14 @@ Public Class clsPDFLabelVersion2
 
             For a = 1 To strBarCode.Length
                 If InStr(1, strNumbers, Mid$(strBarCode, a, 1)) = 0 Then
-                    mstrError = "Barcode must contain only digits 0-9. (" & strBarCode.ToString & ")."
+                    mstrError = "Barcode must contain only digits 0-9. (" & strBarCode & ")."
                     Throw New Exception(mstrError)
                 End If
             Next a
 
 
             If intLen > 8 Then
-                mstrError = "Barcode 8 digits or less (" & strBarCode.ToString & ")."
+                mstrError = "Barcode 8 digits or less (" & strBarCode & ")."
                 Throw New Exception(mstrError)
             End If
 
@@ -1056,18 +1056,18 @@ Public Class clsPDFLabelVersion2
 
             For a = 1 To strBarCode.Length
                 If InStr(1, strNumbers, Mid$(strBarCode, a, 1)) = 0 Then
-                    mstrError = "Barcode must contain only digits 0-9. (" & strBarCode.ToString & ")."
+                    mstrError = "Barcode must contain only digits 0-9. (" & strBarCode & ")."
                     Throw New Exception(mstrError)
                 End If
             Next a
 
 
             If intLen > 12 Then
-                mstrError = "Barcode too long, 12 digits or less (" & strBarCode.ToString & ")."
+                mstrError = "Barcode too long, 12 digits or less (" & strBarCode & ")."
                 Throw New Exception(mstrError)
             End If
             If intLen < 10 Then
-                mstrError = "Barcode too short, should be 10 -12 (" & strBarCode.ToString & ")."
+                mstrError = "Barcode too short, should be 10 -12 (" & strBarCode & ")."
                 Throw New Exception(mstrError)
             End If
 
@@ -1329,14 +1329,14 @@ Public Class clsPDFLabelVersion2
 
             For a = 1 To strBarCode.Length
                 If InStr(1, strNumbers, Mid$(strBarCode, a, 1)) = 0 Then
-                    mstrError = "Barcode must contain only digits 0-9. (" & strBarCode.ToString & ")."
+                    mstrError = "Barcode must contain only digits 0-9. (" & strBarCode & ")."
                     Throw New Exception(mstrError)
                 End If
             Next a
 
 
             If intLen > 8 Then
-                mstrError = "Barcode 8 digits or less (" & strBarCode.ToString & ")."
+                mstrError = "Barcode 8 digits or less (" & strBarCode & ")."
                 Throw New Exception(mstrError)
             End If
             If intLen < 7 Then

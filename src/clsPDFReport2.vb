@@ -1626,7 +1626,7 @@ Public Class clsPDFReport2
             'check if digits
             For intPos = 1 To strNum.Length
                 If InStr(1, strSourceCharacters, Mid(strNum, intPos, 1)) = 0 Then
-                    mstrError = "Barcode must contain only digits 0-9. (" & strNum.ToString & ")."
+                    mstrError = "Barcode must contain only digits 0-9. (" & strNum & ")."
                     Throw New Exception(mstrError)
                 End If
             Next

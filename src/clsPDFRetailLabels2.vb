@@ -952,7 +952,7 @@ Public Class clsPDFRetailLabels2
                     End If
             End Select
 
-            lstrText = FormatNumber(pstrPrice.ToString.Trim, 2)
+            lstrText = FormatNumber(pstrPrice.Trim, 2)
             If (pblnShowZero = False) Then
                 ' Every "0." in the formatted price is replaced, which for values under 1 removes
                 ' only the leading zero, as in "0.50" becoming ".50".
