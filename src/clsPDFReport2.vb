@@ -2006,7 +2006,7 @@ Public Class clsPDFReport2
             ' A new Bitmap starts fully transparent, so it is filled white before the bars go on.
             objGraphics.FillRectangle(New SolidBrush(Color.White), lngBCX1, lngBCY1, intBCW, intBCH)
             objPen = New Pen(Color.Black, 1)
-            Call Create3of9barcode(pstrQty, objGraphics, CInt(intBCW), CInt(intBCH))
+            Call Create3of9barcode(pstrQty, objGraphics, intBCW, intBCH)
 
             'make the filename unique and save
             strTimestamp = Now.TimeOfDay.ToString
