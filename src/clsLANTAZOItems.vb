@@ -97,7 +97,6 @@ Public Class clsLANTAZOItems
     End Property
     Public Function Filter(ByVal pstrSelect As String) As Boolean
         Try
-            Dim lstrSort As String = strIDTColumn(2) & " DESC"
             Filter = True
         Catch ex As Exception
             mstrError = ex.Message
@@ -208,8 +207,6 @@ Public Class clsLANTAZOItems
 
         Try
             Dim lobjItem As clsLANTAZOItem
-            Dim lobjIdentifierData As New clsLANTAZOUpc
-            Dim lstrBarcode As String = ""
 
             lobjItem = New clsLANTAZOItem
 
