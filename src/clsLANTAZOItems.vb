@@ -125,9 +125,7 @@ Public Class clsLANTAZOItems
     End Function
     Public Function Item(ByVal pintIndex As Integer) As clsLANTAZOItem
         Try
-            Dim lobjItem As New clsLANTAZOItem
-
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
             mstrError = ex.Message
             ' Callers get an empty item instead of Nothing when the lookup throws.
@@ -137,9 +135,7 @@ Public Class clsLANTAZOItems
     Public Function FindItem(ByVal pstrItemNum As String) As clsLANTAZOItem
 
         Try
-            Dim lobjItem As New clsLANTAZOItem
-
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
 
             Return New clsLANTAZOItem
@@ -147,9 +143,7 @@ Public Class clsLANTAZOItems
     End Function
     Public Function FindWhseItem(ByVal pstrWhseCd As String, ByVal pstrItemNum As String) As clsLANTAZOItem
         Try
-            Dim lobjItem As New clsLANTAZOItem
-
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
 
             Return New clsLANTAZOItem
@@ -157,9 +151,7 @@ Public Class clsLANTAZOItems
     End Function
     Public Function FindViaDACLogic(ByVal tstrBarcode As String, Optional ByVal pstrBCType As String = "None") As clsLANTAZOItem
         Try
-            Dim lobjItem As clsLANTAZOItem
-            lobjItem = New clsLANTAZOItem
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
             mstrError = ex.Message
             Return New clsLANTAZOItem
@@ -206,11 +198,7 @@ Public Class clsLANTAZOItems
     Private Function FindScan(ByVal pstrBarcode As String) As clsLANTAZOItem
 
         Try
-            Dim lobjItem As clsLANTAZOItem
-
-            lobjItem = New clsLANTAZOItem
-
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
             mstrError = ex.Message
             Return New clsLANTAZOItem
