@@ -154,7 +154,7 @@ Public Class clsDEBatches
             ' These four columns are in the same order as the parse loop below and the pdr(0) to
             ' pdr(3) reads in clsDEBatch.
             mdt.Columns.Clear()
-            For intIndex As Integer = 0 To 3
+            For intIndex As Integer = 0 To enumBDTColumns.inteColCount - 1
                 'add columns to DataTable
                 mdt.Columns.Add(strBDTColumn(intIndex))
             Next
@@ -195,7 +195,7 @@ Public Class clsDEBatches
                 dr = dt.NewRow
                 intOffset = 0
                 strLine = sr.ReadLine
-                For intcol As Integer = 0 To 3
+                For intcol As Integer = 0 To enumBDTColumns.inteColCount - 1
                     Try
                         Select Case intcol
                             Case 0 'topic

@@ -247,7 +247,7 @@ Public Class clsLANTAZOClasses
         Try
             ' Columns are added by position 0 to 5. The file loader writes dr.Item(0) to
             ' dr.Item(5) by index, so this order decides which file field lands in which column.
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumCatDTColumns.inteColCount - 1
                 ' Columns.Add throws when the name is already in the table, as on a second run
                 ' against the same tables. That error is caught per table and only stored in
                 ' mstrError, and the function still returns True.
@@ -260,7 +260,7 @@ Public Class clsLANTAZOClasses
 
         'create sales class data table items
         Try
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumSCDTColumns.inteColCount - 1
                 mdtSalesClasses.Columns.Add(strSCDTColumn(i))
             Next
         Catch ex As Exception
@@ -269,7 +269,7 @@ Public Class clsLANTAZOClasses
 
         'create product class data table items
         Try
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumPCDTColumns.inteColCount - 1
                 mdtProductClasses.Columns.Add(strPCDTColumn(i))
             Next
         Catch ex As Exception
@@ -278,7 +278,7 @@ Public Class clsLANTAZOClasses
 
         'create brands data table items
         Try
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumBrandDTColumns.inteColCount - 1
                 mdtBrands.Columns.Add(strBrandDTColumn(i))
             Next
         Catch ex As Exception
@@ -287,7 +287,7 @@ Public Class clsLANTAZOClasses
 
         'create product headings data table items
         Try
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumPHDTColumns.inteColCount - 1
                 mdtProductHeadings.Columns.Add(strPHDTColumn(i))
             Next
         Catch ex As Exception
