@@ -495,7 +495,7 @@ Public Class clsLANTAZOClasses
                     If isCat Then
                         ' Column 3 is checked against the comma-separated exclusion setting as a
                         ' list match. With "101,205", only categories "101" and "205" are left out.
-                        If Not IsExcludedCat(strCatsToExclude, dr(3).ToString) Then
+                        If Not IsExcludedCat(strCatsToExclude, dr(enumCatDTColumns.inteColCatNo).ToString) Then
                             dtCategories.Rows.Add(dr)
                         End If
                     Else
