@@ -252,7 +252,7 @@ Public Class frmLANTAZOCollection
             'Test setting the scanner time
             Me.lbxCommMessages.Items.Add(modOpticon.TestSetTime())
 
-            'Step 1. Get the numbers from the Opticon
+            ' Get the numbers from the Opticon
             mclsBarCodes = modOpticon.getBarcodes(mlngCommPort, lngReturn)
 
             ' Only codes 1 and 2 are failures. Any other value is treated as success and the
