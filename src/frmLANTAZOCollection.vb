@@ -781,11 +781,11 @@ Public Class frmLANTAZOCollection
 
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Error")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Error")
         Else
             lblMessage.Text = pstrMessage
 
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Message")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Message")
         End If
     End Sub
 

@@ -163,10 +163,10 @@ Partial Public Class frmLANTAZOOrderEdit
         ' message.
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Error")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Error")
         Else
             lblMessage.Text = pstrMessage
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Message")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Message")
         End If
     End Sub
 

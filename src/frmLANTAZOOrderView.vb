@@ -35,10 +35,10 @@ Public Class frmLANTAZOOrderView
         If pstrMessage.Trim.Length = 0 Then Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
-            MsgBox(pstrMessage, vbInformation, "" & gstrAppName & " - Error")
+            MsgBox(pstrMessage, vbInformation, gstrAppName & " - Error")
         Else
             lblMessage.Text = pstrMessage
-            MsgBox(pstrMessage, vbInformation, "" & gstrAppName & " - Message")
+            MsgBox(pstrMessage, vbInformation, gstrAppName & " - Message")
         End If
 
     End Sub
