@@ -427,19 +427,19 @@ Public Class clsFTPUploadV5
     Private Function DownloadCustsFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadCustsFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strCustFile
             Dim strPath As String = objSettings.strCustomerPathFile
 
             ' GetFile returns a Boolean, but it is stored in an Integer, so True becomes -1 and
             ' False becomes 0. If treats any nonzero value as true. Log lines that append this
             ' variable elsewhere therefore print "downloaded: -1".
-            alreadySyncd = pftp.GetFile(strFile, strPath)
-            If alreadySyncd Then
+            intFetched = pftp.GetFile(strFile, strPath)
+            If intFetched Then
                 pstrMessage += strFile & " file downloaded."
             End If
 
-            DownloadCustsFile = (alreadySyncd <> 0)
+            DownloadCustsFile = (intFetched <> 0)
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -450,15 +450,15 @@ Public Class clsFTPUploadV5
     Private Function DownloadScansFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadScansFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strScanFile
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
-            alreadySyncd = pftp.GetFile(strFile, strPath)
-            If alreadySyncd Then
+            intFetched = pftp.GetFile(strFile, strPath)
+            If intFetched Then
                 pstrMessage += strFile & " file downloaded. "
             End If
 
-            DownloadScansFile = (alreadySyncd <> 0)
+            DownloadScansFile = (intFetched <> 0)
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -470,15 +470,15 @@ Public Class clsFTPUploadV5
     Private Function DownloadItemsFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadItemsFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strItemFile
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
-            alreadySyncd = pftp.GetFile(strFile, strPath)
-            If alreadySyncd Then
+            intFetched = pftp.GetFile(strFile, strPath)
+            If intFetched Then
                 pstrMessage += strFile & " file downloaded. "
             End If
 
-            DownloadItemsFile = (alreadySyncd <> 0)
+            DownloadItemsFile = (intFetched <> 0)
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -490,14 +490,14 @@ Public Class clsFTPUploadV5
     Private Function DownloadClassesFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadClassesFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strClassFile
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
-            alreadySyncd = pftp.GetFile(strFile, strPath)
+            intFetched = pftp.GetFile(strFile, strPath)
             ' Integer is compared with Boolean here. True converts to -1, so a successful GetFile
             ' (-1) satisfies the test. Unlike the other DAT helpers, a failed class download
             ' throws, and the caller logs it as a failure.
-            If alreadySyncd = True Then
+            If intFetched = True Then
                 pstrMessage += strFile & " file downloaded. "
             Else
                 Throw New Exception("problem downloading class file.")
@@ -520,14 +520,14 @@ Public Class clsFTPUploadV5
     Private Function DownloadPriceFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadPriceFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strPriceFilename
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             Dim strZipFile As String = strFile.Replace(".PRC", ".ZIP")
             Dim strZipPathFile As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strZipFile
             If objSettings.blnZipDACFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
                     pstrMessage += strFile & " zip file downloaded. "
                     DownloadPriceFile = True
                 Else
@@ -538,8 +538,8 @@ Public Class clsFTPUploadV5
             ' The return value doubles as the "already downloaded" flag. False here means zipping
             ' is off or the ZIP failed.
             If Not DownloadPriceFile Then
-                alreadySyncd = pftp.GetFile(strFile, strPath)
-                If alreadySyncd Then
+                intFetched = pftp.GetFile(strFile, strPath)
+                If intFetched Then
                     pstrMessage += strFile & " file downloaded. "
                     DownloadPriceFile = True
                 Else
@@ -557,7 +557,7 @@ Public Class clsFTPUploadV5
     Private Function DownloadAltPriceFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadAltPriceFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strAltPriceFilename
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             Dim strZipFile As String = strFile.Replace(".PRC", ".ZIP")
@@ -570,8 +570,8 @@ Public Class clsFTPUploadV5
                 Exit Function
             End If
             If objSettings.blnZipDACFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
                     pstrMessage += strFile & " zip file downloaded. "
                     DownloadAltPriceFile = True
                 Else
@@ -580,8 +580,8 @@ Public Class clsFTPUploadV5
                 End If
             End If
             If Not DownloadAltPriceFile Then
-                alreadySyncd = pftp.GetFile(strFile, strPath)
-                If alreadySyncd Then
+                intFetched = pftp.GetFile(strFile, strPath)
+                If intFetched Then
                     pstrMessage += strFile & " file downloaded. "
                     DownloadAltPriceFile = True
                 Else
@@ -682,7 +682,7 @@ Public Class clsFTPUploadV5
             Else
                 pstrMessage += "***could not delete old order guide." & vbCrLf
             End If
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strDOOGFilename
             Dim strPath As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strFile
             ' Replace is case-sensitive, so only an upper-case ".PDF" maps to ".ZIP" (X.PDF
@@ -691,9 +691,9 @@ Public Class clsFTPUploadV5
             Dim strZipFile As String = objSettings.strDOOGFilename.Replace(".PDF", ".ZIP")
             Dim strZipPathFile As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strZipFile
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped Order Guide File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped Order Guide File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Order Guide File. " & vbCrLf
                     ' Jumps into the Else branch so that a missing ZIP falls back to the plain
@@ -712,9 +712,9 @@ Public Class clsFTPUploadV5
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
 goa:
-                alreadySyncd = pftp.GetFile(strFile, strPath)
-                If alreadySyncd Then
-                    pstrMessage += "Order Guide File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strFile, strPath)
+                If intFetched Then
+                    pstrMessage += "Order Guide File downloaded: " & intFetched & vbCrLf
                     DownloadDOOrderbook = True
                 Else
                     Throw New Exception("Couldn't download order guide.")
@@ -797,15 +797,15 @@ goa:
             Else
                 pstrMessage += "***could not delete old Hot List Files." & vbCrLf
             End If
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
 
             Dim strZipFile As String = objSettings.strDOHotListFilename.Replace(".CSV", ".ZIP")
             Dim strZipPathFile As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped Hot List File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped Hot List File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Hot List File. " & vbCrLf
                     GoTo goa
@@ -822,9 +822,9 @@ goa:
 goa:
                 ' MGetFiles returns a file count. Zero matches count as failure here and throw, so
                 ' an empty remote folder yields False.
-                alreadySyncd = pftp.MGetFiles("H*.*", objSettings.strDACOfficePath)
-                If alreadySyncd > 0 Then
-                    pstrMessage += "Hot List Files downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.MGetFiles("H*.*", objSettings.strDACOfficePath)
+                If intFetched > 0 Then
+                    pstrMessage += "Hot List Files downloaded: " & intFetched & vbCrLf
                     DownloadDOHotList = True
                 Else
                     Throw New Exception("Couldn't download hot list.")
@@ -921,7 +921,7 @@ goa:
 
     Public Function DownloadDOCustHistory(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadDOCustHistory = False
-        Dim alreadySyncd As Integer = 0
+        Dim intFetched As Integer = 0
         Dim strZipFile As String
         Dim strZipPathFile As String
         Try
@@ -936,14 +936,14 @@ goa:
                 pstrMessage += "***could not delete old customer history Files." & vbCrLf
             End If
 
-            alreadySyncd = 0
+            intFetched = 0
             strZipFile = objSettings.strDOSRFilename.Replace(".DOR", ".ZIP")
             strZipPathFile = objSettings.strDOSRPath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped history File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped history File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped history File. " & vbCrLf
                     GoTo goa
@@ -961,9 +961,9 @@ goa:
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
 goa:
-                alreadySyncd = pftp.MGetFiles("C*.OSH", objSettings.strDOSRPath)
-                If alreadySyncd > 0 Then
-                    pstrMessage += "history Files downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.MGetFiles("C*.OSH", objSettings.strDOSRPath)
+                If intFetched > 0 Then
+                    pstrMessage += "history Files downloaded: " & intFetched & vbCrLf
                     DownloadDOCustHistory = True
                 Else
                     Throw New Exception("Couldn't download history.")
@@ -974,17 +974,17 @@ goa:
             ' is only logged and never changes the return value.
             Select Case objSettings.intModeIndex
                 Case 0  'SR Mode
-                    alreadySyncd = pftp.GetFile(objSettings.strDOSRFilename, objSettings.strDOSRPathFilename)
-                    If alreadySyncd Then
-                        pstrMessage += "DO SR File downloaded: " & alreadySyncd & vbCrLf
+                    intFetched = pftp.GetFile(objSettings.strDOSRFilename, objSettings.strDOSRPathFilename)
+                    If intFetched Then
+                        pstrMessage += "DO SR File downloaded: " & intFetched & vbCrLf
                     Else
                         pstrMessage += "Could not download DO SR File. " & vbCrLf
                         Exit Select
                     End If
                 Case Else
-                    alreadySyncd = pftp.GetFile(objSettings.strDOSRFilename, objSettings.strDOSRPathFilename)
-                    If alreadySyncd Then
-                        pstrMessage += "DO Customer File downloaded: " & alreadySyncd & vbCrLf
+                    intFetched = pftp.GetFile(objSettings.strDOSRFilename, objSettings.strDOSRPathFilename)
+                    If intFetched Then
+                        pstrMessage += "DO Customer File downloaded: " & intFetched & vbCrLf
                     Else
                         pstrMessage += "Could not download DO Customer File. " & vbCrLf
                     End If
@@ -999,7 +999,7 @@ goa:
 
     Public Function DownloadDOAltCustHistory(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadDOAltCustHistory = False
-        Dim alreadySyncd As Integer = 0
+        Dim intFetched As Integer = 0
         Dim strZipFile As String
         Dim strZipPathFile As String
         Try
@@ -1012,14 +1012,14 @@ goa:
                 pstrMessage += "***could not delete old customer history Files." & vbCrLf
             End If
 
-            alreadySyncd = 0
+            intFetched = 0
             strZipFile = objSettings.strDOAltSRFilename.Replace(".DOR", ".ZIP")
             strZipPathFile = objSettings.strDOAltSRPath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped history File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped history File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped history File. " & vbCrLf
                     GoTo goa
@@ -1035,9 +1035,9 @@ goa:
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
 goa:
-                alreadySyncd = pftp.MGetFiles("C*.OSH", objSettings.strDOAltSRPath)
-                If alreadySyncd > 0 Then
-                    pstrMessage += "history Files downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.MGetFiles("C*.OSH", objSettings.strDOAltSRPath)
+                If intFetched > 0 Then
+                    pstrMessage += "history Files downloaded: " & intFetched & vbCrLf
                     DownloadDOAltCustHistory = True
                 Else
                     Throw New Exception("Couldn't download history.")
@@ -1048,9 +1048,9 @@ goa:
             ' history download alone.
             Select Case objSettings.intModeIndex
                 Case 0  'SR Mode
-                    alreadySyncd = pftp.GetFile(objSettings.strDOAltSRFilename, objSettings.strDOAltSRPathFilename)
-                    If alreadySyncd Then
-                        pstrMessage += "DO SR File downloaded: " & alreadySyncd & vbCrLf
+                    intFetched = pftp.GetFile(objSettings.strDOAltSRFilename, objSettings.strDOAltSRPathFilename)
+                    If intFetched Then
+                        pstrMessage += "DO SR File downloaded: " & intFetched & vbCrLf
                     Else
                         pstrMessage += "Could not download DO SR File. " & vbCrLf
                         Exit Select
@@ -1131,15 +1131,15 @@ goa:
             Else
                 pstrMessage += "***could not delete old voids Files." & vbCrLf
             End If
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
 
             Dim strZipFile As String = objSettings.strDOVoidsFilename.Replace(".CSV", ".ZIP")
             Dim strZipPathFile As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped Voids File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped Voids File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Voids File. " & vbCrLf
                     GoTo goa
@@ -1157,9 +1157,9 @@ goa:
                 ' The plain voids file goes to the full path strDOVoidsPathFile, while the ZIP
                 ' goes into strDACOfficePath. A failed plain fetch returns False without throwing,
                 ' so mstrError is not set.
-                alreadySyncd = pftp.GetFile(objSettings.strDOVoidsFilename, objSettings.strDOVoidsPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Voids File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(objSettings.strDOVoidsFilename, objSettings.strDOVoidsPathFile)
+                If intFetched Then
+                    pstrMessage += "Voids File downloaded: " & intFetched & vbCrLf
                     DownloadDOVoids = True
                 Else
                     pstrMessage += "Could not download Voids File. " & vbCrLf
@@ -1274,7 +1274,7 @@ goa:
             Else
                 pstrMessage += "***could not delete old order history files." & vbCrLf
             End If
-            Dim alreadySyncd As Integer
+            Dim intFetched As Integer
             ' The control-file name always comes from strSlsmnNo, whatever folder the caller
             ' chose. For example, strSlsmnNo "12" gives S12.DOR, and that gives S12.ZIP below.
             Dim strFile As String = "S" & objSettings.strSlsmnNo & ".DOR"
@@ -1288,14 +1288,14 @@ goa:
                 pstrMessage += "***could not delete old control file." & vbCrLf
             End If
 
-            alreadySyncd = 0
+            intFetched = 0
             Dim strZipFile As String = strFile.Replace(".DOR", ".ZIP")
             strPathFile = pstrLocalPath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped Order Guide File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped Order Guide File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Order Guide File. " & vbCrLf
                     GoTo goa
@@ -1304,9 +1304,9 @@ goa:
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
 goa:
-                alreadySyncd = pftp.MGetFiles("C*.OSH", pstrLocalPath)
-                If alreadySyncd > 0 Then
-                    pstrMessage += "History Files downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.MGetFiles("C*.OSH", pstrLocalPath)
+                If intFetched > 0 Then
+                    pstrMessage += "History Files downloaded: " & intFetched & vbCrLf
                     DownloadDOCustomerHistory = True
                 Else
                     Throw New Exception("Couldn't download history files.")
@@ -1316,9 +1316,9 @@ goa:
             ' The control files are fetched after both the ZIP and plain paths. Failure here
             ' throws, so the result is False even when the history files arrived. After a ZIP
             ' download, the ZIP is left in pstrLocalPath.
-            alreadySyncd = pftp.MGetFiles("S*.DOR", pstrLocalPath)
-            If alreadySyncd > 0 Then
-                pstrMessage += "Control File downloaded: " & alreadySyncd & vbCrLf
+            intFetched = pftp.MGetFiles("S*.DOR", pstrLocalPath)
+            If intFetched > 0 Then
+                pstrMessage += "Control File downloaded: " & intFetched & vbCrLf
                 DownloadDOCustomerHistory = True
             Else
                 Throw New Exception("Couldn't download history files.")
@@ -1338,16 +1338,16 @@ goa:
     Public Function DownloadDOOrderHistory(ByVal pstrCustomer As String, ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadDOOrderHistory = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = ""
             Dim strPathFile As String
             ' The customer number is trimmed and left-padded with zeros to six characters. " 123"
             ' becomes C000123.OSH, and "1234567" stays C1234567.OSH.
             strFile = "C" & pstrCustomer.Trim.PadLeft(6, "0"c) & ".OSH"
             strPathFile = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strFile
-            alreadySyncd = pftp.GetFile(strFile, strPathFile)
-            If alreadySyncd Then
-                pstrMessage += "Order History downloaded: " & alreadySyncd & vbCrLf
+            intFetched = pftp.GetFile(strFile, strPathFile)
+            If intFetched Then
+                pstrMessage += "Order History downloaded: " & intFetched & vbCrLf
             Else
                 Throw New Exception("Couldn't download order history for customer: " & pstrCustomer)
             End If
