@@ -698,7 +698,7 @@ Public Class clsFTPUploadV5
                     pstrMessage += "Could not download zipped Order Guide File. " & vbCrLf
                     ' Jumps into the Else branch so that a missing ZIP falls back to the plain
                     ' file. The return value is still False at this point.
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 ' A failed extraction exits with False and leaves the ZIP on disk. On success the
                 ' ZIP is deleted, and a failed delete is only logged, so the True result stands.
@@ -711,7 +711,7 @@ Public Class clsFTPUploadV5
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
+DownloadPlainFile:
                 intFetched = pftp.GetFile(strFile, strPath)
                 If intFetched Then
                     pstrMessage += "Order Guide File downloaded: " & intFetched & vbCrLf
@@ -808,7 +808,7 @@ goa:
                     pstrMessage += "Zipped Hot List File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Hot List File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOHotList = unzipFile(strZipPathFile, objSettings.strDACOfficePath)
                 If Not DownloadDOHotList Then Exit Function
@@ -819,7 +819,7 @@ goa:
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
+DownloadPlainFile:
                 ' MGetFiles returns a file count. Zero matches count as failure here and throw, so
                 ' an empty remote folder yields False.
                 intFetched = pftp.MGetFiles("H*.*", objSettings.strDACOfficePath)
@@ -946,7 +946,7 @@ goa:
                     pstrMessage += "Zipped history File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped history File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOCustHistory = unzipFile(strZipPathFile, objSettings.strDOSRPath)
                 ' Unlike the order guide, a failed unzip does not exit here. The .DOR fetch below
@@ -960,7 +960,7 @@ goa:
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
+DownloadPlainFile:
                 intFetched = pftp.MGetFiles("C*.OSH", objSettings.strDOSRPath)
                 If intFetched > 0 Then
                     pstrMessage += "history Files downloaded: " & intFetched & vbCrLf
@@ -1022,7 +1022,7 @@ goa:
                     pstrMessage += "Zipped history File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped history File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOAltCustHistory = unzipFile(strZipPathFile, objSettings.strDOAltSRPath)
                 If DownloadDOAltCustHistory Then
@@ -1034,7 +1034,7 @@ goa:
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
+DownloadPlainFile:
                 intFetched = pftp.MGetFiles("C*.OSH", objSettings.strDOAltSRPath)
                 If intFetched > 0 Then
                     pstrMessage += "history Files downloaded: " & intFetched & vbCrLf
@@ -1142,7 +1142,7 @@ goa:
                     pstrMessage += "Zipped Voids File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Voids File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOVoids = unzipFile(strZipPathFile, objSettings.strDACOfficePath)
                 If Not DownloadDOVoids Then Exit Function
@@ -1153,7 +1153,7 @@ goa:
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
+DownloadPlainFile:
                 ' The plain voids file goes to the full path strDOVoidsPathFile, while the ZIP
                 ' goes into strDACOfficePath. A failed plain fetch returns False without throwing,
                 ' so mstrError is not set.
@@ -1298,12 +1298,12 @@ goa:
                     pstrMessage += "Zipped Order Guide File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Order Guide File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOCustomerHistory = unzipFile(strPathFile, pstrLocalPath)
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
+DownloadPlainFile:
                 intFetched = pftp.MGetFiles("C*.OSH", pstrLocalPath)
                 If intFetched > 0 Then
                     pstrMessage += "History Files downloaded: " & intFetched & vbCrLf
