@@ -45,17 +45,17 @@ Partial Public Class clsSQLDatabase
 
             ' Each call opens its own connection from mstrConn and closes it at End Using, so
             ' nothing is held between calls.
-            Using cnCustomer As New SQLiteConnection(mstrConn)
+            Using conn As New SQLiteConnection(mstrConn)
 
-                cnCustomer.Open()
+                conn.Open()
 
-                Dim cmdCustomer As SQLiteCommand = cnCustomer.CreateCommand
+                Dim cmdSQL As SQLiteCommand = conn.CreateCommand
 
                 ' Start a local transaction
-                Dim sqlTran As SQLiteTransaction = cnCustomer.BeginTransaction()
+                Dim sqlTran As SQLiteTransaction = conn.BeginTransaction()
 
                 ' A SQLite transaction covers the whole connection, so every command run on
-                ' cmdCustomer below is part of it. Disposing it without a commit rolls it back.
+                ' cmdSQL below is part of it. Disposing it without a commit rolls it back.
                 Using sqlTran
                     Try
 
@@ -68,17 +68,17 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":T", strTypeCode)
                         strCmd = strCmd.Replace(":N", strVName)
 
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         'get ID of last version
-                        cmdCustomer.CommandText = "SELECT last_insert_rowid()"
+                        cmdSQL.CommandText = "SELECT last_insert_rowid()"
                         ' last_insert_rowid() is per connection, so it must run on this same
                         ' connection straight after the LabelVersions insert and before any other
                         ' insert. The 64-bit result is narrowed to Integer, which Option Strict
                         ' Off allows implicitly. An ID above Integer.MaxValue throws and rolls the
                         ' whole layout back.
-                        intVersionID = cmdCustomer.ExecuteScalar
+                        intVersionID = cmdSQL.ExecuteScalar
 
                         strCmd = "INSERT INTO LabelVersionData (VersionID, Field, Loc, XPos, YPos, Font, FontSize, FontColor, Width, Height, Bold, Align) VALUES (:ID, ':FLD', :L, :X, :Y, ':FNT', :FS, ':FC', :W, :H, ':B', ':A' )"
 
@@ -111,8 +111,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "11")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -126,8 +126,8 @@ Partial Public Class clsSQLDatabase
                         ' With X 75, width 50 and alignment R, the price always ends at 75 + 50 =
                         ' 125, whatever its length.
                         strCmd = strCmd.Replace(":A", "R")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -141,8 +141,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "120")
                         strCmd = strCmd.Replace(":H", "7")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -154,8 +154,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "60")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -167,8 +167,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "20")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -180,8 +180,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "40")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -193,8 +193,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "110")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -206,8 +206,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "60")
                         strCmd = strCmd.Replace(":H", "11")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
 
                         ' Commit is reached only after all eight field inserts have succeeded. Any
@@ -225,8 +225,8 @@ Partial Public Class clsSQLDatabase
                 End Using
 
                 sqlTran.Dispose()
-                cmdCustomer.Dispose()
-                cmdCustomer = Nothing
+                cmdSQL.Dispose()
+                cmdSQL = Nothing
             End Using
 
 
@@ -273,14 +273,14 @@ Partial Public Class clsSQLDatabase
 
         Try
 
-            Using cnCustomer As New SQLiteConnection(mstrConn)
+            Using conn As New SQLiteConnection(mstrConn)
 
-                cnCustomer.Open()
+                conn.Open()
 
-                Dim cmdCustomer As SQLiteCommand = cnCustomer.CreateCommand
+                Dim cmdSQL As SQLiteCommand = conn.CreateCommand
 
                 ' Start a local transaction
-                Dim sqlTran As SQLiteTransaction = cnCustomer.BeginTransaction()
+                Dim sqlTran As SQLiteTransaction = conn.BeginTransaction()
 
                 Using sqlTran
                     Try
@@ -291,14 +291,14 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":T", strTypeCode)
                         strCmd = strCmd.Replace(":N", strVName)
 
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         'get ID of last version
-                        cmdCustomer.CommandText = "SELECT last_insert_rowid()"
+                        cmdSQL.CommandText = "SELECT last_insert_rowid()"
                         ' As in version 6, this must follow the LabelVersions insert on the same
                         ' connection, and an ID too large for Integer throws.
-                        intVersionID = cmdCustomer.ExecuteScalar
+                        intVersionID = cmdSQL.ExecuteScalar
 
                         strCmd = "INSERT INTO LabelVersionData (VersionID, Field, Loc, XPos, YPos, Font, FontSize, FontColor, Width, Height, Bold, Align) VALUES (:ID, ':FLD', :L, :X, :Y, ':FNT', :FS, ':FC', :W, :H, ':B', ':A' )"
 
@@ -321,8 +321,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "20")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
 
                         strCmd = strCmd2
@@ -337,8 +337,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "10")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -350,8 +350,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "40")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -363,8 +363,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "120")
                         strCmd = strCmd.Replace(":H", "9")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -376,8 +376,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "110")
                         strCmd = strCmd.Replace(":H", "20")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
 
                         strCmd = strCmd2
@@ -392,8 +392,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "50")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "R")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -405,8 +405,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "50")
                         strCmd = strCmd.Replace(":H", "11")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         ' Commit is reached only after all seven field inserts have succeeded.
                         sqlTran.Commit()
@@ -420,8 +420,8 @@ Partial Public Class clsSQLDatabase
                 End Using
 
                 sqlTran.Dispose()
-                cmdCustomer.Dispose()
-                cmdCustomer = Nothing
+                cmdSQL.Dispose()
+                cmdSQL = Nothing
             End Using
 
         Catch ex As Exception
@@ -466,14 +466,14 @@ Partial Public Class clsSQLDatabase
 
         Try
 
-            Using cnCustomer As New SQLiteConnection(mstrConn)
+            Using conn As New SQLiteConnection(mstrConn)
 
-                cnCustomer.Open()
+                conn.Open()
 
-                Dim cmdCustomer As SQLiteCommand = cnCustomer.CreateCommand
+                Dim cmdSQL As SQLiteCommand = conn.CreateCommand
 
                 ' Start a local transaction
-                Dim sqlTran As SQLiteTransaction = cnCustomer.BeginTransaction()
+                Dim sqlTran As SQLiteTransaction = conn.BeginTransaction()
 
                 Using sqlTran
                     Try
@@ -484,14 +484,14 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":T", strTypeCode)
                         strCmd = strCmd.Replace(":N", strVName)
 
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         'get ID of last version
-                        cmdCustomer.CommandText = "SELECT last_insert_rowid()"
+                        cmdSQL.CommandText = "SELECT last_insert_rowid()"
                         ' As in version 6, this must follow the LabelVersions insert on the same
                         ' connection, and an ID too large for Integer throws.
-                        intVersionID = cmdCustomer.ExecuteScalar
+                        intVersionID = cmdSQL.ExecuteScalar
 
                         strCmd = "INSERT INTO LabelVersionData (VersionID, Field, Loc, XPos, YPos, Font, FontSize, FontColor, Width, Height, Bold, Align) VALUES (:ID, ':FLD', :L, :X, :Y, ':FNT', :FS, ':FC', :W, :H, ':B', ':A' )"
 
@@ -512,8 +512,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "20")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
 
                         strCmd = strCmd2
@@ -528,8 +528,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "10")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -541,8 +541,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "40")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -554,8 +554,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "120")
                         strCmd = strCmd.Replace(":H", "9")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -569,8 +569,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "50")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "R")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -584,8 +584,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "70")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         ' Commit is reached only after all six field inserts have succeeded.
                         sqlTran.Commit()
@@ -602,8 +602,8 @@ Partial Public Class clsSQLDatabase
                 End Using
 
                 sqlTran.Dispose()
-                cmdCustomer.Dispose()
-                cmdCustomer = Nothing
+                cmdSQL.Dispose()
+                cmdSQL = Nothing
             End Using
 
         Catch ex As Exception
