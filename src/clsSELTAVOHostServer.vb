@@ -676,10 +676,10 @@ Public Class clsSELTAVOHostServer
     Public Function ImportCustomerFile() As Boolean
         Dim intLine As Integer = 0
         Dim strData As String = ""
-        Dim blnOutOfDate As Boolean = True
+        Dim blnCurrent As Boolean = True
         Dim blnPass As Boolean = False
 
-        blnOutOfDate = objSettings.objDatabase.IsFileOutOfDate(objSettings.strCustFile)
+        blnCurrent = objSettings.objDatabase.IsFileCurrent(objSettings.strCustFile)
 
         'could be lock conflicts
         Try
@@ -731,10 +731,10 @@ Public Class clsSELTAVOHostServer
     Public Function ImportCustomerFileNoDL() As Boolean
         Dim intLine As Integer = 0
         Dim strData As String = ""
-        Dim blnOutOfDate As Boolean = True
+        Dim blnCurrent As Boolean = True
         Dim blnPass As Boolean = False
 
-        blnOutOfDate = objSettings.objDatabase.IsFileOutOfDate(objSettings.strCustFile)
+        blnCurrent = objSettings.objDatabase.IsFileCurrent(objSettings.strCustFile)
 
         'could be lock conflicts
         Try

@@ -501,7 +501,7 @@ Partial Public Class clsSQLDatabase
     ''' The result is blnIsCurrent of the matching entry. The True default is returned only when the
     ''' lookup throws.
     ''' </summary>
-    Public Function IsFileOutOfDate(ByVal pstrFilename As String) As Boolean
+    Public Function IsFileCurrent(ByVal pstrFilename As String) As Boolean
         Dim blnReturn As Boolean = True
 
         Try
