@@ -543,7 +543,7 @@ Partial Public Class clsLANTAZOSettings
     ''' <summary>
     ''' Kept as text despite its prefix. The default index is "1".
     ''' </summary>
-    Private mintModeIndex As String = CStr(1)
+    Private mintModeIndex As String = "1"
     Private mstrMode As String = "Customer Mode"
     Private mstrSlsmnNo As String = "None"
     Private mstrCustNo As String = "000000"
@@ -605,7 +605,7 @@ Partial Public Class clsLANTAZOSettings
     ''' <summary>
     ''' Also text. The default index "0" goes with the default distributor type below.
     ''' </summary>
-    Private mintDistTypeIndex As String = CStr(0)
+    Private mintDistTypeIndex As String = "0"
     Private mstrDistType As String = "DAC-DAC User"
     Private mstrLicenseUser As String = ""
     Private mstrLicenseKey As String = ""
