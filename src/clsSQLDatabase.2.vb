@@ -355,8 +355,8 @@ Partial Public Class clsSQLDatabase
                             strSQL = strSQL2
                             ' Name and Description are bound as parameters. The numeric fields
                             ' below are spliced into the SQL text instead.
-                            cmdSQL.Parameters.AddWithValue(":N", pobj.strName.ToString.Trim)
-                            cmdSQL.Parameters.AddWithValue(":D", pobj.strDescription.ToString.Trim)
+                            cmdSQL.Parameters.AddWithValue(":N", pobj.strName.Trim)
+                            cmdSQL.Parameters.AddWithValue(":D", pobj.strDescription.Trim)
                             ' No token here is a prefix of another, so the order of these replaces
                             ' does not matter. A new token must keep that rule. For example, ":P"
                             ' would also match ":PH", ":PW" and the other page tokens.
