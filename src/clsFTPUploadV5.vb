@@ -973,7 +973,7 @@ DownloadPlainFile:
             ' Both branches fetch the same strDOSRFilename and differ only in log wording. Failure
             ' is only logged and never changes the return value.
             Select Case objSettings.intModeIndex
-                Case 0  'SR Mode
+                Case clsLANTAZOSettings.enumMode.inteSalesman
                     intFetched = pftp.GetFile(objSettings.strDOSRFilename, objSettings.strDOSRPathFilename)
                     If intFetched Then
                         pstrMessage += "DO SR File downloaded: " & intFetched & vbCrLf
@@ -1047,7 +1047,7 @@ DownloadPlainFile:
             ' Only mode 0 fetches the alternate .DOR file. Other modes return the result of the
             ' history download alone.
             Select Case objSettings.intModeIndex
-                Case 0  'SR Mode
+                Case clsLANTAZOSettings.enumMode.inteSalesman
                     intFetched = pftp.GetFile(objSettings.strDOAltSRFilename, objSettings.strDOAltSRPathFilename)
                     If intFetched Then
                         pstrMessage += "DO SR File downloaded: " & intFetched & vbCrLf
@@ -1225,13 +1225,13 @@ DownloadPlainFile:
             Dim strLocalPath As String = ""
 
             Select Case objSettings.intModeIndex
-                Case 0  'sr
+                Case clsLANTAZOSettings.enumMode.inteSalesman
                     blnFTP = mftp.ChangeRemoteDir("S" & pstrSRNum.Trim.ToUpper)
                     strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "S" & pstrSRNum.Trim
-                Case 1  'cust
+                Case clsLANTAZOSettings.enumMode.inteCustomer
                     blnFTP = mftp.ChangeRemoteDir("C" & objSettings.strCustNo.Trim.ToUpper)
                     strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "C" & objSettings.strCustNo.Trim
-                Case 2
+                Case clsLANTAZOSettings.enumMode.inteCorporate
                     blnFTP = mftp.ChangeRemoteDir("C" & objSettings.strCustNo.Trim.ToUpper)
                     strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "C" & objSettings.strCustNo.Trim
                 Case Else

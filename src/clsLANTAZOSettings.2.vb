@@ -161,7 +161,7 @@ Partial Public Class clsLANTAZOSettings
             ' this same split, so a new mode value lands in the customer branch unless every
             ' Select is changed.
             Select Case intModeIndex
-                Case 0  'salesrep
+                Case enumMode.inteSalesman
                     ' Numbers are trimmed for the office folder and the .DOR name, so rep " 12 "
                     ' gives the folder "S12" under strDACOfficePath and the file "S12.DOR" inside
                     ' it.
@@ -175,7 +175,7 @@ Partial Public Class clsLANTAZOSettings
         Get
             Dim strName As String = ""
             Select Case intModeIndex
-                Case 0  'salesrep
+                Case enumMode.inteSalesman
                     strName = "S" & strSlsmnNo.Trim
                 Case Else
                     strName = "C" & strCustNo.Trim
@@ -196,7 +196,7 @@ Partial Public Class clsLANTAZOSettings
             ' Reads intModeIndex as it stands, while strRCVFilename first assigns the property to
             ' itself.
             Select Case intModeIndex
-                Case 0
+                Case enumMode.inteSalesman
                     ' The RCV, data, INI and price names use the numbers untrimmed, so padding in
                     ' strSlsmnNo or strCustNo carries into the file name. The device code follows
                     ' with no separator: rep "12", device "A1" and RCV code "R01" give
@@ -215,7 +215,7 @@ Partial Public Class clsLANTAZOSettings
             Dim strFile As String = ""
             intModeIndex = intModeIndex 'force it to run thru check above first
             Select Case intModeIndex
-                Case 0
+                Case enumMode.inteSalesman
                     strFile = "S" & strSlsmnNo
                 Case Else
                     strFile = "C" & strCustNo
@@ -237,13 +237,13 @@ Partial Public Class clsLANTAZOSettings
             If strSlsmnNo = "None" Or strSlsmnNo = "" Then
                 'must fix it here
                 If blnCorporateMode Then
-                    intModeIndex = 2
+                    intModeIndex = enumMode.inteCorporate
                 Else
-                    intModeIndex = 1
+                    intModeIndex = enumMode.inteCustomer
                 End If
             End If
             Select Case intModeIndex
-                Case 0
+                Case enumMode.inteSalesman
                     strFile = "S" & strSlsmnNo
                 Case Else
                     strFile = "C" & strCustNo
@@ -281,7 +281,7 @@ Partial Public Class clsLANTAZOSettings
         Get
             Dim strFile As String = ""
             Select Case intModeIndex
-                Case 0
+                Case enumMode.inteSalesman
                     strFile = "S" & strSlsmnNo
                 Case Else
                     strFile = "C" & strCustNo
@@ -298,16 +298,16 @@ Partial Public Class clsLANTAZOSettings
             'if slsmnno = none and cust = 6 digits and corpcustnos has entries then 
             'aren't we in foc mode?
             If strSlsmnNo.Trim.ToUpper = "NONE" AndAlso strCustNo.Trim.Length = 6 AndAlso strCorpCustNos.Trim.Length > 0 Then
-                intModeIndex = 1
+                intModeIndex = enumMode.inteCustomer
                 ' The "000000" list set by RestoreDefaultSettings keeps mode 1, and any other list
                 ' gives mode 2. Either way the name is built from the customer number, e.g.
                 ' "C123456.PRC".
                 If strCorpCustNos.Trim <> "000000" Then
-                    intModeIndex = 2
+                    intModeIndex = enumMode.inteCorporate
                 End If
             End If
             Select Case intModeIndex
-                Case 0
+                Case enumMode.inteSalesman
                     strFile = "S" & strSlsmnNo
                 Case Else
                     strFile = "C" & strCustNo
@@ -321,7 +321,7 @@ Partial Public Class clsLANTAZOSettings
     Public ReadOnly Property strDOAltSRPath() As String
         Get
             Select Case intModeIndex
-                Case 0  'salesrep
+                Case enumMode.inteSalesman
                     strDOAltSRPath = strDACOfficePath & IO.Path.DirectorySeparatorChar & "S" & strAltSRNos.Trim
                 Case Else
                     strDOAltSRPath = ""
@@ -332,7 +332,7 @@ Partial Public Class clsLANTAZOSettings
         Get
             Dim strName As String = ""
             Select Case intModeIndex
-                Case 0  'salesrep
+                Case enumMode.inteSalesman
                     strName = "S" & strAltSRNos.Trim
                 Case Else
                     strName = ""
@@ -354,7 +354,7 @@ Partial Public Class clsLANTAZOSettings
             ' case strAltPricePathFile is the import folder with a trailing backslash. The blank
             ' test trims, but the name uses strAltSRNos untrimmed.
             Select Case intModeIndex
-                Case 0
+                Case enumMode.inteSalesman
                     If strAltSRNos.Trim <> "" Then
                         strFile = "S" & strAltSRNos
                         strFile = strFile & ".PRC"
@@ -376,7 +376,7 @@ Partial Public Class clsLANTAZOSettings
         Get
             Dim strFile As String = ""
             Select Case intModeIndex
-                Case 0
+                Case enumMode.inteSalesman
                     strFile = "Salesrep"
                 Case Else
                     strFile = "Customer"

@@ -124,7 +124,7 @@ Partial Public Class clsLANTAZOSettings
     ''' </summary>
     Public ReadOnly Property blnSalesmanMode() As Boolean
         Get
-            If mintModeIndex = 0 Then
+            If mintModeIndex = enumMode.inteSalesman Then
                 mblnSalesmanMode = True
             Else : mblnSalesmanMode = False
             End If
@@ -137,7 +137,7 @@ Partial Public Class clsLANTAZOSettings
     ''' </summary>
     Public ReadOnly Property blnCorporateMode() As Boolean
         Get
-            If mintModeIndex = 2 Then
+            If mintModeIndex = enumMode.inteCorporate Then
                 mblnCorporateMode = True
             Else : mblnCorporateMode = False
             End If
@@ -149,11 +149,11 @@ Partial Public Class clsLANTAZOSettings
             ' Index 1 and any value outside 0 to 2 both give "Customer Mode", so an unset or
             ' out-of-range index reads as customer mode here.
             Select Case intModeIndex
-                Case 0
+                Case enumMode.inteSalesman
                     mstrMode = "Salesman Mode"
-                Case 1
+                Case enumMode.inteCustomer
                     mstrMode = "Customer Mode"
-                Case 2
+                Case enumMode.inteCorporate
                     mstrMode = "Corporate Mode"
                 Case Else
                     mstrMode = "Customer Mode"
@@ -278,7 +278,7 @@ Partial Public Class clsLANTAZOSettings
 
             strReturn = "Device Code Data File " & vbCrLf
             'Add the mode info.
-            If intModeIndex = 0 Then
+            If intModeIndex = enumMode.inteSalesman Then
                 ' PadLeft(6) right-aligns the number, then a zero-filled copy is appended. For
                 ' example "42" gives "    42" & "000042" = "    42000042". A number longer
                 ' than 6 characters is not cut. If mstrSlsmnNo is Nothing, the call throws and

@@ -495,12 +495,12 @@ Partial Public Class clsSQLDatabase
                             ' The mode filter runs after the whole line is parsed, so a
                             ' filtered-out customer counts neither as loaded nor as a problem.
                             Select Case objSettings.intModeIndex
-                                Case 0
+                                Case clsLANTAZOSettings.enumMode.inteSalesman
                                     ' KEEP ALL
-                                Case 1
+                                Case clsLANTAZOSettings.enumMode.inteCustomer
                                     'only keep specific
                                     If strCustNum <> objSettings.strCustNo Then Continue Do
-                                Case 2
+                                Case clsLANTAZOSettings.enumMode.inteCorporate
                                     'only keep corp custs
                                     If objSettings.strCorpCustNos.IndexOf(strCustNum) < 0 Then Continue Do
                             End Select
@@ -514,7 +514,7 @@ Partial Public Class clsSQLDatabase
                                 ' inserts, the CUSTS.DAT row in Files gets Lines = 1 and reading
                                 ' stops. If that insert fails, the error is counted and reading
                                 ' goes on to the next match.
-                                If objSettings.intModeIndex = 1 Then
+                                If objSettings.intModeIndex = clsLANTAZOSettings.enumMode.inteCustomer Then
                                     'set the lines value for later uploading
                                     cmdCusts.CommandText = "Update Files Set Lines = 1 where Filename = 'CUSTS.DAT'"
                                     intCount = cmdCusts.ExecuteNonQuery

@@ -442,7 +442,7 @@ Public Class clsSQLOrder
         Dim bolResult As Boolean = False
 
         Try
-            If objSettings.intModeIndex = 0 Then ' alpha
+            If objSettings.intModeIndex = clsLANTAZOSettings.enumMode.inteSalesman Then ' alpha
                 If mstrSlsrep = strNull Then
                     mstrSlsrep = objSettings.strSlsmnNo
                 ElseIf mstrSlsrep.Trim.Length = 0 Then

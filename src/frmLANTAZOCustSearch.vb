@@ -70,17 +70,17 @@ Public Class frmLANTAZOCustSearch
     Private Sub SetDefaultSearch()
         Try
             Select Case objSettings.intModeIndex
-                Case 0
+                Case clsLANTAZOSettings.enumMode.inteSalesman
                     If mblnAllCustomers Then
                         txtSlsrep.Text = ""
                     Else
                         txtSlsrep.Text = objSettings.strSlsmnNo
                     End If
                     Exit Select
-                Case 1
+                Case clsLANTAZOSettings.enumMode.inteCustomer
                     MsgBox("Can't select other customers in Customer Mode")
                     Me.Close()
-                Case 2
+                Case clsLANTAZOSettings.enumMode.inteCorporate
                     mblnAllCustomers = True
                     txtSlsrep.Text = ""
                     Exit Select
@@ -125,7 +125,7 @@ Public Class frmLANTAZOCustSearch
 
             'by changing the begin with space to the command we should be OK send a flag prefix and reconstruct select
 
-            If objSettings.intModeIndex = 0 Then
+            If objSettings.intModeIndex = clsLANTAZOSettings.enumMode.inteSalesman Then
                 ' In mode 0, an empty search is refused. The salesrep default is put back first,
                 ' so the next Find returns only that rep's customers.
                 If txtSlsrep.Text.Trim.Length = 0 AndAlso txtCustNo.Text.Trim.Length = 0 AndAlso txtCustName.Text.Trim.Length = 0 AndAlso _
