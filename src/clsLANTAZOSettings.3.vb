@@ -932,9 +932,9 @@ Partial Public Class clsLANTAZOSettings
             ' Only 0 and 1 have names. Any other index, including a negative one, shows "Not
             ' Set".
             Select Case intDistTypeIndex
-                Case 0
+                Case enumDistType.inteDAC
                     mstrDistType = "CALRODOR-CALRODOR User"
-                Case 1
+                Case enumDistType.inteSL
                     mstrDistType = "SL-SupplyLogic User"
                 Case Else
                     mstrDistType = "Not Set"
