@@ -247,7 +247,7 @@ Partial Public Class clsLANTAZOSettings
             mstrMessage = ""
 
             pcbo.Items.Clear()
-            For intCtr = 0 To 2
+            For intCtr = 0 To enumMode.inteCount - 1
                 ' strMode reads intModeIndex, so the loop sets it for each item. After the
                 ' loop intModeIndex is set back to the mode held before the call.
                 intModeIndex = intCtr

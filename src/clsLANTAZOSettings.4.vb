@@ -66,7 +66,7 @@ Partial Public Class clsLANTAZOSettings
             mstrMessage = ""
             Dim intLoop As Integer
             pcbo.Items.Clear()
-            For intLoop = 0 To 1
+            For intLoop = 0 To enumDistType.inteCount - 1
                 pcbo.Items.Add(strDistType)
             Next
             mstrMessage = ("CBO loaded.")
