@@ -941,8 +941,7 @@ Partial Public Class clsLANTAZOSettings
             ' read or assigned objPDFData yet, Count throws, the exception is caught and the item
             ' is not added. Indexes start at 1 and follow the order of adding.
             objPDFDataItem.intIndex = mobjPDFData.Count + 1
-            ' Item type codes used by these methods: 0 text, 1 image, 2 line, 3 box.
-            objPDFDataItem.inteType = 1
+            objPDFDataItem.inteType = clsPDFReport2.enumLineType.inteLogo
             objPDFDataItem.imgImage = pimage
             objPDFDataItem.intPage = pintPage
             objPDFDataItem.sngPosX = psngX
@@ -960,7 +959,7 @@ Partial Public Class clsLANTAZOSettings
             'Set the data object properties
             Dim objPDFDataItem As New clsPDFDataItem2
             objPDFDataItem.intIndex = mobjPDFData.Count + 1
-            objPDFDataItem.inteType = 0
+            objPDFDataItem.inteType = clsPDFReport2.enumLineType.inteText
             objPDFDataItem.strText = pstr
             objPDFDataItem.intPage = pintPage
             objPDFDataItem.sngPosX = psngX
@@ -985,7 +984,7 @@ Partial Public Class clsLANTAZOSettings
             'Set the data object properties
             Dim objPDFDataItem As New clsPDFDataItem2
             objPDFDataItem.intIndex = mobjPDFData.Count + 1
-            objPDFDataItem.inteType = 2
+            objPDFDataItem.inteType = clsPDFReport2.enumLineType.inteLine
             objPDFDataItem.strText = "Draw a Line"
             objPDFDataItem.intPage = pintPage
             objPDFDataItem.sngPosX = psngX
@@ -1007,7 +1006,7 @@ Partial Public Class clsLANTAZOSettings
             'Set the data object properties
             Dim objPDFDataItem As New clsPDFDataItem2
             objPDFDataItem.intIndex = mobjPDFData.Count + 1
-            objPDFDataItem.inteType = 3
+            objPDFDataItem.inteType = clsPDFReport2.enumLineType.inteBox
             objPDFDataItem.strText = "Draw a Box"
             objPDFDataItem.intPage = pintPage
             objPDFDataItem.sngPosX = psngX
