@@ -20,7 +20,7 @@ Partial Public Class clsSQLDatabase
             mdtItems = New DataTable
             ' Defines 35 columns, indexes 0 to 34, the same range the file parser walks. The
             ' insert stores fields 1 to 34, because field 0 is the record type.
-            For intIndex As Integer = 0 To 34
+            For intIndex As Integer = 0 To enumIDTColumns.inteColCount - 1
                 mdtItems.Columns.Add(strIDTColumn(intIndex))
             Next
             Using objConn As New SQLiteConnection(mstrConn)
@@ -142,7 +142,7 @@ Partial Public Class clsSQLDatabase
                         intLength = 0
 
 
-                        For lngCmdCtr = 0 To 34
+                        For lngCmdCtr = 0 To enumIDTColumns.inteColCount - 1
 
                             If lngCmdCtr = 0 Then
 
@@ -396,7 +396,7 @@ Partial Public Class clsSQLDatabase
                                 intLength = 0
 
 
-                                For lngCmdCtr = 0 To 34
+                                For lngCmdCtr = 0 To enumIDTColumns.inteColCount - 1
 
                                     If lngCmdCtr = 0 Then
 
@@ -842,7 +842,7 @@ Partial Public Class clsSQLDatabase
             mdtScans = New DataTable
             ' Defines six columns, matching SCANS. Columns added without a type are String
             ' columns.
-            For intIndex As Integer = 0 To 5
+            For intIndex As Integer = 0 To enumSDTColumns.inteColCount - 1
                 mdtScans.Columns.Add(strSDTColumn(intIndex))
             Next
             Using objConn As New SQLiteConnection(mstrConn)

@@ -60,7 +60,7 @@ Partial Public Class clsSQLDatabase
                                 'fill the values statement with the cols from this line
                                 strSQL = strSQLFields
                                 strUPC = ""
-                                For intColumn As Integer = 0 To 5
+                                For intColumn As Integer = 0 To enumSDTColumns.inteColCount - 1
                                     If 0 < intColumn Then
                                         Try
                                             ' intColumnLen still holds the previous column's width
@@ -235,7 +235,7 @@ Partial Public Class clsSQLDatabase
             'create the table
             mdtCusts = New DataTable
             'setup the columns
-            For i As Integer = 0 To 7
+            For i As Integer = 0 To enumCDTSQLColumns.inteColCount - 1
                 mdtCusts.Columns.Add(strCDTSQLColumn(i))
             Next
             'load the data from the db
@@ -272,7 +272,7 @@ Partial Public Class clsSQLDatabase
             'create the table
             mdtCusts = New DataTable
             'setup the columns
-            For i As Integer = 0 To 7
+            For i As Integer = 0 To enumCDTSQLColumns.inteColCount - 1
                 mdtCusts.Columns.Add(strCDTSQLColumn(i))
             Next
             'load the data from the db
@@ -438,7 +438,7 @@ Partial Public Class clsSQLDatabase
                             strSQL = strSQLFields
                             strCustNum = ""
                             strCustName = ""
-                            For intColumn As Integer = 0 To 7
+                            For intColumn As Integer = 0 To enumCDTColumns.inteColCount - 1
                                 If 0 < intColumn Then
                                     Try
                                         intLineBeg += intColumnLen

@@ -256,7 +256,7 @@ Partial Public Class clsSQLDatabase
 
             ' The 16 columns come from strODTSQLColumn(0) through strODTSQLColumn(15), so it must
             ' have at least 16 entries.
-            For i As Integer = 0 To 15
+            For i As Integer = 0 To enumODTSQLColumns.inteColCount - 1
                 mdtOrders.Columns.Add(strODTSQLColumn(i))
             Next
 

@@ -451,7 +451,7 @@ Partial Public Class clsSQLDatabase
             mdtClasses = New DataTable
             ' Three named columns are added before Load, so the reader's columns map onto them by
             ' name.
-            For Col As Integer = 0 To 2
+            For Col As Integer = 0 To enumClassDTColumns.inteColCount - 1
                 mdtClasses.Columns.Add(strClassDTColumn(Col))
             Next
 
