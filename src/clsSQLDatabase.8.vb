@@ -555,7 +555,7 @@ Partial Public Class clsSQLDatabase
 
             inFile = IO.File.OpenText(pstrPathFile)
 
-            'Issue 4745
+            ' Collect the INSERT statements in one batch and run them after the file is read.
             Dim SB As New StringBuilder
             Do While inFile.Peek <> -1
                 strIns1 = strInsBase
@@ -653,7 +653,6 @@ Partial Public Class clsSQLDatabase
 
     End Function
 
-    'Issue 4745
     Private Function InternalLoadSCsFromFile(ByVal pstrPathFile As String) As Boolean
         ' Same file layout as IC, but the SC number is 5 characters (68-72) and the name is
         ' 73-107. Unlike IC and PC, each statement runs as its own command with no enclosing
@@ -702,7 +701,7 @@ Partial Public Class clsSQLDatabase
                     ' ends this load in the outer Catch before anything is inserted.
                     strClassNumber = strRec.Substring(68, 5)
                     strClassName = strRec.Substring(73, 35)
-                    'Issue 5067 - Class Files - Commas - remove commas from departments, categories, and sub-categories names 
+                    ' Commas and apostrophes in class names become dots.
                     strClassName = strClassName.Replace(",", ".")
                     strClassName = strClassName.Replace("'", ".")
                     strIns1 = strIns1.Replace(":T", strClassType)
@@ -728,7 +727,7 @@ Partial Public Class clsSQLDatabase
                 ' Get a Command
                 Dim mySQLComm As SQLiteCommand
 
-                'Issue 5710 - Classes importing with too many records (4000+)
+                ' Run the collected statements one at a time, so one bad line does not stop the load.
                 lines = SB.ToString.Split(Environment.NewLine)
 
                 ' The last split element follows the final line break and holds no statement.
@@ -796,7 +795,7 @@ Partial Public Class clsSQLDatabase
 
             inFile = IO.File.OpenText(pstrPathFile)
 
-            'Issue 4745
+            ' Collect the INSERT statements in one batch and run them after the file is read.
             Dim SB As New StringBuilder
             Do While inFile.Peek <> -1
                 strIns1 = strInsBase
@@ -814,7 +813,7 @@ Partial Public Class clsSQLDatabase
 
                     strClassNumber = strRec.Substring(68, 5)
                     strClassName = strRec.Substring(73, 35)
-                    'Issue 5067 - Class Files - Commas - remove commas from departments, categories, and sub-categories names 
+                    ' Commas and apostrophes in class names become dots.
                     strClassName = strClassName.Replace(",", ".")
                     strClassName = strClassName.Replace("'", ".")
 
