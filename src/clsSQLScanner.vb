@@ -553,7 +553,7 @@ Public Class clsSQLScanner
                         If UpdateScanLine(pintOrderID, mdtScanner.Rows(i)("LineNum")) = False Then
                             Throw New Exception(objSettings.objSelOrder.objLines.strError)
                         End If
-                    Else        ' Select Add record(s) in Scan File To SOLine - Phase 2
+                    Else        ' Select Add record(s) in Scan File To SOLine
                         strScanItem = mdtScanner.Rows(i)("ItemNum")
                         If objItem IsNot Nothing Then
                             objItem.Cleanup()
