@@ -47,7 +47,7 @@ Public Class clsDEBatches
         Get
             If mdt Is Nothing Then
                 mdt = New DataTable
-                Load(mstrFilename)
+                Load(mstrLocalFile)
             End If
             Return mdt
         End Get
@@ -135,7 +135,7 @@ Public Class clsDEBatches
 
             If mdt Is Nothing Then mdt = New DataTable
             If mdt.Rows.Count = 0 Then
-                Load(mstrFilename)
+                Load(mstrLocalFile)
             End If
 
             dr = mdt.Rows(pintIndex)
@@ -153,7 +153,8 @@ Public Class clsDEBatches
         Try
             ' These four columns are in the same order as the parse loop below and the pdr(0) to
             ' pdr(3) reads in clsDEBatch.
-            For intIndex As Integer = 0 To 3
+            mdt.Columns.Clear()
+            For intIndex As Integer = 0 To enumBDTColumns.inteColCount - 1
                 'add columns to DataTable
                 mdt.Columns.Add(strBDTColumn(intIndex))
             Next
@@ -163,7 +164,7 @@ Public Class clsDEBatches
         End Try
 
         Try
-            InternalLoadFromFile(pstrFilename)
+            If InternalLoadFromFile(pstrFilename) = False Then Return False
         Catch ex As Exception
             mstrError = "Error: InternalLoad - problem with Item.DAT file. " & ex.Message
             Return False
@@ -194,7 +195,7 @@ Public Class clsDEBatches
                 dr = dt.NewRow
                 intOffset = 0
                 strLine = sr.ReadLine
-                For intcol As Integer = 0 To 3
+                For intcol As Integer = 0 To enumBDTColumns.inteColCount - 1
                     Try
                         Select Case intcol
                             Case 0 'topic

@@ -259,8 +259,8 @@ Public Class clsDOLabelData
                 tDataRow(enumDTColumns.inteBCType) = tstrArr(enumDTColumns.inteBCType)
                 tDataRow(enumDTColumns.intePrint) = tstrArr(enumDTColumns.intePrint)
                 tDataRow(enumDTColumns.inteFont) = tstrArr(enumDTColumns.inteFont)
-                tDataRow(enumDTColumns.inteFontSize) = tstrArr(enumDTColumns.inteFontColor)
-                tDataRow(enumDTColumns.inteFontColor) = tstrArr(enumDTColumns.inteFontSize)
+                tDataRow(enumDTColumns.inteFontColor) = tstrArr(enumDTColumns.inteFontColor)
+                tDataRow(enumDTColumns.inteFontSize) = tstrArr(enumDTColumns.inteFontSize)
                 tDataRow(enumDTColumns.intePosX) = tstrArr(enumDTColumns.intePosX)
                 tDataRow(enumDTColumns.intePosY) = tstrArr(enumDTColumns.intePosY)
                 tDataRow(enumDTColumns.inteExample) = tstrArr(enumDTColumns.inteExample)
@@ -326,14 +326,14 @@ Public Class clsDOLabelData
             Dim tintTry As Integer
             Dim tstrSQL As String = ""
             tintTry = 0
+            Dim tcmdDB As SQLiteCommand = Nothing
             Try
-                Dim tcmdDB As SQLiteCommand
                 Dim treader As SQLiteDataReader
                 ResetDT()
                 objSettings.objDatabase.OpenConnection()
                 tcmdDB = objSettings.objDatabase.objConn.CreateCommand()
-' Any query failure rebuilds VersionData with the defaults and retries once. If the retry also
-' fails, the table is rebuilt again and no further retry is made.
+' A missing VersionData table is rebuilt with the defaults and the query is retried once. If the
+' retry also fails, the error is returned.
 Again:
                 Try
                     tstrSQL = "Select * from VersionData where versionid = (Select versionID from Versions where Name = @VersionName) Order by VersionID, DataName"
@@ -343,12 +343,20 @@ Again:
                     treader = tcmdDB.ExecuteReader()
                     mdt.Load(treader)
                 Catch ex1 As Exception
-                    ' CreateVersionData drops the table first. That means any query error, not
-                    ' only a missing table, replaces every stored layout with the defaults.
+                    ' CreateVersionData drops the table first, so it is only called when the
+                    ' table is missing. Any other query error is passed on.
+                    tcmdDB.CommandText = "Select count(*) from sqlite_master where type = 'table' and name = 'VersionData'"
+                    tcmdDB.Parameters.Clear()
+                    If CInt(tcmdDB.ExecuteScalar()) > 0 Then
+                        Throw New Exception(ex1.Message)
+                    End If
                     If CreateVersionData() Then
                         tintTry = tintTry + 1
                         If tintTry = 1 Then
+                            objSettings.objDatabase.OpenConnection()
                             GoTo Again
+                        Else
+                            Throw New Exception(ex1.Message)
                         End If
                     Else
                         Throw New Exception("Couldn't create defaults.")
@@ -363,6 +371,8 @@ Again:
                 LoadFromDB = True
             Catch ex As Exception
                 mstrError = ex.Message
+                If tcmdDB IsNot Nothing Then tcmdDB.Dispose()
+                objSettings.objDatabase.CloseConnection()
                 LoadFromDB = False
             End Try
         Catch ex1 As Exception
@@ -378,9 +388,9 @@ Again:
     Public Function CreateVersionData() As Boolean
         CreateVersionData = False
         Dim tstrSQL As String = ""
+        Dim tcmdDB As SQLiteCommand = Nothing
         Try
-            Dim tintRentn As Integer = 0
-            Dim tcmdDB As SQLiteCommand
+            Dim tintRows As Integer = 0
             objSettings.objDatabase.OpenConnection()
             tcmdDB = objSettings.objDatabase.objConn.CreateCommand()
             ' A failed drop, for example when the table does not exist, is tolerated. Its message
@@ -388,7 +398,7 @@ Again:
             Try
                 tstrSQL = "DROP TABLE [VersionData] "
                 tcmdDB.CommandText = tstrSQL
-                tintRentn = tcmdDB.ExecuteNonQuery()
+                tintRows = tcmdDB.ExecuteNonQuery()
             Catch ex As Exception
                 mstrError = ex.Message
             End Try
@@ -397,7 +407,7 @@ Again:
                 ' Arial, size 10, Black, format 'None' and Bold 'False'.
                 tstrSQL = "CREATE TABLE [VersionData] ([VersionID] INTEGER  NOT NULL,[DataName] Varchar(50) NOT NULL,[BarcodeType] VARCHAR(20) NOT NULL Default 'None',[FontName] varchar(20) Default 'Arial',[FontSize] integer NOT NULL Default 10,[FontColor] varchar(20) Default 'Black',[POSX] integer NOT NULL Default 1,[POSY] integer NOT NULL Default 1,[Example] varchar(100) NOT NULL Default 'X',[Format] varchar(20) NOT NULL Default 'None',[Bold] varchar(10) Default 'False'); "
                 tcmdDB.CommandText = tstrSQL
-                tintRentn = tcmdDB.ExecuteNonQuery()
+                tintRows = tcmdDB.ExecuteNonQuery()
             Catch ex As Exception
                 mstrError &= ex.Message
                 Throw New Exception(mstrError)
@@ -407,67 +417,69 @@ Again:
             ' keeps BarcodeType 'None'.
             tstrSQL = "Insert Into VersionData (VersionID, DataName, BarcodeType, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'BC-Item#','EAN8',110,5,20,'651900')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'BC-Item#-1st',8,10,45,'6519')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'BC-Item#-2nd',8,45,45,'0009')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Item',8,1,1,'Item Description')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Item#ZF',10,120,20,'000001')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Retail',8,120,35,'4.50')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Unit1-UM',6,145,35,'PAK')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (1, 'Retail Pak',6,120,50,'20 Pack')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
 
             ' Version 2 repeats the version 1 fields value for value.
             tstrSQL = "Insert Into VersionData (VersionID, DataName, BarcodeType, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'BC-Item#','EAN8',110,5,20,'651900')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'BC-Item#-1st',8,10,45,'6519')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'BC-Item#-2nd',8,45,45,'0009')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Item',8,1,1,'Item Description')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Item#ZF',10,120,20,'000001')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Retail',8,120,35,'4.50')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Unit1-UM',6,145,35,'PAK')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
             tstrSQL = "Insert Into VersionData (VersionID, DataName, [FontSize],[POSX],[POSY],[Example]) VALUES (2, 'Retail Pak',6,120,50,'20 Pack')"
             tcmdDB.CommandText = tstrSQL
-            tintRentn = tcmdDB.ExecuteNonQuery()
+            tintRows = tcmdDB.ExecuteNonQuery()
 
             tcmdDB.Dispose()
             tcmdDB = Nothing
             objSettings.objDatabase.CloseConnection()
             ' Only the row count of the last insert is checked, because a failing earlier insert
             ' would already have thrown into the catch.
-            If tintRentn = 1 Then
+            If tintRows = 1 Then
                 Return True
             Else
                 Return False
             End If
         Catch ex As Exception
             mstrError = ex.Message
+            If tcmdDB IsNot Nothing Then tcmdDB.Dispose()
+            objSettings.objDatabase.CloseConnection()
             Return False
         End Try
     End Function

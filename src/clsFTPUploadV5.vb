@@ -140,7 +140,7 @@ Public Class clsFTPUploadV5
 
     ''' <summary>
     ''' Same sequence as TestConnect, with the upload between connect and disconnect. Disconnect is
-    ''' reached only when every earlier step succeeded, because a failure throws past it.
+    ''' also attempted when the upload fails. An unlock or connect failure throws past it.
     ''' </summary>
     Public Function TestUpload(ByVal pstrPathFile As String, ByVal pstrFile As String, ByVal pstrRemoteFolder As String, ByRef pstrError As String, ByRef pstrLog As String, Optional ByVal pblnDebug As Boolean = False) As Boolean
         Try
@@ -172,6 +172,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage += "Failed to upload file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
             If DisconnectFromHost() Then
@@ -218,6 +219,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage += "Failed to download file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
             If DisconnectFromHost() Then
@@ -265,6 +267,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage += "Failed to delete file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
             If DisconnectFromHost() Then
@@ -331,6 +334,7 @@ Public Class clsFTPUploadV5
                     mstrDATLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderOut.ToUpper & vbCrLf
                     mstrDATLog += mftp.LastErrorText
                     Try
+                        DisconnectFromHost()
 
                     Catch ex As Exception
 
@@ -417,26 +421,25 @@ Public Class clsFTPUploadV5
 
     ''' <summary>
     ''' The customer file is saved to the full path strCustomerPathFile, while the other DAT files
-    ''' go into strLocalImportPath under their remote names. A False from GetFile only omits the
-    ''' "downloaded" text. The function still returns True, so the caller logs a failure only when
-    ''' an exception escapes.
+    ''' go into strLocalImportPath under their remote names. A False from GetFile omits the
+    ''' "downloaded" text and makes the function return False, so the caller logs the failure.
     ''' </summary>
     Private Function DownloadCustsFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadCustsFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strCustFile
             Dim strPath As String = objSettings.strCustomerPathFile
 
             ' GetFile returns a Boolean, but it is stored in an Integer, so True becomes -1 and
             ' False becomes 0. If treats any nonzero value as true. Log lines that append this
             ' variable elsewhere therefore print "downloaded: -1".
-            alreadySyncd = pftp.GetFile(strFile, strPath)
-            If alreadySyncd Then
+            intFetched = pftp.GetFile(strFile, strPath)
+            If intFetched Then
                 pstrMessage += strFile & " file downloaded."
             End If
 
-            DownloadCustsFile = True
+            DownloadCustsFile = (intFetched <> 0)
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -447,15 +450,15 @@ Public Class clsFTPUploadV5
     Private Function DownloadScansFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadScansFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strScanFile
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
-            alreadySyncd = pftp.GetFile(strFile, strPath)
-            If alreadySyncd Then
+            intFetched = pftp.GetFile(strFile, strPath)
+            If intFetched Then
                 pstrMessage += strFile & " file downloaded. "
             End If
 
-            DownloadScansFile = True
+            DownloadScansFile = (intFetched <> 0)
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -467,15 +470,15 @@ Public Class clsFTPUploadV5
     Private Function DownloadItemsFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadItemsFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strItemFile
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
-            alreadySyncd = pftp.GetFile(strFile, strPath)
-            If alreadySyncd Then
+            intFetched = pftp.GetFile(strFile, strPath)
+            If intFetched Then
                 pstrMessage += strFile & " file downloaded. "
             End If
 
-            DownloadItemsFile = True
+            DownloadItemsFile = (intFetched <> 0)
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -487,14 +490,14 @@ Public Class clsFTPUploadV5
     Private Function DownloadClassesFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadClassesFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strClassFile
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
-            alreadySyncd = pftp.GetFile(strFile, strPath)
+            intFetched = pftp.GetFile(strFile, strPath)
             ' Integer is compared with Boolean here. True converts to -1, so a successful GetFile
             ' (-1) satisfies the test. Unlike the other DAT helpers, a failed class download
             ' throws, and the caller logs it as a failure.
-            If alreadySyncd = True Then
+            If intFetched = True Then
                 pstrMessage += strFile & " file downloaded. "
             Else
                 Throw New Exception("problem downloading class file.")
@@ -517,14 +520,14 @@ Public Class clsFTPUploadV5
     Private Function DownloadPriceFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadPriceFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strPriceFilename
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             Dim strZipFile As String = strFile.Replace(".PRC", ".ZIP")
             Dim strZipPathFile As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strZipFile
             If objSettings.blnZipDACFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
                     pstrMessage += strFile & " zip file downloaded. "
                     DownloadPriceFile = True
                 Else
@@ -535,8 +538,8 @@ Public Class clsFTPUploadV5
             ' The return value doubles as the "already downloaded" flag. False here means zipping
             ' is off or the ZIP failed.
             If Not DownloadPriceFile Then
-                alreadySyncd = pftp.GetFile(strFile, strPath)
-                If alreadySyncd Then
+                intFetched = pftp.GetFile(strFile, strPath)
+                If intFetched Then
                     pstrMessage += strFile & " file downloaded. "
                     DownloadPriceFile = True
                 Else
@@ -554,7 +557,7 @@ Public Class clsFTPUploadV5
     Private Function DownloadAltPriceFile(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadAltPriceFile = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strAltPriceFilename
             Dim strPath As String = objSettings.strLocalImportPath & IO.Path.DirectorySeparatorChar & strFile
             Dim strZipFile As String = strFile.Replace(".PRC", ".ZIP")
@@ -567,8 +570,8 @@ Public Class clsFTPUploadV5
                 Exit Function
             End If
             If objSettings.blnZipDACFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
                     pstrMessage += strFile & " zip file downloaded. "
                     DownloadAltPriceFile = True
                 Else
@@ -577,8 +580,8 @@ Public Class clsFTPUploadV5
                 End If
             End If
             If Not DownloadAltPriceFile Then
-                alreadySyncd = pftp.GetFile(strFile, strPath)
-                If alreadySyncd Then
+                intFetched = pftp.GetFile(strFile, strPath)
+                If intFetched Then
                     pstrMessage += strFile & " file downloaded. "
                     DownloadAltPriceFile = True
                 Else
@@ -638,6 +641,7 @@ Public Class clsFTPUploadV5
                 If Not blnFTP Then
                     mstrDOLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
@@ -678,7 +682,7 @@ Public Class clsFTPUploadV5
             Else
                 pstrMessage += "***could not delete old order guide." & vbCrLf
             End If
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = objSettings.strDOOGFilename
             Dim strPath As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strFile
             ' Replace is case-sensitive, so only an upper-case ".PDF" maps to ".ZIP" (X.PDF
@@ -687,14 +691,14 @@ Public Class clsFTPUploadV5
             Dim strZipFile As String = objSettings.strDOOGFilename.Replace(".PDF", ".ZIP")
             Dim strZipPathFile As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strZipFile
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped Order Guide File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped Order Guide File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Order Guide File. " & vbCrLf
                     ' Jumps into the Else branch so that a missing ZIP falls back to the plain
                     ' file. The return value is still False at this point.
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 ' A failed extraction exits with False and leaves the ZIP on disk. On success the
                 ' ZIP is deleted, and a failed delete is only logged, so the True result stands.
@@ -707,10 +711,10 @@ Public Class clsFTPUploadV5
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
-                alreadySyncd = pftp.GetFile(strFile, strPath)
-                If alreadySyncd Then
-                    pstrMessage += "Order Guide File downloaded: " & alreadySyncd & vbCrLf
+DownloadPlainFile:
+                intFetched = pftp.GetFile(strFile, strPath)
+                If intFetched Then
+                    pstrMessage += "Order Guide File downloaded: " & intFetched & vbCrLf
                     DownloadDOOrderbook = True
                 Else
                     Throw New Exception("Couldn't download order guide.")
@@ -755,6 +759,7 @@ goa:
                 If Not blnFTP Then
                     mstrDOLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
@@ -792,18 +797,18 @@ goa:
             Else
                 pstrMessage += "***could not delete old Hot List Files." & vbCrLf
             End If
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
 
             Dim strZipFile As String = objSettings.strDOHotListFilename.Replace(".CSV", ".ZIP")
             Dim strZipPathFile As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped Hot List File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped Hot List File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Hot List File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOHotList = unzipFile(strZipPathFile, objSettings.strDACOfficePath)
                 If Not DownloadDOHotList Then Exit Function
@@ -814,12 +819,12 @@ goa:
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
+DownloadPlainFile:
                 ' MGetFiles returns a file count. Zero matches count as failure here and throw, so
                 ' an empty remote folder yields False.
-                alreadySyncd = pftp.MGetFiles("H*.*", objSettings.strDACOfficePath)
-                If alreadySyncd > 0 Then
-                    pstrMessage += "Hot List Files downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.MGetFiles("H*.*", objSettings.strDACOfficePath)
+                If intFetched > 0 Then
+                    pstrMessage += "Hot List Files downloaded: " & intFetched & vbCrLf
                     DownloadDOHotList = True
                 Else
                     Throw New Exception("Couldn't download hot list.")
@@ -863,18 +868,15 @@ goa:
                 If Not blnFTP Then
                     mstrDOLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
-                    ' The subfolder step sits inside this Else branch, so it runs only when a
-                    ' change to the DO folder was made. The subfolder name is strDOSRFilename
-                    ' without ".DOR" (X.DOR becomes X).
-                    Dim strFolderName As String
-                    strFolderName = objSettings.strDOSRFilename
-                    strFolderName = strFolderName.Replace(".DOR", "")
-                    blnFTP = mftp.ChangeRemoteDir(strFolderName)
                 End If
             End If
+            ' The subfolder step runs whether or not a change to the DO folder was made. The
+            ' subfolder name is strDOSRFilename without ".DOR" (X.DOR becomes X).
+            blnFTP = mftp.ChangeRemoteDir(objSettings.strDOSRFilename.Replace(".DOR", ""))
             strDir = mftp.GetCurrentRemoteDir()
             blnFTP = DownloadDOCustHistory(mstrDOLog, mftp)
             If Not blnFTP Then
@@ -919,7 +921,7 @@ goa:
 
     Public Function DownloadDOCustHistory(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadDOCustHistory = False
-        Dim alreadySyncd As Integer = 0
+        Dim intFetched As Integer = 0
         Dim strZipFile As String
         Dim strZipPathFile As String
         Try
@@ -934,17 +936,17 @@ goa:
                 pstrMessage += "***could not delete old customer history Files." & vbCrLf
             End If
 
-            alreadySyncd = 0
+            intFetched = 0
             strZipFile = objSettings.strDOSRFilename.Replace(".DOR", ".ZIP")
             strZipPathFile = objSettings.strDOSRPath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped history File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped history File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped history File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOCustHistory = unzipFile(strZipPathFile, objSettings.strDOSRPath)
                 ' Unlike the order guide, a failed unzip does not exit here. The .DOR fetch below
@@ -958,10 +960,10 @@ goa:
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
-                alreadySyncd = pftp.MGetFiles("C*.OSH", objSettings.strDOSRPath)
-                If alreadySyncd > 0 Then
-                    pstrMessage += "history Files downloaded: " & alreadySyncd & vbCrLf
+DownloadPlainFile:
+                intFetched = pftp.MGetFiles("C*.OSH", objSettings.strDOSRPath)
+                If intFetched > 0 Then
+                    pstrMessage += "history Files downloaded: " & intFetched & vbCrLf
                     DownloadDOCustHistory = True
                 Else
                     Throw New Exception("Couldn't download history.")
@@ -971,18 +973,18 @@ goa:
             ' Both branches fetch the same strDOSRFilename and differ only in log wording. Failure
             ' is only logged and never changes the return value.
             Select Case objSettings.intModeIndex
-                Case 0  'SR Mode
-                    alreadySyncd = pftp.GetFile(objSettings.strDOSRFilename, objSettings.strDOSRPathFilename)
-                    If alreadySyncd Then
-                        pstrMessage += "DO SR File downloaded: " & alreadySyncd & vbCrLf
+                Case clsLANTAZOSettings.enumMode.inteSalesman
+                    intFetched = pftp.GetFile(objSettings.strDOSRFilename, objSettings.strDOSRPathFilename)
+                    If intFetched Then
+                        pstrMessage += "DO SR File downloaded: " & intFetched & vbCrLf
                     Else
                         pstrMessage += "Could not download DO SR File. " & vbCrLf
                         Exit Select
                     End If
                 Case Else
-                    alreadySyncd = pftp.GetFile(objSettings.strDOSRFilename, objSettings.strDOSRPathFilename)
-                    If alreadySyncd Then
-                        pstrMessage += "DO Customer File downloaded: " & alreadySyncd & vbCrLf
+                    intFetched = pftp.GetFile(objSettings.strDOSRFilename, objSettings.strDOSRPathFilename)
+                    If intFetched Then
+                        pstrMessage += "DO Customer File downloaded: " & intFetched & vbCrLf
                     Else
                         pstrMessage += "Could not download DO Customer File. " & vbCrLf
                     End If
@@ -997,7 +999,7 @@ goa:
 
     Public Function DownloadDOAltCustHistory(ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadDOAltCustHistory = False
-        Dim alreadySyncd As Integer = 0
+        Dim intFetched As Integer = 0
         Dim strZipFile As String
         Dim strZipPathFile As String
         Try
@@ -1010,17 +1012,17 @@ goa:
                 pstrMessage += "***could not delete old customer history Files." & vbCrLf
             End If
 
-            alreadySyncd = 0
+            intFetched = 0
             strZipFile = objSettings.strDOAltSRFilename.Replace(".DOR", ".ZIP")
             strZipPathFile = objSettings.strDOAltSRPath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped history File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped history File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped history File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOAltCustHistory = unzipFile(strZipPathFile, objSettings.strDOAltSRPath)
                 If DownloadDOAltCustHistory Then
@@ -1032,10 +1034,10 @@ goa:
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
-                alreadySyncd = pftp.MGetFiles("C*.OSH", objSettings.strDOAltSRPath)
-                If alreadySyncd > 0 Then
-                    pstrMessage += "history Files downloaded: " & alreadySyncd & vbCrLf
+DownloadPlainFile:
+                intFetched = pftp.MGetFiles("C*.OSH", objSettings.strDOAltSRPath)
+                If intFetched > 0 Then
+                    pstrMessage += "history Files downloaded: " & intFetched & vbCrLf
                     DownloadDOAltCustHistory = True
                 Else
                     Throw New Exception("Couldn't download history.")
@@ -1045,10 +1047,10 @@ goa:
             ' Only mode 0 fetches the alternate .DOR file. Other modes return the result of the
             ' history download alone.
             Select Case objSettings.intModeIndex
-                Case 0  'SR Mode
-                    alreadySyncd = pftp.GetFile(objSettings.strDOAltSRFilename, objSettings.strDOAltSRPathFilename)
-                    If alreadySyncd Then
-                        pstrMessage += "DO SR File downloaded: " & alreadySyncd & vbCrLf
+                Case clsLANTAZOSettings.enumMode.inteSalesman
+                    intFetched = pftp.GetFile(objSettings.strDOAltSRFilename, objSettings.strDOAltSRPathFilename)
+                    If intFetched Then
+                        pstrMessage += "DO SR File downloaded: " & intFetched & vbCrLf
                     Else
                         pstrMessage += "Could not download DO SR File. " & vbCrLf
                         Exit Select
@@ -1094,6 +1096,7 @@ goa:
                 If Not blnFTP Then
                     mstrDOLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
@@ -1128,18 +1131,18 @@ goa:
             Else
                 pstrMessage += "***could not delete old voids Files." & vbCrLf
             End If
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
 
             Dim strZipFile As String = objSettings.strDOVoidsFilename.Replace(".CSV", ".ZIP")
             Dim strZipPathFile As String = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strZipPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped Voids File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strZipPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped Voids File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Voids File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOVoids = unzipFile(strZipPathFile, objSettings.strDACOfficePath)
                 If Not DownloadDOVoids Then Exit Function
@@ -1150,13 +1153,13 @@ goa:
                 End If
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
+DownloadPlainFile:
                 ' The plain voids file goes to the full path strDOVoidsPathFile, while the ZIP
                 ' goes into strDACOfficePath. A failed plain fetch returns False without throwing,
                 ' so mstrError is not set.
-                alreadySyncd = pftp.GetFile(objSettings.strDOVoidsFilename, objSettings.strDOVoidsPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Voids File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(objSettings.strDOVoidsFilename, objSettings.strDOVoidsPathFile)
+                If intFetched Then
+                    pstrMessage += "Voids File downloaded: " & intFetched & vbCrLf
                     DownloadDOVoids = True
                 Else
                     pstrMessage += "Could not download Voids File. " & vbCrLf
@@ -1211,6 +1214,7 @@ goa:
                 If Not blnFTP Then
                     mstrDOSRLog += "Couldn't Change to Remote Directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
                     mstrDOSRLog += mftp.LastErrorText
+                    DisconnectFromHost()
                     Throw New Exception("")
                 Else
                     mstrDOSRLog += "Changed to remote directory: " & objSettings.strHostDACFolderDO.ToUpper & vbCrLf
@@ -1221,13 +1225,13 @@ goa:
             Dim strLocalPath As String = ""
 
             Select Case objSettings.intModeIndex
-                Case 0  'sr
+                Case clsLANTAZOSettings.enumMode.inteSalesman
                     blnFTP = mftp.ChangeRemoteDir("S" & pstrSRNum.Trim.ToUpper)
                     strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "S" & pstrSRNum.Trim
-                Case 1  'cust
+                Case clsLANTAZOSettings.enumMode.inteCustomer
                     blnFTP = mftp.ChangeRemoteDir("C" & objSettings.strCustNo.Trim.ToUpper)
                     strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "C" & objSettings.strCustNo.Trim
-                Case 2
+                Case clsLANTAZOSettings.enumMode.inteCorporate
                     blnFTP = mftp.ChangeRemoteDir("C" & objSettings.strCustNo.Trim.ToUpper)
                     strLocalPath = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & "C" & objSettings.strCustNo.Trim
                 Case Else
@@ -1270,7 +1274,7 @@ goa:
             Else
                 pstrMessage += "***could not delete old order history files." & vbCrLf
             End If
-            Dim alreadySyncd As Integer
+            Dim intFetched As Integer
             ' The control-file name always comes from strSlsmnNo, whatever folder the caller
             ' chose. For example, strSlsmnNo "12" gives S12.DOR, and that gives S12.ZIP below.
             Dim strFile As String = "S" & objSettings.strSlsmnNo & ".DOR"
@@ -1284,25 +1288,25 @@ goa:
                 pstrMessage += "***could not delete old control file." & vbCrLf
             End If
 
-            alreadySyncd = 0
+            intFetched = 0
             Dim strZipFile As String = strFile.Replace(".DOR", ".ZIP")
             strPathFile = pstrLocalPath & IO.Path.DirectorySeparatorChar & strZipFile
 
             If objSettings.blnZipDOFiles Then
-                alreadySyncd = pftp.GetFile(strZipFile, strPathFile)
-                If alreadySyncd Then
-                    pstrMessage += "Zipped Order Guide File downloaded: " & alreadySyncd & vbCrLf
+                intFetched = pftp.GetFile(strZipFile, strPathFile)
+                If intFetched Then
+                    pstrMessage += "Zipped Order Guide File downloaded: " & intFetched & vbCrLf
                 Else
                     pstrMessage += "Could not download zipped Order Guide File. " & vbCrLf
-                    GoTo goa
+                    GoTo DownloadPlainFile
                 End If
                 DownloadDOCustomerHistory = unzipFile(strPathFile, pstrLocalPath)
             Else
                 pstrMessage += "Zipping not turned on. " & vbCrLf
-goa:
-                alreadySyncd = pftp.MGetFiles("C*.OSH", pstrLocalPath)
-                If alreadySyncd > 0 Then
-                    pstrMessage += "History Files downloaded: " & alreadySyncd & vbCrLf
+DownloadPlainFile:
+                intFetched = pftp.MGetFiles("C*.OSH", pstrLocalPath)
+                If intFetched > 0 Then
+                    pstrMessage += "History Files downloaded: " & intFetched & vbCrLf
                     DownloadDOCustomerHistory = True
                 Else
                     Throw New Exception("Couldn't download history files.")
@@ -1312,9 +1316,9 @@ goa:
             ' The control files are fetched after both the ZIP and plain paths. Failure here
             ' throws, so the result is False even when the history files arrived. After a ZIP
             ' download, the ZIP is left in pstrLocalPath.
-            alreadySyncd = pftp.MGetFiles("S*.DOR", pstrLocalPath)
-            If alreadySyncd Then
-                pstrMessage += "Control File downloaded: " & alreadySyncd & vbCrLf
+            intFetched = pftp.MGetFiles("S*.DOR", pstrLocalPath)
+            If intFetched > 0 Then
+                pstrMessage += "Control File downloaded: " & intFetched & vbCrLf
                 DownloadDOCustomerHistory = True
             Else
                 Throw New Exception("Couldn't download history files.")
@@ -1334,16 +1338,16 @@ goa:
     Public Function DownloadDOOrderHistory(ByVal pstrCustomer As String, ByRef pstrMessage As String, ByRef pftp As Chilkat.Ftp2) As Boolean
         DownloadDOOrderHistory = False
         Try
-            Dim alreadySyncd As Integer = 0
+            Dim intFetched As Integer = 0
             Dim strFile As String = ""
             Dim strPathFile As String
             ' The customer number is trimmed and left-padded with zeros to six characters. " 123"
             ' becomes C000123.OSH, and "1234567" stays C1234567.OSH.
             strFile = "C" & pstrCustomer.Trim.PadLeft(6, "0"c) & ".OSH"
             strPathFile = objSettings.strDACOfficePath & IO.Path.DirectorySeparatorChar & strFile
-            alreadySyncd = pftp.GetFile(strFile, strPathFile)
-            If alreadySyncd Then
-                pstrMessage += "Order History downloaded: " & alreadySyncd & vbCrLf
+            intFetched = pftp.GetFile(strFile, strPathFile)
+            If intFetched Then
+                pstrMessage += "Order History downloaded: " & intFetched & vbCrLf
             Else
                 Throw New Exception("Couldn't download order history for customer: " & pstrCustomer)
             End If
@@ -1450,9 +1454,9 @@ goa:
     End Function
 
     ''' <summary>
-    ''' Assumes a connected session. pstrRemoteFolder is resolved relative to strHostDACFolder. The
-    ''' folder-change results are overwritten by PutFile, so only the upload result decides the
-    ''' return value.
+    ''' Assumes a connected session. pstrRemoteFolder is resolved relative to strHostDACFolder. A
+    ''' failed change into pstrRemoteFolder returns False without uploading. Otherwise the upload
+    ''' result decides the return value.
     ''' </summary>
     Public Function UploadFile(ByVal pstrPathFile As String, ByVal pstrFile As String, ByVal pstrRemoteFolder As String) As Boolean
         'FTP Control-
@@ -1473,6 +1477,11 @@ goa:
             End If
 
             UploadFile = mftp.ChangeRemoteDir(pstrRemoteFolder)
+            If Not UploadFile Then
+                mstrMessage += "Couldn't Change to Remote Directory: " & pstrRemoteFolder & vbCrLf
+                mstrMessageDetail = mftp.LastErrorText
+                Exit Function
+            End If
             ' PutFile takes the local path first and the remote name second.
             UploadFile = mftp.PutFile(pstrPathFile, pstrFile)
             If Not UploadFile Then
@@ -1551,6 +1560,7 @@ goa:
             If Not DownloadFile Then
                 mstrMessage += "Invalid Remote Directory: DEVICES" & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                Exit Function
             Else
                 mstrMessage += "Changed to remote directory: " & mftp.GetCurrentRemoteDir & vbCrLf
             End If
@@ -1572,8 +1582,8 @@ goa:
     End Function
 
     ''' <summary>
-    ''' The remote folder is always OUT under strHostDACFolder. Only the result of DeleteRemoteFile
-    ''' decides the return value.
+    ''' The remote folder is always OUT under strHostDACFolder. A failed change into OUT returns
+    ''' False without deleting. Otherwise the result of DeleteRemoteFile decides the return value.
     ''' </summary>
     Public Function DeleteFile(ByVal pstrFile As String) As Boolean
         'FTP Control-
@@ -1593,6 +1603,11 @@ goa:
             End If
 
             DeleteFile = mftp.ChangeRemoteDir("OUT")
+            If Not DeleteFile Then
+                mstrMessage += "Couldn't Change to Remote Directory: OUT" & vbCrLf
+                mstrMessageDetail = mftp.LastErrorText
+                Exit Function
+            End If
 
             DeleteFile = mftp.DeleteRemoteFile(pstrFile)
             If Not DeleteFile Then

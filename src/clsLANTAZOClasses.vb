@@ -217,6 +217,9 @@ Public Class clsLANTAZOClasses
                 If Not (InternalLoadClasses()) Then
                     Throw New Exception(mstrError)
                 End If
+                If Not (InternalLoadClassesFromFile(mstrClassPathFile)) Then
+                    Throw New Exception(mstrError)
+                End If
             End If
             Return True
 
@@ -244,7 +247,7 @@ Public Class clsLANTAZOClasses
         Try
             ' Columns are added by position 0 to 5. The file loader writes dr.Item(0) to
             ' dr.Item(5) by index, so this order decides which file field lands in which column.
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumCatDTColumns.inteColCount - 1
                 ' Columns.Add throws when the name is already in the table, as on a second run
                 ' against the same tables. That error is caught per table and only stored in
                 ' mstrError, and the function still returns True.
@@ -257,7 +260,7 @@ Public Class clsLANTAZOClasses
 
         'create sales class data table items
         Try
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumSCDTColumns.inteColCount - 1
                 mdtSalesClasses.Columns.Add(strSCDTColumn(i))
             Next
         Catch ex As Exception
@@ -266,7 +269,7 @@ Public Class clsLANTAZOClasses
 
         'create product class data table items
         Try
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumPCDTColumns.inteColCount - 1
                 mdtProductClasses.Columns.Add(strPCDTColumn(i))
             Next
         Catch ex As Exception
@@ -275,7 +278,7 @@ Public Class clsLANTAZOClasses
 
         'create brands data table items
         Try
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumBrandDTColumns.inteColCount - 1
                 mdtBrands.Columns.Add(strBrandDTColumn(i))
             Next
         Catch ex As Exception
@@ -284,7 +287,7 @@ Public Class clsLANTAZOClasses
 
         'create product headings data table items
         Try
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To enumPHDTColumns.inteColCount - 1
                 mdtProductHeadings.Columns.Add(strPHDTColumn(i))
             Next
         Catch ex As Exception
@@ -400,7 +403,7 @@ Public Class clsLANTAZOClasses
                                             intDataLength = Val(strPHDTColumnLength(n))
                                             dr = dtProductHeadings.NewRow 'either product headings or brand
                                             isPH = True
-                                        Case "BRAND"
+                                        Case "BR"
                                             intDataLength = Val(strBrandDTColumnLength(n))
                                             dr = dtBrands.NewRow 'either product headings or brand
                                             isBrand = True
@@ -417,6 +420,7 @@ Public Class clsLANTAZOClasses
                                     Continue For
 
                                 Catch ex As Exception
+                                    If Not (isCat Or isSC Or isPC Or isPH Or isBrand) Then Continue Do
                                     strColumnData = "?"
                                     Continue For
                                 End Try
@@ -487,12 +491,11 @@ Public Class clsLANTAZOClasses
 
 
                     'add to the correct table
-                    Dim j1 As String = objSettings.strCatsToExclude
+                    Dim strCatsToExclude As String = objSettings.strCatsToExclude
                     If isCat Then
-                        ' Column 3 is checked against the exclusion setting with a substring test,
-                        ' not a list match. With "101,205", a category whose column 3 is "01" or
-                        ' "20" is also left out.
-                        If j1.IndexOf(dr(3).ToString) < 0 Then
+                        ' Column 3 is checked against the comma-separated exclusion setting as a
+                        ' list match. With "101,205", only categories "101" and "205" are left out.
+                        If Not IsExcludedCat(strCatsToExclude, dr(enumCatDTColumns.inteColCatNo).ToString) Then
                             dtCategories.Rows.Add(dr)
                         End If
                     Else
@@ -536,6 +539,13 @@ Public Class clsLANTAZOClasses
             Return False
         End Try
 
+    End Function
+
+    Private Function IsExcludedCat(ByVal pstrList As String, ByVal pstrCatNum As String) As Boolean
+        For Each strEntry As String In pstrList.Split(","c)
+            If strEntry.Trim <> "" AndAlso strEntry.Trim = pstrCatNum.Trim Then Return True
+        Next
+        Return False
     End Function
 
 #Region "Categories"
@@ -651,6 +661,7 @@ Public Class clsLANTAZOClasses
 
                 MyCommand.CommandText = strSQL
                 dr = MyCommand.ExecuteReader
+                Using dr
 
                 ' Its result is not checked. A column failure is only written to the log, and the
                 ' row copy below then fails and is reported through strError.
@@ -667,6 +678,7 @@ Public Class clsLANTAZOClasses
                     mdtCategories.Rows.Add(drNew)
 
                 End While
+                End Using
 
                 AddToLog(" Loaded: " & mdtCategories.Rows.Count)
 
@@ -797,6 +809,7 @@ Public Class clsLANTAZOClasses
                     mdtSalesClasses.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtSalesClasses.Rows.Count)
 
@@ -872,6 +885,7 @@ Public Class clsLANTAZOClasses
                     mdtSalesClasses.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtSalesClasses.Rows.Count)
 
@@ -1001,6 +1015,7 @@ Public Class clsLANTAZOClasses
                     mdtProductClasses.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtProductClasses.Rows.Count)
 
@@ -1131,6 +1146,7 @@ Public Class clsLANTAZOClasses
                     mdtBrands.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtBrands.Rows.Count)
 
@@ -1259,6 +1275,7 @@ Public Class clsLANTAZOClasses
                     mdtProductHeadings.Rows.Add(drNew)
 
                 End While
+                dr.Close()
 
                 AddToLog(" Loaded: " & mdtProductHeadings.Rows.Count)
 

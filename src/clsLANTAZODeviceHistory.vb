@@ -76,128 +76,128 @@ Public Class clsLANTAZODeviceHistory
     ''' </summary>
     Private Function FilterItems() As Boolean
         Try
-            Dim strFilter, strValue, strPHNum As String
-            Dim blnVendantDB As Boolean
+            Dim strFilter, strValue, strWhere As String
+            Dim blnSLFolder As Boolean
             strValue = ""
             strFilter = ""
-            strPHNum = ""
-            blnVendantDB = False
+            strWhere = ""
+            blnSLFolder = False
             ' On this host the columns are compared as numbers, so the value goes through Val:
             ' "12AB" gives 12 and non-numeric text gives 0. Otherwise the value is quoted text
             ' with single quotes doubled.
-            If objSettings.strHostDACFolder.StartsWith("\SupplyLogic") Then blnVendantDB = True
+            If objSettings.strHostDACFolder.StartsWith("\SupplyLogic") Then blnSLFolder = True
             ' Only the text before the first colon is used, so "A12:Towels" filters on "A12".
             strValue = mstrFilterBy.Trim.Split(":"c)(0)
             Select Case mintFilterBy
                 Case 1 'Catalog
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "CatNum = " & Val(strValue) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "CatNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "CatNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "CatNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 2 'SubCat
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "SCNum = " & Val(strValue) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "SCNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "SCNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "SCNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 3 'ProdCat
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "PCNum = " & Val(strValue) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "PCNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "PCNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "PCNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 4 'ProdHier
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "PHNum = " & (Val(strValue)) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "PHNum = " & (Val(strValue)) & " "
                         Else
-                            strPHNum += "PHNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "PHNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 5 'Brand
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "Brand = " & Val(strValue) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "Brand = " & Val(strValue) & " "
                         Else
-                            strPHNum += "Brand = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "Brand = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case Else
-                    strPHNum = ""
+                    strWhere = ""
             End Select
             strValue = mstrFilterBy2.Trim.Split(":"c)(0)
             Select Case mintFilterBy2
                 Case 1 'Catalog
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "CatNum = " & Val(strValue) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "CatNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "CatNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "CatNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 2 'SubCat
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "SCNum = " & Val(strValue) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "SCNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "SCNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "SCNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 3 'ProdCat
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "PCNum = " & Val(strValue) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "PCNum = " & Val(strValue) & " "
                         Else
-                            strPHNum += "PCNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "PCNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 4 'ProdHier
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "PHNum = " & (Val(strValue)) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "PHNum = " & (Val(strValue)) & " "
                         Else
-                            strPHNum += "PHNum = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "PHNum = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
                 Case 5 'Brand
                     If strValue.Length > 0 Then
                         strValue = strValue.ToUpper
-                        If strPHNum.Trim.Length > 0 Then strPHNum += " AND "
-                        If blnVendantDB Then
-                            strPHNum += "Brand = " & Val(strValue) & " "
+                        If strWhere.Trim.Length > 0 Then strWhere += " AND "
+                        If blnSLFolder Then
+                            strWhere += "Brand = " & Val(strValue) & " "
                         Else
-                            strPHNum += "Brand = '" & strValue.Replace("'", "''") & "' "
+                            strWhere += "Brand = '" & strValue.Replace("'", "''") & "' "
                         End If
                     End If
             End Select
             ' An empty clause switches LoadHistoryOrders to the items the customer has ordered
             ' before.
-            If Not LoadHistoryOrders(strPHNum) Then Throw New Exception(mstrError)
+            If Not LoadHistoryOrders(strWhere) Then Throw New Exception(mstrError)
             FilterItems = True
         Catch ex As Exception
             mstrError = ex.Message
@@ -229,6 +229,7 @@ Public Class clsLANTAZODeviceHistory
                         mstrHistoryDates += "," & dr.Item("EntryDt")
                     End If
                 Loop
+                dr.Close()
                 cm.Dispose()
                 cm = Nothing
             End Using
@@ -316,7 +317,7 @@ Public Class clsLANTAZODeviceHistory
                         cm.Parameters.AddWithValue("@ItemNum", rw.Item("ItemNum").ToString)
                         ' A sum over no lines is NULL, so items not ordered on that date get
                         ' DBNull instead of 0.
-                        rw.Item(32 + intDate) = cm.ExecuteScalar
+                        If mstrHistoryDates.Trim.Length > 0 Then rw.Item(32 + intDate) = cm.ExecuteScalar
                         strSQL = "Select sum(Qty) from orderlines L join orders O on (O.orderID = L.orderid) where O.custnum = @CustNum" &
                             " and O.OrderID = @OrderID and L.ItemNum = @ItemNum "   '10/16/2013
                         cm.CommandText = strSQL

@@ -97,7 +97,6 @@ Public Class clsLANTAZOItems
     End Property
     Public Function Filter(ByVal pstrSelect As String) As Boolean
         Try
-            Dim lstrSort As String = strIDTColumn(2) & " DESC"
             Filter = True
         Catch ex As Exception
             mstrError = ex.Message
@@ -126,9 +125,7 @@ Public Class clsLANTAZOItems
     End Function
     Public Function Item(ByVal pintIndex As Integer) As clsLANTAZOItem
         Try
-            Dim lobjItem As New clsLANTAZOItem
-
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
             mstrError = ex.Message
             ' Callers get an empty item instead of Nothing when the lookup throws.
@@ -138,9 +135,7 @@ Public Class clsLANTAZOItems
     Public Function FindItem(ByVal pstrItemNum As String) As clsLANTAZOItem
 
         Try
-            Dim lobjItem As New clsLANTAZOItem
-
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
 
             Return New clsLANTAZOItem
@@ -148,9 +143,7 @@ Public Class clsLANTAZOItems
     End Function
     Public Function FindWhseItem(ByVal pstrWhseCd As String, ByVal pstrItemNum As String) As clsLANTAZOItem
         Try
-            Dim lobjItem As New clsLANTAZOItem
-
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
 
             Return New clsLANTAZOItem
@@ -158,9 +151,7 @@ Public Class clsLANTAZOItems
     End Function
     Public Function FindViaDACLogic(ByVal tstrBarcode As String, Optional ByVal pstrBCType As String = "None") As clsLANTAZOItem
         Try
-            Dim lobjItem As clsLANTAZOItem
-            lobjItem = New clsLANTAZOItem
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
             mstrError = ex.Message
             Return New clsLANTAZOItem
@@ -207,13 +198,7 @@ Public Class clsLANTAZOItems
     Private Function FindScan(ByVal pstrBarcode As String) As clsLANTAZOItem
 
         Try
-            Dim lobjItem As clsLANTAZOItem
-            Dim lobjIdentifierData As New clsLANTAZOUpc
-            Dim lstrBarcode As String = ""
-
-            lobjItem = New clsLANTAZOItem
-
-            Return lobjItem
+            Return New clsLANTAZOItem
         Catch ex As Exception
             mstrError = ex.Message
             Return New clsLANTAZOItem

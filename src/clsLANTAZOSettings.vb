@@ -333,8 +333,9 @@ Partial Public Class clsLANTAZOSettings
         Dim blnReturn As Boolean = False
 
         Try
-            ' A database failure is logged and kept in strError, but it does not stop the registry
-            ' load below.
+            ' A database failure is logged and kept in strError. The registry load below still
+            ' runs, but LoadAllSettings then returns False.
+            Dim blnDatabaseOK As Boolean = True
             Try
                 ' This local variable hides the objDatabase property. The initialized instance is
                 ' dropped after this block, and mobjDatabase is left as it was.
@@ -346,13 +347,12 @@ Partial Public Class clsLANTAZOSettings
             Catch ex As Exception
                 mstrError = "***: " & ex.Message
                 AddToLog(mstrError)
+                blnDatabaseOK = False
             End Try
 
-            ' The result is not checked here. LoadAllSettings still returns True when a registry
-            ' step fails, and the reason is left in strError.
-            InternalLoadFromRegistry()
-
-            blnReturn = True
+            ' LoadAllSettings returns False when a registry step fails, and the reason is left
+            ' in strError.
+            blnReturn = InternalLoadFromRegistry() And blnDatabaseOK
 
         Catch e As Exception
             blnReturn = False
@@ -543,7 +543,7 @@ Partial Public Class clsLANTAZOSettings
     ''' <summary>
     ''' Kept as text despite its prefix. The default index is "1".
     ''' </summary>
-    Private mintModeIndex As String = CStr(1)
+    Private mintModeIndex As String = "1"
     Private mstrMode As String = "Customer Mode"
     Private mstrSlsmnNo As String = "None"
     Private mstrCustNo As String = "000000"
@@ -605,7 +605,7 @@ Partial Public Class clsLANTAZOSettings
     ''' <summary>
     ''' Also text. The default index "0" goes with the default distributor type below.
     ''' </summary>
-    Private mintDistTypeIndex As String = CStr(0)
+    Private mintDistTypeIndex As String = "0"
     Private mstrDistType As String = "DAC-DAC User"
     Private mstrLicenseUser As String = ""
     Private mstrLicenseKey As String = ""

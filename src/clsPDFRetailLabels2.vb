@@ -917,10 +917,11 @@ Public Class clsPDFRetailLabels2
                             End If
                     End Select
 
-                    Dim lobjFont As Font = New Font(lstrFont, lsngSize)
-                    If (lstrText.Trim.Length > 0) Then
-                        mobjPDF.PrintText(lstrText, lobjFont, lstrColor, lsngX, lsngY, lsngWidth, lsngHeight, lstrAlign)
-                    End If
+                    Using lobjFont As Font = New Font(lstrFont, lsngSize)
+                        If (lstrText.Trim.Length > 0) Then
+                            mobjPDF.PrintText(lstrText, lobjFont, lstrColor, lsngX, lsngY, lsngWidth, lsngHeight, lstrAlign)
+                        End If
+                    End Using
             End Select
 
             Return (True)
@@ -951,7 +952,7 @@ Public Class clsPDFRetailLabels2
                     End If
             End Select
 
-            lstrText = FormatNumber(pstrPrice.ToString.Trim, 2)
+            lstrText = FormatNumber(pstrPrice.Trim, 2)
             If (pblnShowZero = False) Then
                 ' Every "0." in the formatted price is replaced, which for values under 1 removes
                 ' only the leading zero, as in "0.50" becoming ".50".

@@ -51,8 +51,8 @@ Public Class frmLANTAZOCustSearch
             Catch
                 txtCustNo.Text = ""
             End Try
-            ' RefreshGrid throws if an expected column is missing. That makes LoadCustomers return
-            ' False, and ShowDialog is then never reached.
+            ' A refused search or a grid without the expected columns is only shown in the label;
+            ' LoadCustomers still returns True, so the dialog opens and the search can be changed.
             If LoadCustomers() = False Then Throw New Exception(mstrError)
             Me.ShowDialog()
             txtCustName.SelectAll()
@@ -70,17 +70,17 @@ Public Class frmLANTAZOCustSearch
     Private Sub SetDefaultSearch()
         Try
             Select Case objSettings.intModeIndex
-                Case 0
+                Case clsLANTAZOSettings.enumMode.inteSalesman
                     If mblnAllCustomers Then
                         txtSlsrep.Text = ""
                     Else
                         txtSlsrep.Text = objSettings.strSlsmnNo
                     End If
                     Exit Select
-                Case 1
+                Case clsLANTAZOSettings.enumMode.inteCustomer
                     MsgBox("Can't select other customers in Customer Mode")
                     Me.Close()
-                Case 2
+                Case clsLANTAZOSettings.enumMode.inteCorporate
                     mblnAllCustomers = True
                     txtSlsrep.Text = ""
                     Exit Select
@@ -125,7 +125,7 @@ Public Class frmLANTAZOCustSearch
 
             'by changing the begin with space to the command we should be OK send a flag prefix and reconstruct select
 
-            If objSettings.intModeIndex = 0 Then
+            If objSettings.intModeIndex = clsLANTAZOSettings.enumMode.inteSalesman Then
                 ' In mode 0, an empty search is refused. The salesrep default is put back first,
                 ' so the next Find returns only that rep's customers.
                 If txtSlsrep.Text.Trim.Length = 0 AndAlso txtCustNo.Text.Trim.Length = 0 AndAlso txtCustName.Text.Trim.Length = 0 AndAlso _
@@ -353,6 +353,7 @@ Public Class frmLANTAZOCustSearch
             Me.Cursor = Cursors.Arrow
             Return True
         Catch pobjException As Exception
+            Me.Cursor = Cursors.Arrow
             mstrError = pobjException.Message
             strMessage(mstrError, 1)
             Return False
@@ -534,6 +535,10 @@ Public Class frmLANTAZOCustSearch
             mstrError = pobjException.Message
             strMessageBox(mstrError, 1)
         End Try
+    End Sub
+
+    Private Sub frmLANTAZOCustSearch_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf Me.DetectScreenRotation
     End Sub
 
 #End Region

@@ -99,7 +99,7 @@ Public Class frmLANTAZOHistory
     Private Function SelectOrder() As Boolean
         'Get primary key of selected row.
         Try
-            If mintSelOrderRow < 0 Then
+            If mintSelOrderRow < 0 Or mintSelOrderRow >= dgOrders.Rows.Count Then
                 mintSelOrderRow = dgOrders.Rows.Count - 1
             End If
             Dim lngRow As Integer = mintSelOrderRow
@@ -131,7 +131,7 @@ Public Class frmLANTAZOHistory
         For inteIndex As Integer = 0 To dgOrders.Rows.Count - 1
             ' Counts ticks in column 0, the Selected column. A cell holding True counts as
             ' ticked.
-            If dgOrders.Rows.Item(inteIndex).Cells(0).Value = True Then
+            If dgOrders.Rows.Item(inteIndex).Cells(enumGridColumns2.inteColSelect).Value = True Then
                 inteSelected += 1
             End If
         Next
@@ -360,13 +360,13 @@ Public Class frmLANTAZOHistory
             inteSelected = 0
             inteSelected = countSelected()
             If inteSelected > 0 Then
-                If MsgBox("Are you sure you want to copy the SELECTED orders?  Click OK to copy all selected orders, cancel to return without copying.", MsgBoxStyle.OkCancel, "" & gstrAppName & " - Copy SELECTED Orders?") = MsgBoxResult.Ok Then
+                If MsgBox("Are you sure you want to copy the SELECTED orders?  Click OK to copy all selected orders, cancel to return without copying.", MsgBoxStyle.OkCancel, gstrAppName & " - Copy SELECTED Orders?") = MsgBoxResult.Ok Then
                     strMsg = ""
                     ' Each order is tried in turn and a failure is only added to the summary. A
                     ' non-numeric order number makes CInt throw, which ends the loop and skips
                     ' both the summary and the reload.
                     For chr As Integer = 0 To dgOrders.Rows.Count - 1
-                        If dgOrders.Rows.Item(chr).Cells(0).Value = "True" Then
+                        If dgOrders.Rows.Item(chr).Cells(enumGridColumns2.inteColSelect).Value = "True" Then
                             mstrSelOrderNo = CStr(dgOrders.Rows(chr).Cells(enumGridColumns2.inteColOrderNo).Value)
                             If Not mobjSQLOrders.CopyOrder(CInt(mstrSelOrderNo)) Then
                                 strMsg &= "*** Couldn't Copy order " & mstrSelOrderNo & vbCrLf
@@ -419,10 +419,10 @@ Public Class frmLANTAZOHistory
             ' Unlike copy, cancelling here does not throw. It leaves strMsg empty, reloads the
             ' grid and returns True.
             If inteSelected > 0 Then
-                If MsgBox("Are you sure you want to delete the SELECTED orders?  Click OK to delete all selected orders, cancel to return without deleting.", MsgBoxStyle.OkCancel, "" & gstrAppName & " - Delete SELECTED Orders?") = MsgBoxResult.Ok Then
+                If MsgBox("Are you sure you want to delete the SELECTED orders?  Click OK to delete all selected orders, cancel to return without deleting.", MsgBoxStyle.OkCancel, gstrAppName & " - Delete SELECTED Orders?") = MsgBoxResult.Ok Then
                     strMsg = ""
                     For chr As Integer = 0 To dgOrders.Rows.Count - 1
-                        If dgOrders.Rows.Item(chr).Cells(0).Value = "True" Then
+                        If dgOrders.Rows.Item(chr).Cells(enumGridColumns2.inteColSelect).Value = "True" Then
                             mstrSelOrderNo = CStr(dgOrders.Rows(chr).Cells(enumGridColumns2.inteColOrderNo).Value)
                             If Not mobjSQLOrders.DeleteOrder(CInt(mstrSelOrderNo)) Then
                                 strMsg &= "*** Couldn't delete order " & mstrSelOrderNo & vbCrLf
@@ -542,10 +542,10 @@ Public Class frmLANTAZOHistory
         If pstrMessage.Trim.Length = 0 Then Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Error")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Error")
         Else
             lblMessage.Text = pstrMessage
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Message")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Message")
         End If
     End Sub
     Private Sub InitTabletEvents()
@@ -573,6 +573,9 @@ Public Class frmLANTAZOHistory
             strMessageBox(mstrError, 1)
         End Try
 
+    End Sub
+    Private Sub frmLANTAZOHistory_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
     End Sub
 
 End Class

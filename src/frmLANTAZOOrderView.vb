@@ -11,9 +11,9 @@ Public Class frmLANTAZOOrderView
     ''' </summary>
     Private Sub strMessage(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
 
-        Dim mintColor As Color = Color.Black
+        Dim clrMessage As Color = Color.Black
         If pintColor > 0 Then
-            mintColor = Color.Red
+            clrMessage = Color.Red
             If pstrMessage.Trim.Length > 0 Then
                 lblMessage.Text = "Error : " & pstrMessage
             End If
@@ -31,14 +31,14 @@ Public Class frmLANTAZOOrderView
     ''' </summary>
     Private Sub strMessageBox(ByVal pstrMessage As String, Optional ByVal pintColor As Integer = 0)
 
-        Dim mintColor As Color = Color.Black
+        Dim clrMessage As Color = Color.Black
         If pstrMessage.Trim.Length = 0 Then Exit Sub
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
-            MsgBox(pstrMessage, vbInformation, "" & gstrAppName & " - Error")
+            MsgBox(pstrMessage, vbInformation, gstrAppName & " - Error")
         Else
             lblMessage.Text = pstrMessage
-            MsgBox(pstrMessage, vbInformation, "" & gstrAppName & " - Message")
+            MsgBox(pstrMessage, vbInformation, gstrAppName & " - Message")
         End If
 
     End Sub
@@ -70,8 +70,8 @@ Public Class frmLANTAZOOrderView
                 strMessage("*** Order Not Loaded:" & pstrOrderID)
             End If
 
-            ' When any tab fails, ShowDialog is skipped and the failure text is left in
-            ' lblMessage.
+            ' When any tab fails, ShowDialog is skipped and the failure text is shown in a
+            ' message box.
             If Not LoadUI() Then Throw New Exception(mstrError)
 
             ' This blocks until the form closes, so Dialog_Load returns only after Exit.
@@ -80,8 +80,10 @@ Public Class frmLANTAZOOrderView
         Catch ex As Exception
             mstrError = ex.Message
 
-            lblMessage.Text = mstrError
+            strMessageBox(mstrError, 1)
         End Try
+
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
 
     End Sub
 

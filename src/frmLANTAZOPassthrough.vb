@@ -132,7 +132,7 @@ Public Class frmLANTAZOPassthrough
                     LoadDataFromUINoPrefix()
                 End If
                 If objSettings.ExportToPDF(objSettings.strPDFFilename) = False Then
-                    mstrMessage += "Could not export the scan sheet.  " & objSettings.strError
+                    mstrMessage = "Could not export the scan sheet.  " & objSettings.strError
                 End If
             End If
             If mstrMessage.Length > 0 Then MsgBox(mstrMessage)
@@ -937,11 +937,11 @@ Public Class frmLANTAZOPassthrough
                 Case 0
                     strMessage("Data clear successfully!")
                 Case 1
-                    strMessage("Could not initialize the device at comm port " & lngComPort)
+                    Throw New Exception("Could not initialize the device at comm port " & lngComPort)
                 Case 2
-                    strMessage("Could not clear the data on the device at comm port " & lngComPort)
+                    Throw New Exception("Could not clear the data on the device at comm port " & lngComPort)
                 Case Else
-                    strMessage("Could not clear the data on the device at comm port " & lngComPort)
+                    Throw New Exception("Could not clear the data on the device at comm port " & lngComPort)
             End Select
 
             ProcessReturnCode("C", lngRCode)
@@ -1131,6 +1131,10 @@ Public Class frmLANTAZOPassthrough
         End Try
 
     End Sub
+    Private Sub frmLANTAZOPassthrough_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
+    End Sub
+
     Private Sub DetectScreenRotation(ByVal sender As Object, ByVal e As EventArgs)
         Try
             strMessage("Screen Rotation Detected: " & gobjSettings.Orientation())

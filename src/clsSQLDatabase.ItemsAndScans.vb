@@ -20,7 +20,7 @@ Partial Public Class clsSQLDatabase
             mdtItems = New DataTable
             ' Defines 35 columns, indexes 0 to 34, the same range the file parser walks. The
             ' insert stores fields 1 to 34, because field 0 is the record type.
-            For intIndex As Integer = 0 To 34
+            For intIndex As Integer = 0 To enumIDTColumns.inteColCount - 1
                 mdtItems.Columns.Add(strIDTColumn(intIndex))
             Next
             Using objConn As New SQLiteConnection(mstrConn)
@@ -142,7 +142,7 @@ Partial Public Class clsSQLDatabase
                         intLength = 0
 
 
-                        For lngCmdCtr = 0 To 34
+                        For lngCmdCtr = 0 To enumIDTColumns.inteColCount - 1
 
                             If lngCmdCtr = 0 Then
 
@@ -313,7 +313,7 @@ Partial Public Class clsSQLDatabase
     Private Function InternalLoadItemsFromFile(ByVal pstrPathFile As String) As Boolean
         Dim blnSuccess As Boolean = False
         ' CHANGED FOR SQLITE
-        Dim objStreamReader As IO.StreamReader
+        Dim objStreamReader As IO.StreamReader = Nothing
         Dim strSQLHead As String = ""
         Dim strSQL As String = ""
         Dim lngRows As Integer = 0
@@ -396,7 +396,7 @@ Partial Public Class clsSQLDatabase
                                 intLength = 0
 
 
-                                For lngCmdCtr = 0 To 34
+                                For lngCmdCtr = 0 To enumIDTColumns.inteColCount - 1
 
                                     If lngCmdCtr = 0 Then
 
@@ -573,6 +573,7 @@ Partial Public Class clsSQLDatabase
                         trans.Commit()
                     Catch ex As Exception
                         mstrError = ex.Message
+                        Throw
                     Finally
 
                     End Try
@@ -594,6 +595,7 @@ Partial Public Class clsSQLDatabase
         Catch ex As Exception
             mstrError = ex.Message
             blnSuccess = False
+            If objStreamReader IsNot Nothing Then objStreamReader.Dispose()
             AddToLog("*** " & mstrError)
         End Try
 
@@ -795,7 +797,7 @@ Partial Public Class clsSQLDatabase
                 Dim objSQLCmd As SQLiteCommand = objConn.CreateCommand()
                 ' If the table does not exist, the DROP fails and is only logged. The CREATE below
                 ' still runs, so this also works on a new database. Each step has its own Try, and
-                ' the function always returns True.
+                ' the function returns True once the CREATE succeeds.
                 strSQL = "DROP Table ScanS "
                 objSQLCmd.CommandText = strSQL
                 objSQLCmd.ExecuteNonQuery()
@@ -818,6 +820,7 @@ Partial Public Class clsSQLDatabase
                 strSQL = "CREATE TABLE SCANS (UPC varchar(15) NOT NULL , ItemNum varchar(6) NOT NULL , Unit varchar(1) NOT NULL , EffDt varchar(8), Seqno varchar(3), Status varchar(1)); "
                 objSQLCmd.CommandText = strSQL
                 objSQLCmd.ExecuteNonQuery()
+                blnSuccess = True
                 objSQLCmd.Dispose()
                 objSQLCmd = Nothing
             End Using
@@ -826,7 +829,6 @@ Partial Public Class clsSQLDatabase
             AddToLog(" *** : Couldn't create data table :" & mstrError)
             blnSuccess = False
         End Try
-        blnSuccess = True
         Return blnSuccess
     End Function
 
@@ -840,7 +842,7 @@ Partial Public Class clsSQLDatabase
             mdtScans = New DataTable
             ' Defines six columns, matching SCANS. Columns added without a type are String
             ' columns.
-            For intIndex As Integer = 0 To 5
+            For intIndex As Integer = 0 To enumSDTColumns.inteColCount - 1
                 mdtScans.Columns.Add(strSDTColumn(intIndex))
             Next
             Using objConn As New SQLiteConnection(mstrConn)

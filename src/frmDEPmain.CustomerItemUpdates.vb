@@ -48,7 +48,7 @@ Partial Public Class frmDEPmain
         Catch ex As Exception
 
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - Customer Update : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Customer Update : " & mstrError)
             Call strMessageBox(mstrError, 1)
             ' Every failed load clears auto-load. This is what stops RefreshItemUI, which has no
             ' try counter, from re-running a failing item load each time it refreshes.
@@ -144,12 +144,12 @@ Partial Public Class frmDEPmain
 
             blnResult = ftp.LoginAfterConnectOnly()
             If Not blnResult Then Throw New System.Exception(ftp.LastErrorText)
-            Dim s1 As String
-            s1 = ftp.GetCurrentRemoteDir()
+            Dim strRemoteDir As String
+            strRemoteDir = ftp.GetCurrentRemoteDir()
 
             ' The names are compared without regard to case, and the folder change is skipped when
             ' login already lands in the data folder.
-            If s1.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
+            If strRemoteDir.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
                 blnResult = ftp.ChangeRemoteDir(objSettings.strHostDACFolder.ToUpper)
             End If
 
@@ -241,7 +241,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - RefreshCustUI : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshCustUI : " & mstrError)
             Call strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -297,7 +297,7 @@ Partial Public Class frmDEPmain
         Catch ex As Exception
 
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - Class Update : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Class Update : " & mstrError)
             Call strMessageBox(mstrError, 1)
             btnItemUpdate.Cursor = Windows.Forms.Cursors.Arrow
             mblnAutoLoadFiles = False
@@ -367,10 +367,10 @@ Partial Public Class frmDEPmain
             blnResult = ftp.LoginAfterConnectOnly()
             If Not blnResult Then Throw New System.Exception(ftp.LastErrorText)
 
-            Dim s1 As String
-            s1 = ftp.GetCurrentRemoteDir()
+            Dim strRemoteDir As String
+            strRemoteDir = ftp.GetCurrentRemoteDir()
 
-            If s1.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
+            If strRemoteDir.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
                 blnResult = ftp.ChangeRemoteDir(objSettings.strHostDACFolder.ToUpper)
             End If
 
@@ -424,7 +424,7 @@ Partial Public Class frmDEPmain
         Catch ex As Exception
 
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - Item Update : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Item Update : " & mstrError)
             Call strMessageBox(mstrError, 1)
             btnItemUpdate.Cursor = Windows.Forms.Cursors.Arrow
             mblnAutoLoadFiles = False
@@ -494,10 +494,10 @@ Partial Public Class frmDEPmain
             blnResult = ftp.LoginAfterConnectOnly()
             If Not blnResult Then Throw New System.Exception(ftp.LastErrorText)
 
-            Dim s1 As String
-            s1 = ftp.GetCurrentRemoteDir()
+            Dim strRemoteDir As String
+            strRemoteDir = ftp.GetCurrentRemoteDir()
 
-            If s1.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
+            If strRemoteDir.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
                 blnResult = ftp.ChangeRemoteDir(objSettings.strHostDACFolder.ToUpper)
             End If
 
@@ -541,7 +541,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - RefreshCustUI : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshCustUI : " & mstrError)
             Call strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -622,7 +622,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - RefreshItemUI : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshItemUI : " & mstrError)
             Call strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -670,7 +670,7 @@ Partial Public Class frmDEPmain
         Catch ex As Exception
 
             mstrError = ex.Message
-            Call objEvents.WriteToLog(500, "Summary - Scan Update : " & mstrError)
+            Call objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Scan Update : " & mstrError)
             Call strMessageBox(mstrError, 1)
             btnScanUpdate.Cursor = Windows.Forms.Cursors.Arrow
             mblnAutoLoadFiles = False
@@ -739,10 +739,10 @@ Partial Public Class frmDEPmain
             blnResult = ftp.LoginAfterConnectOnly()
             If Not blnResult Then Throw New System.Exception(ftp.LastErrorText)
 
-            Dim s1 As String
-            s1 = ftp.GetCurrentRemoteDir()
+            Dim strRemoteDir As String
+            strRemoteDir = ftp.GetCurrentRemoteDir()
 
-            If s1.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
+            If strRemoteDir.ToUpper <> objSettings.strHostDACFolder.ToUpper Then
                 blnResult = ftp.ChangeRemoteDir(objSettings.strHostDACFolder.ToUpper)
             End If
 

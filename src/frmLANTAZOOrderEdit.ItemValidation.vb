@@ -3,8 +3,8 @@ Partial Public Class frmLANTAZOOrderEdit
 
     Private Sub btnDC_Click(sender As Object, e As System.EventArgs) Handles btnDC.Click
         Try
-            ' Only a Win32Exception from Process.Start is shown. Any other failure, such as an
-            ' unset link, reaches the outer Catch and is dropped without a message.
+            ' A Win32Exception from Process.Start is shown directly. Any other failure, such as an
+            ' unset link, reaches the outer Catch and is reported at level 1.
             Dim sitepath = strDCSite
             Try
                 System.Diagnostics.Process.Start(sitepath)
@@ -17,7 +17,8 @@ Partial Public Class frmLANTAZOOrderEdit
             End Try
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
         End Try
     End Sub
     Private Sub btnPortal_Click(sender As Object, e As System.EventArgs) Handles btnPortal.Click
@@ -34,7 +35,8 @@ Partial Public Class frmLANTAZOOrderEdit
             End Try
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
         End Try
     End Sub
     Private Sub btnEmail_Click(sender As Object, e As System.EventArgs) Handles btnEmail.Click
@@ -51,7 +53,8 @@ Partial Public Class frmLANTAZOOrderEdit
             End Try
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
         End Try
     End Sub
     Private Sub btnInfobate_Click(sender As Object, e As System.EventArgs) Handles btnInfobate.Click
@@ -68,7 +71,8 @@ Partial Public Class frmLANTAZOOrderEdit
             End Try
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
         End Try
     End Sub
     Private Sub dgDO_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgDO.CellClick
@@ -192,7 +196,7 @@ Partial Public Class frmLANTAZOOrderEdit
     Private Function LoadHotListScreen() As Boolean
         'Purpose: Open Hot List form to search for items to add
 
-        Dim blnTop As Boolean = False
+        Dim blnShown As Boolean = False
 
         Try
             strMessage("", 0)
@@ -206,21 +210,21 @@ Partial Public Class frmLANTAZOOrderEdit
                 frmHotList.Close()
                 frmHotList = Nothing
                 ' True only once the modal dialog has returned without an exception.
-                blnTop = True
+                blnShown = True
             Catch ex As Exception
                 ' Errors from the dialog are shown at level 0 and give False. The caller then
                 ' reports its own level-1 message.
                 strMessage(ex.Message, 0)
             End Try
         Catch ex As Exception
-            blnTop = False
+            blnShown = False
             mstrError = ex.Message
             strMessage(mstrError, 1)
         Finally
             ' The cursor is restored even when the dialog throws.
             dgDO.Cursor = Cursors.Arrow
         End Try
-        Return blnTop
+        Return blnShown
     End Function
 
 
@@ -237,7 +241,7 @@ Partial Public Class frmLANTAZOOrderEdit
     Private Function LoadVoidsReport() As Boolean
         'Purpose: Open Voids Report form
 
-        Dim blnTop As Boolean = False
+        Dim blnShown As Boolean = False
 
         Try
             strMessage("", 0)
@@ -249,19 +253,19 @@ Partial Public Class frmLANTAZOOrderEdit
                 frmVoidsReport.ShowDialog()
                 frmVoidsReport.Close()
                 frmVoidsReport = Nothing
-                blnTop = True
+                blnShown = True
             Catch ex As Exception
                 strMessage(ex.Message, 0)
             End Try
         Catch ex As Exception
-            blnTop = False
+            blnShown = False
             mstrError = ex.Message
             strMessage(mstrError, 1)
         Finally
             ' The cursor is restored even when the dialog throws.
             dgDO.Cursor = Cursors.Arrow
         End Try
-        Return blnTop
+        Return blnShown
     End Function
 
     ''' <summary>
@@ -388,7 +392,7 @@ Partial Public Class frmLANTAZOOrderEdit
     Private Sub txtItemNo_Validated(sender As Object, e As System.EventArgs) Handles txtItemNo.Validated
         Dim strItem As String = txtItemNo.Text.Trim
         If strItem.Length = 0 Then Exit Sub
-        If ValidateItem2() Then ValidateQty()
+        ValidateItem2()
     End Sub
 
 #Region "OrderForm Stuff"

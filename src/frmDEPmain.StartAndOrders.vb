@@ -174,7 +174,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - RefreshUI : " + mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshUI : " + mstrError)
             strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -247,10 +247,12 @@ Partial Public Class frmDEPmain
                         If Not SelectOrder() Then Throw New Exception(mstrError)
 
                         ' Cell 0 is compared with the text "true". A checked order is put on hold
-                        ' and an unchecked one is marked ready to send, so Space or Enter toggles
+                        ' and an unchecked one with items is marked ready to send, so Space or Enter toggles
                         ' the order's state.
-                        If dgOrders.Rows(mintSelOrderRow).Cells(0).Value = "true" Then
+                        If dgOrders.Rows(mintSelOrderRow).Cells(enumGridColumns.inteColSend).Value = "true" Then
                             HoldOrder()
+                        ElseIf dgOrders.Rows(mintSelOrderRow).Cells("LineCnt").Value.ToString() = "0" Then
+                            MsgBox("Add items to order before sending")
                         Else
                             CompleteOrder()
                         End If
@@ -286,13 +288,13 @@ Partial Public Class frmDEPmain
                 ' Column index 5 is read as the order number here and in SelectOrder, but
                 ' FindOrder matches on the "OrderID" column by name. Reordering the grid columns
                 ' changes which value these positional reads return.
-                mstrSelOrderNo = dgOrders.Rows(hti.RowIndex).Cells(5).Value
+                mstrSelOrderNo = dgOrders.Rows(hti.RowIndex).Cells(enumGridColumns.inteColOrderNo).Value
                 mintSelOrderRow = hti.RowIndex
                 mintSelOrderCol = hti.ColumnIndex
 
                 ' Only a click on the checkbox column changes an order's state. An order whose
                 ' LineCnt is "0" cannot be marked to send this way.
-                If hti.Type = DataGridViewHitTestType.Cell And hti.ColumnIndex = 0 Then
+                If hti.Type = DataGridViewHitTestType.Cell And hti.ColumnIndex = enumGridColumns.inteColSend Then
                     If dgOrders.Rows(mintSelOrderRow).Cells(mintSelOrderCol).Value = "true" Then
                         HoldOrder()
                     ElseIf dgOrders.Rows(mintSelOrderRow).Cells("LineCnt").Value.ToString() = "0" Then
@@ -367,7 +369,7 @@ Partial Public Class frmDEPmain
     Private Sub EditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditToolStripMenuItem.Click
         Try
             strMessage("", 0)
-            Dim ExtendOrders As New frmLANTAZOOrderEdit
+            Dim frmOrderEdit As New frmLANTAZOOrderEdit
 
             ' Any order already held in objSettings.objSelOrder is cleaned up before a new one
             ' replaces it.
@@ -378,11 +380,11 @@ Partial Public Class frmDEPmain
 
             objSettings.objSelOrder = New clsSQLOrder
 
-            objSettings.objSelOrder.LoadOrder(mstrSelOrderNo)
+            If Not objSettings.objSelOrder.LoadOrder(mstrSelOrderNo) Then Throw New Exception(objSettings.objSelOrder.strError)
 
-            ExtendOrders.Dialog_Load(mstrSelOrderNo)
-            ExtendOrders.Dispose()
-            ExtendOrders = Nothing
+            frmOrderEdit.Dialog_Load(mstrSelOrderNo)
+            frmOrderEdit.Dispose()
+            frmOrderEdit = Nothing
 
             ' Reloading the grid rebuilds its rows, so the edited order is selected again by its
             ' number.
@@ -411,7 +413,7 @@ Partial Public Class frmDEPmain
             strMessage("", 0)
             If Not SelectOrder() Then Throw New Exception(mstrError)
 
-            Dim objOrders As New frmLANTAZOOrderEdit
+            Dim frmOrderEdit As New frmLANTAZOOrderEdit
 
             If Not objSettings.objSelOrder Is Nothing Then
                 objSettings.objSelOrder.Cleanup()
@@ -421,9 +423,9 @@ Partial Public Class frmDEPmain
 
             If Not objSettings.objSelOrder.LoadOrder(mstrSelOrderNo) Then Throw New Exception(objSettings.objSelOrder.strError)
 
-            objOrders.Dialog_Load(mstrSelOrderNo)
-            objOrders.Dispose()
-            objOrders = Nothing
+            frmOrderEdit.Dialog_Load(mstrSelOrderNo)
+            frmOrderEdit.Dispose()
+            frmOrderEdit = Nothing
 
             If Not LoadGrid() Then Throw New Exception(mstrError)
 
@@ -454,7 +456,7 @@ Partial Public Class frmDEPmain
                 mintSelOrderRow = intSelRow
                 ' The column is fixed at 5 so that the order number is read from the same cell
                 ' that the mouse handler uses.
-                mintSelOrderCol = 5
+                mintSelOrderCol = enumGridColumns.inteColOrderNo
                 mstrSelOrderNo = dgOrders.Rows(mintSelOrderRow).Cells(mintSelOrderCol).Value
             End If
 
@@ -505,6 +507,7 @@ Partial Public Class frmDEPmain
         Dim objHost As New frmLANTAZOHost
 
         objHost.ShowDialog()
+        objHost.Dispose()
         Me.RefreshUI()
     End Sub
 
@@ -512,6 +515,7 @@ Partial Public Class frmDEPmain
         Dim objCDev As New frmLANTAZOCollection
 
         objCDev.ShowDialog()
+        objCDev.Dispose()
 
         Me.RefreshUI()
     End Sub
@@ -520,6 +524,7 @@ Partial Public Class frmDEPmain
         Dim objMode As New frmLANTAZOMode
 
         objMode.ShowDialog()
+        objMode.Dispose()
         Me.RefreshUI()
     End Sub
 
@@ -527,6 +532,7 @@ Partial Public Class frmDEPmain
         Dim objHist As New frmLANTAZOHistory
 
         objHist.ShowDialog()
+        objHist.Dispose()
         Me.RefreshUI()
     End Sub
 
@@ -535,6 +541,7 @@ Partial Public Class frmDEPmain
 
         objInitial.mblnComingFromMain = True
         objInitial.ShowDialog()
+        objInitial.Dispose()
         Me.RefreshUI()
     End Sub
 
@@ -542,6 +549,7 @@ Partial Public Class frmDEPmain
         Dim objPass As New frmLANTAZOPassthrough
 
         objPass.ShowDialog()
+        objPass.Dispose()
         Me.RefreshUI()
     End Sub
 
@@ -590,7 +598,7 @@ Partial Public Class frmDEPmain
             mblnDebug = True
             mstrError = ex.Message
             strMessage("Connection could not be established. " + mstrError, 0)
-            objEvents.WriteToLog(500, "Start - TestCnn : " + mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Start - TestCnn : " + mstrError)
             strMessageBox(mstrError, 1)
         Finally
             btnTestCnn.Cursor = Cursors.Arrow
@@ -613,7 +621,7 @@ Partial Public Class frmDEPmain
             Return False
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Start - RefreshCNN E : " + mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Start - RefreshCNN E : " + mstrError)
             strMessageBox(mstrError, 1)
             Return False
         End Try
@@ -626,7 +634,7 @@ Partial Public Class frmDEPmain
             picCnnOffline.Visible = Not (pbln)
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Start - RefreshCNN E : " + mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Start - RefreshCNN E : " + mstrError)
             strMessageBox(mstrError, 1)
         End Try
     End Sub

@@ -20,7 +20,7 @@ Partial Public Class clsSQLDatabase
         Dim strSQL2 As String
         Try
 
-            Dim objFile2 As New FileIO.TextFieldParser(pstrPathFile)
+            Using objFile2 As New FileIO.TextFieldParser(pstrPathFile)
 
             Dim intRet As Integer
             Dim SKU As Integer
@@ -130,6 +130,7 @@ Partial Public Class clsSQLDatabase
 
                 objFile2.Dispose()
 
+            End Using
             End Using
             Return True
         Catch ex As Exception
@@ -255,7 +256,7 @@ Partial Public Class clsSQLDatabase
 
             ' The 16 columns come from strODTSQLColumn(0) through strODTSQLColumn(15), so it must
             ' have at least 16 entries.
-            For i As Integer = 0 To 15
+            For i As Integer = 0 To enumODTSQLColumns.inteColCount - 1
                 mdtOrders.Columns.Add(strODTSQLColumn(i))
             Next
 
@@ -500,7 +501,7 @@ Partial Public Class clsSQLDatabase
     ''' The result is blnIsCurrent of the matching entry. The True default is returned only when the
     ''' lookup throws.
     ''' </summary>
-    Public Function IsFileOutOfDate(ByVal pstrFilename As String) As Boolean
+    Public Function IsFileCurrent(ByVal pstrFilename As String) As Boolean
         Dim blnReturn As Boolean = True
 
         Try

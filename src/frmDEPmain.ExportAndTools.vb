@@ -115,7 +115,7 @@ Partial Public Class frmDEPmain
             Return True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - RefreshDOUI : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshDOUI : " & mstrError)
             strMessageBox(mstrError, 1)
             ' Returns False only when an exception escapes. A stale file still returns True.
             Return False
@@ -137,11 +137,11 @@ Partial Public Class frmDEPmain
             objSettings.objSelOrder = New clsSQLOrder
 
             'Call form to get the customer
-            Dim aForm As New frmLANTAZOOrderEdit
+            Dim frmOrderEdit As New frmLANTAZOOrderEdit
 
             ' Cleared before the dialog so no earlier selection carries into the new order.
             mstrSelOrderNo = ""
-            aForm.Dialog_Load_New()
+            frmOrderEdit.Dialog_Load_New()
 
             'Reload grid
             If LoadGrid() = False Then
@@ -171,7 +171,7 @@ Partial Public Class frmDEPmain
             For Each aRow As DataGridViewRow In dgOrders.Rows
                 ' Column 0 is the Send checkbox. One checked row is enough to go on, and an empty
                 ' grid gives the same message as a grid with nothing checked.
-                If aRow.Cells(0).Value = "true" Then
+                If aRow.Cells(enumGridColumns.inteColSend).Value = "true" Then
                     blnFound = True
                     Exit For
                 End If

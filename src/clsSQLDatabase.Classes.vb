@@ -228,6 +228,7 @@ Partial Public Class clsSQLDatabase
                         mstrError = ex.Message
                         'This will undo the transaction
                         mySQLTrans.Rollback()
+                        Throw
                     End Try
 
                 End Using
@@ -433,6 +434,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             AddToLog(" *** : Couldn't create data table :" & mstrError)
             blnReturn = False
+            Return blnReturn
         End Try
 
         blnReturn = True
@@ -449,7 +451,7 @@ Partial Public Class clsSQLDatabase
             mdtClasses = New DataTable
             ' Three named columns are added before Load, so the reader's columns map onto them by
             ' name.
-            For Col As Integer = 0 To 2
+            For Col As Integer = 0 To enumClassDTColumns.inteColCount - 1
                 mdtClasses.Columns.Add(strClassDTColumn(Col))
             Next
 
@@ -494,10 +496,10 @@ Partial Public Class clsSQLDatabase
             ' Each loader opens and scans the whole file on its own and keeps only its own class
             ' type. CLASSES must already exist; ClearClasses creates it.
             blnReturn = InternalLoadCatsFromFile(pstrPathFile)
-            blnReturn = InternalLoadSCsFromFile(pstrPathFile)
-            blnReturn = InternalLoadPCsFromFile(pstrPathFile)
-            blnReturn = InternalLoadBRsFromFile(pstrPathFile)
-            blnReturn = InternalLoadPHsFromFile(pstrPathFile)
+            blnReturn = InternalLoadSCsFromFile(pstrPathFile) And blnReturn
+            blnReturn = InternalLoadPCsFromFile(pstrPathFile) And blnReturn
+            blnReturn = InternalLoadBRsFromFile(pstrPathFile) And blnReturn
+            blnReturn = InternalLoadPHsFromFile(pstrPathFile) And blnReturn
 
 
             'Now build indexes 
@@ -531,7 +533,7 @@ Partial Public Class clsSQLDatabase
         ' the number is 2 characters and the name is 70-104. mintClassLines and
         ' mintProblemClassLines are added to here but not reset.
         Dim blnReturn As Boolean = False
-        Dim inFile As IO.StreamReader
+        Dim inFile As IO.StreamReader = Nothing
         Dim strLine As String
         Dim intResults As Integer = 0
 
@@ -553,7 +555,7 @@ Partial Public Class clsSQLDatabase
 
             inFile = IO.File.OpenText(pstrPathFile)
 
-            'Issue 4745
+            ' Collect the INSERT statements in one batch and run them after the file is read.
             Dim SB As New StringBuilder
             Do While inFile.Peek <> -1
                 strIns1 = strInsBase
@@ -643,6 +645,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnReturn = False
             AddToLog("*** " & mstrError)
+            If inFile IsNot Nothing Then inFile.Close()
 
         End Try
 
@@ -650,13 +653,12 @@ Partial Public Class clsSQLDatabase
 
     End Function
 
-    'Issue 4745
     Private Function InternalLoadSCsFromFile(ByVal pstrPathFile As String) As Boolean
         ' Same file layout as IC, but the SC number is 5 characters (68-72) and the name is
         ' 73-107. Unlike IC and PC, each statement runs as its own command with no enclosing
         ' transaction. A bad line is logged with its SQL text, and the remaining lines still run.
         Dim blnReturn As Boolean = False
-        Dim inFile As IO.StreamReader
+        Dim inFile As IO.StreamReader = Nothing
         Dim strLine As String
         Dim intResults As Integer = 0
 
@@ -699,7 +701,7 @@ Partial Public Class clsSQLDatabase
                     ' ends this load in the outer Catch before anything is inserted.
                     strClassNumber = strRec.Substring(68, 5)
                     strClassName = strRec.Substring(73, 35)
-                    'Issue 5067 - Class Files - Commas - remove commas from departments, categories, and sub-categories names 
+                    ' Commas and apostrophes in class names become dots.
                     strClassName = strClassName.Replace(",", ".")
                     strClassName = strClassName.Replace("'", ".")
                     strIns1 = strIns1.Replace(":T", strClassType)
@@ -725,11 +727,12 @@ Partial Public Class clsSQLDatabase
                 ' Get a Command
                 Dim mySQLComm As SQLiteCommand
 
-                'Issue 5710 - Classes importing with too many records (4000+)
+                ' Run the collected statements one at a time, so one bad line does not stop the load.
                 lines = SB.ToString.Split(Environment.NewLine)
 
                 ' The last split element follows the final line break and holds no statement.
                 For Each str In lines
+                    If str.Trim.Length = 0 Then Continue For
                     mySQLComm = mySQLConn.CreateCommand
 
                     Using mySQLComm
@@ -756,6 +759,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnReturn = False
             AddToLog("*** " & mstrError)
+            If inFile IsNot Nothing Then inFile.Close()
 
         End Try
 
@@ -769,7 +773,7 @@ Partial Public Class clsSQLDatabase
     ''' </summary>
     Private Function InternalLoadPCsFromFile(ByVal pstrPathFile As String) As Boolean
         Dim blnReturn As Boolean = False
-        Dim inFile As IO.StreamReader
+        Dim inFile As IO.StreamReader = Nothing
         Dim strLine As String
         Dim intResults As Integer = 0
 
@@ -791,7 +795,7 @@ Partial Public Class clsSQLDatabase
 
             inFile = IO.File.OpenText(pstrPathFile)
 
-            'Issue 4745
+            ' Collect the INSERT statements in one batch and run them after the file is read.
             Dim SB As New StringBuilder
             Do While inFile.Peek <> -1
                 strIns1 = strInsBase
@@ -809,7 +813,7 @@ Partial Public Class clsSQLDatabase
 
                     strClassNumber = strRec.Substring(68, 5)
                     strClassName = strRec.Substring(73, 35)
-                    'Issue 5067 - Class Files - Commas - remove commas from departments, categories, and sub-categories names 
+                    ' Commas and apostrophes in class names become dots.
                     strClassName = strClassName.Replace(",", ".")
                     strClassName = strClassName.Replace("'", ".")
 
@@ -869,6 +873,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnReturn = False
             AddToLog("*** " & mstrError)
+            If inFile IsNot Nothing Then inFile.Close()
 
         End Try
 

@@ -5,7 +5,8 @@ Partial Public Class clsSQLDatabase
     ''' <summary>
     ''' Loads one SCANS row per non-blank fixed-width line, using the widths in
     ''' strSDTColumnLength(0) to (5), all inside one transaction. A row that fails to insert is
-    ''' logged and skipped; False comes back only when the file or the connection cannot be opened.
+    ''' counted as a problem and skipped; False comes back only when the file or the connection
+    ''' cannot be opened.
     ''' </summary>
     Private Function InternalLoadScansFromFile(ByVal pstrPathFile As String) As Boolean
         Dim rc As Boolean = False
@@ -18,7 +19,7 @@ Partial Public Class clsSQLDatabase
         Dim strSQL As String
         Dim strItemNum As String
         Dim strUPC As String
-        Dim tr As StreamReader
+        Dim tr As StreamReader = Nothing
 
         Try
             strSQLFields = ""
@@ -59,7 +60,7 @@ Partial Public Class clsSQLDatabase
                                 'fill the values statement with the cols from this line
                                 strSQL = strSQLFields
                                 strUPC = ""
-                                For intColumn As Integer = 0 To 5
+                                For intColumn As Integer = 0 To enumSDTColumns.inteColCount - 1
                                     If 0 < intColumn Then
                                         Try
                                             ' intColumnLen still holds the previous column's width
@@ -128,8 +129,8 @@ Partial Public Class clsSQLDatabase
                                     mintScanLines += 1
                                 Catch ex As Exception
                                     mstrError = ex.Message
-                                    mintProblemCustLines += 1
-                                    mstrProblemCustLines &= "*** " & strUPC & "-" & strItemNum & " " & vbCrLf
+                                    mintProblemScanLines += 1
+                                    mstrProblemScanLines &= "*** " & strUPC & "-" & strItemNum & " " & vbCrLf
                                 End Try
                             End If
                         Loop
@@ -156,6 +157,7 @@ Partial Public Class clsSQLDatabase
             rc = True
         Catch ex As Exception
             mstrError = ex.Message
+            If tr IsNot Nothing Then tr.Dispose()
             rc = False
             AddToLog("*** " & mstrError)
         End Try
@@ -233,7 +235,7 @@ Partial Public Class clsSQLDatabase
             'create the table
             mdtCusts = New DataTable
             'setup the columns
-            For i As Integer = 0 To 7
+            For i As Integer = 0 To enumCDTSQLColumns.inteColCount - 1
                 mdtCusts.Columns.Add(strCDTSQLColumn(i))
             Next
             'load the data from the db
@@ -270,7 +272,7 @@ Partial Public Class clsSQLDatabase
             'create the table
             mdtCusts = New DataTable
             'setup the columns
-            For i As Integer = 0 To 7
+            For i As Integer = 0 To enumCDTSQLColumns.inteColCount - 1
                 mdtCusts.Columns.Add(strCDTSQLColumn(i))
             Next
             'load the data from the db
@@ -349,6 +351,7 @@ Partial Public Class clsSQLDatabase
                     "Slsrep Varchar(6)); "
                 cmd.CommandText = strSQL
                 cmd.ExecuteNonQuery()
+                blnOK = True
                 cmd.Dispose()
                 cmd = Nothing
             End Using
@@ -358,7 +361,6 @@ Partial Public Class clsSQLDatabase
             blnOK = False
         End Try
 
-        blnOK = True
         Return blnOK
     End Function
     ''' <summary>
@@ -397,7 +399,7 @@ Partial Public Class clsSQLDatabase
         Dim strSQL As String
         Dim strCustNum As String
         Dim strCustName As String
-        Dim tr As StreamReader
+        Dim tr As StreamReader = Nothing
 
         Try
             strSQLFields = ""
@@ -436,7 +438,7 @@ Partial Public Class clsSQLDatabase
                             strSQL = strSQLFields
                             strCustNum = ""
                             strCustName = ""
-                            For intColumn As Integer = 0 To 7
+                            For intColumn As Integer = 0 To enumCDTColumns.inteColCount - 1
                                 If 0 < intColumn Then
                                     Try
                                         intLineBeg += intColumnLen
@@ -493,12 +495,12 @@ Partial Public Class clsSQLDatabase
                             ' The mode filter runs after the whole line is parsed, so a
                             ' filtered-out customer counts neither as loaded nor as a problem.
                             Select Case objSettings.intModeIndex
-                                Case 0
+                                Case clsLANTAZOSettings.enumMode.inteSalesman
                                     ' KEEP ALL
-                                Case 1
+                                Case clsLANTAZOSettings.enumMode.inteCustomer
                                     'only keep specific
                                     If strCustNum <> objSettings.strCustNo Then Continue Do
-                                Case 2
+                                Case clsLANTAZOSettings.enumMode.inteCorporate
                                     'only keep corp custs
                                     If objSettings.strCorpCustNos.IndexOf(strCustNum) < 0 Then Continue Do
                             End Select
@@ -512,7 +514,7 @@ Partial Public Class clsSQLDatabase
                                 ' inserts, the CUSTS.DAT row in Files gets Lines = 1 and reading
                                 ' stops. If that insert fails, the error is counted and reading
                                 ' goes on to the next match.
-                                If objSettings.intModeIndex = 1 Then
+                                If objSettings.intModeIndex = clsLANTAZOSettings.enumMode.inteCustomer Then
                                     'set the lines value for later uploading
                                     cmdCusts.CommandText = "Update Files Set Lines = 1 where Filename = 'CUSTS.DAT'"
                                     intCount = cmdCusts.ExecuteNonQuery
@@ -548,6 +550,7 @@ Partial Public Class clsSQLDatabase
             rc = True
         Catch ex As Exception
             mstrError = ex.Message
+            If tr IsNot Nothing Then tr.Dispose()
             rc = False
             AddToLog("*** " & mstrError)
         End Try
@@ -708,7 +711,7 @@ Partial Public Class clsSQLDatabase
     Private Function InternalLoadPricesFromFile(ByVal pstrPathFile As String) As Boolean
         Dim rc As Boolean = False
         Dim intCount As Integer
-        Dim fpPrices As FileIO.TextFieldParser
+        Dim fpPrices As FileIO.TextFieldParser = Nothing
         Dim strSQLFields As String
         Dim strSQLValues As String
         Dim arrFields() As String
@@ -820,6 +823,7 @@ Partial Public Class clsSQLDatabase
             rc = True
         Catch ex As Exception
             mstrError = ex.Message
+            If fpPrices IsNot Nothing Then fpPrices.Dispose()
             rc = False
             AddToLog("*** " & mstrError)
         End Try

@@ -148,6 +148,7 @@ Partial Public Class frmLANTAZOOrderEdit
                 lblMessage.Text = pstrMessage
             End If
         End If
+        lblMessage.ForeColor = ocolor
 
     End Sub
 
@@ -162,10 +163,10 @@ Partial Public Class frmLANTAZOOrderEdit
         ' message.
         If pintColor > 0 Then
             lblMessage.Text = "Error : " & pstrMessage
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Error")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Error")
         Else
             lblMessage.Text = pstrMessage
-            MsgBox(pstrMessage, MsgBoxStyle.Information, "" & gstrAppName & " - Message")
+            MsgBox(pstrMessage, MsgBoxStyle.Information, gstrAppName & " - Message")
         End If
     End Sub
 
@@ -175,7 +176,6 @@ Partial Public Class frmLANTAZOOrderEdit
             Dim IntLen As Integer
             Dim IntInc As Integer
             Dim strValue As String
-            Dim blnJALRANIA As Boolean = False
             Dim lngWhite As Integer
             Dim lngPink As Integer
             Dim lngYellow As Integer
@@ -187,10 +187,9 @@ Partial Public Class frmLANTAZOOrderEdit
             Dim lngPurple As Integer
 
             IntLen = Me.cboCategories.Items.Count
-            blnJALRANIA = False
 
             strValue = "0070,0117,0347,0431,0575,0850,1172,1375" 'JALRANIA
-            Dim lstrSeparators As String() = strValue.Split(","c)
+            Dim lstrPrefixes As String() = strValue.Split(","c)
             lngWhite = 0
             lngPink = 0
             lngYellow = 0
@@ -204,28 +203,25 @@ Partial Public Class frmLANTAZOOrderEdit
             ' Only this company code uses the fixed prefix list. Every other company spreads the
             ' nine colours evenly across the category list.
             If objSettings.objAuthServer.strCompany = "JALRANIA" Then
-                blnJALRANIA = True
                 strValue = "0070,0117,0347,0431,0575,0850,1172,1375" 'JALRANIA
-                lstrSeparators = strValue.Split(","c)
+                lstrPrefixes = strValue.Split(","c)
                 lngWhite = 0
                 ' FindString returns the first item that starts with the prefix, or -1 if none
                 ' does. A -1 index clears the category selection instead of moving it.
-                lngPink = Me.cboCategories.FindString(lstrSeparators(0))
-                lngYellow = Me.cboCategories.FindString(lstrSeparators(1))
-                lngGreen = Me.cboCategories.FindString(lstrSeparators(2))
-                lngTan = Me.cboCategories.FindString(lstrSeparators(3))
-                lngBlue = Me.cboCategories.FindString(lstrSeparators(4))
-                lngGray = Me.cboCategories.FindString(lstrSeparators(5))
-                lngOrange = Me.cboCategories.FindString(lstrSeparators(6))
-                lngPurple = Me.cboCategories.FindString(lstrSeparators(7))
+                lngPink = Me.cboCategories.FindString(lstrPrefixes(0))
+                lngYellow = Me.cboCategories.FindString(lstrPrefixes(1))
+                lngGreen = Me.cboCategories.FindString(lstrPrefixes(2))
+                lngTan = Me.cboCategories.FindString(lstrPrefixes(3))
+                lngBlue = Me.cboCategories.FindString(lstrPrefixes(4))
+                lngGray = Me.cboCategories.FindString(lstrPrefixes(5))
+                lngOrange = Me.cboCategories.FindString(lstrPrefixes(6))
+                lngPurple = Me.cboCategories.FindString(lstrPrefixes(7))
             Else
-                blnJALRANIA = False
                 strValue = ""
-                ' Integer division by eight through CInt, which rounds half to even: 17 items
-                ' gives 2.125 → 2, so the buttons land on 0, 2, 4 … 16; 20 items gives 2.5 → 2 and
-                ' 28 gives 3.5 → 4. With 28 items, Purple works out to 32, past the end of the
-                ' list.
-                IntInc = CInt(IntLen / 8)
+                ' Integer division of one less than the item count by eight, so Purple, eight
+                ' steps in, stays inside the list: 17 items gives 2, so the buttons land on 0, 2,
+                ' 4 … 16; 20 items gives 2 and 28 gives 3. With 28 items, Purple works out to 24.
+                IntInc = (IntLen - 1) \ 8
                 lngWhite = 0
                 lngPink = lngWhite + IntInc
                 lngYellow = lngPink + IntInc

@@ -45,17 +45,17 @@ Partial Public Class clsSQLDatabase
 
             ' Each call opens its own connection from mstrConn and closes it at End Using, so
             ' nothing is held between calls.
-            Using cnCustomer As New SQLiteConnection(mstrConn)
+            Using conn As New SQLiteConnection(mstrConn)
 
-                cnCustomer.Open()
+                conn.Open()
 
-                Dim cmdCustomer As SQLiteCommand = cnCustomer.CreateCommand
+                Dim cmdSQL As SQLiteCommand = conn.CreateCommand
 
                 ' Start a local transaction
-                Dim sqlTran As SQLiteTransaction = cnCustomer.BeginTransaction()
+                Dim sqlTran As SQLiteTransaction = conn.BeginTransaction()
 
                 ' A SQLite transaction covers the whole connection, so every command run on
-                ' cmdCustomer below is part of it. Disposing it without a commit rolls it back.
+                ' cmdSQL below is part of it. Disposing it without a commit rolls it back.
                 Using sqlTran
                     Try
 
@@ -68,17 +68,17 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":T", strTypeCode)
                         strCmd = strCmd.Replace(":N", strVName)
 
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         'get ID of last version
-                        cmdCustomer.CommandText = "SELECT last_insert_rowid()"
+                        cmdSQL.CommandText = "SELECT last_insert_rowid()"
                         ' last_insert_rowid() is per connection, so it must run on this same
                         ' connection straight after the LabelVersions insert and before any other
                         ' insert. The 64-bit result is narrowed to Integer, which Option Strict
                         ' Off allows implicitly. An ID above Integer.MaxValue throws and rolls the
                         ' whole layout back.
-                        intVersionID = cmdCustomer.ExecuteScalar
+                        intVersionID = cmdSQL.ExecuteScalar
 
                         strCmd = "INSERT INTO LabelVersionData (VersionID, Field, Loc, XPos, YPos, Font, FontSize, FontColor, Width, Height, Bold, Align) VALUES (:ID, ':FLD', :L, :X, :Y, ':FNT', :FS, ':FC', :W, :H, ':B', ':A' )"
 
@@ -111,8 +111,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "11")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -126,8 +126,8 @@ Partial Public Class clsSQLDatabase
                         ' With X 75, width 50 and alignment R, the price always ends at 75 + 50 =
                         ' 125, whatever its length.
                         strCmd = strCmd.Replace(":A", "R")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -141,8 +141,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "120")
                         strCmd = strCmd.Replace(":H", "7")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -154,8 +154,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "60")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -167,8 +167,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "20")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -180,8 +180,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "40")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -193,8 +193,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "110")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -206,13 +206,14 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "60")
                         strCmd = strCmd.Replace(":H", "11")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
 
                         ' Commit is reached only after all eight field inserts have succeeded. Any
                         ' exception before it jumps to the rollback.
                         sqlTran.Commit()
+                        AddRSLVersion6 = True
 
                     Catch ex As Exception
                         Me.mstrError = ex.Message
@@ -224,11 +225,9 @@ Partial Public Class clsSQLDatabase
                 End Using
 
                 sqlTran.Dispose()
-                cmdCustomer.Dispose()
-                cmdCustomer = Nothing
+                cmdSQL.Dispose()
+                cmdSQL = Nothing
             End Using
-
-            AddRSLVersion6 = True
 
 
         Catch ex As Exception
@@ -274,14 +273,14 @@ Partial Public Class clsSQLDatabase
 
         Try
 
-            Using cnCustomer As New SQLiteConnection(mstrConn)
+            Using conn As New SQLiteConnection(mstrConn)
 
-                cnCustomer.Open()
+                conn.Open()
 
-                Dim cmdCustomer As SQLiteCommand = cnCustomer.CreateCommand
+                Dim cmdSQL As SQLiteCommand = conn.CreateCommand
 
                 ' Start a local transaction
-                Dim sqlTran As SQLiteTransaction = cnCustomer.BeginTransaction()
+                Dim sqlTran As SQLiteTransaction = conn.BeginTransaction()
 
                 Using sqlTran
                     Try
@@ -292,14 +291,14 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":T", strTypeCode)
                         strCmd = strCmd.Replace(":N", strVName)
 
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         'get ID of last version
-                        cmdCustomer.CommandText = "SELECT last_insert_rowid()"
+                        cmdSQL.CommandText = "SELECT last_insert_rowid()"
                         ' As in version 6, this must follow the LabelVersions insert on the same
                         ' connection, and an ID too large for Integer throws.
-                        intVersionID = cmdCustomer.ExecuteScalar
+                        intVersionID = cmdSQL.ExecuteScalar
 
                         strCmd = "INSERT INTO LabelVersionData (VersionID, Field, Loc, XPos, YPos, Font, FontSize, FontColor, Width, Height, Bold, Align) VALUES (:ID, ':FLD', :L, :X, :Y, ':FNT', :FS, ':FC', :W, :H, ':B', ':A' )"
 
@@ -322,8 +321,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "20")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
 
                         strCmd = strCmd2
@@ -338,8 +337,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "10")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -351,8 +350,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "40")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -364,8 +363,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "120")
                         strCmd = strCmd.Replace(":H", "9")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -377,8 +376,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "110")
                         strCmd = strCmd.Replace(":H", "20")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
 
                         strCmd = strCmd2
@@ -393,8 +392,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "50")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "R")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -406,11 +405,12 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "50")
                         strCmd = strCmd.Replace(":H", "11")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         ' Commit is reached only after all seven field inserts have succeeded.
                         sqlTran.Commit()
+                        AddRSLVersion7 = True
 
                     Catch ex As Exception
                         Me.mstrError = ex.Message
@@ -420,11 +420,9 @@ Partial Public Class clsSQLDatabase
                 End Using
 
                 sqlTran.Dispose()
-                cmdCustomer.Dispose()
-                cmdCustomer = Nothing
+                cmdSQL.Dispose()
+                cmdSQL = Nothing
             End Using
-
-            AddRSLVersion7 = True
 
         Catch ex As Exception
             Me.mstrError = ex.Message
@@ -468,14 +466,14 @@ Partial Public Class clsSQLDatabase
 
         Try
 
-            Using cnCustomer As New SQLiteConnection(mstrConn)
+            Using conn As New SQLiteConnection(mstrConn)
 
-                cnCustomer.Open()
+                conn.Open()
 
-                Dim cmdCustomer As SQLiteCommand = cnCustomer.CreateCommand
+                Dim cmdSQL As SQLiteCommand = conn.CreateCommand
 
                 ' Start a local transaction
-                Dim sqlTran As SQLiteTransaction = cnCustomer.BeginTransaction()
+                Dim sqlTran As SQLiteTransaction = conn.BeginTransaction()
 
                 Using sqlTran
                     Try
@@ -486,14 +484,14 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":T", strTypeCode)
                         strCmd = strCmd.Replace(":N", strVName)
 
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         'get ID of last version
-                        cmdCustomer.CommandText = "SELECT last_insert_rowid()"
+                        cmdSQL.CommandText = "SELECT last_insert_rowid()"
                         ' As in version 6, this must follow the LabelVersions insert on the same
                         ' connection, and an ID too large for Integer throws.
-                        intVersionID = cmdCustomer.ExecuteScalar
+                        intVersionID = cmdSQL.ExecuteScalar
 
                         strCmd = "INSERT INTO LabelVersionData (VersionID, Field, Loc, XPos, YPos, Font, FontSize, FontColor, Width, Height, Bold, Align) VALUES (:ID, ':FLD', :L, :X, :Y, ':FNT', :FS, ':FC', :W, :H, ':B', ':A' )"
 
@@ -514,8 +512,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "20")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
 
                         strCmd = strCmd2
@@ -530,8 +528,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "10")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -543,8 +541,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "40")
                         strCmd = strCmd.Replace(":H", "8")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -556,8 +554,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "120")
                         strCmd = strCmd.Replace(":H", "9")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -571,8 +569,8 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "50")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "R")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         strCmd = strCmd2
                         intLoc += 1
@@ -586,11 +584,12 @@ Partial Public Class clsSQLDatabase
                         strCmd = strCmd.Replace(":W", "70")
                         strCmd = strCmd.Replace(":H", "15")
                         strCmd = strCmd.Replace(":A", "L")
-                        cmdCustomer.CommandText = strCmd
-                        intResults = cmdCustomer.ExecuteNonQuery
+                        cmdSQL.CommandText = strCmd
+                        intResults = cmdSQL.ExecuteNonQuery
 
                         ' Commit is reached only after all six field inserts have succeeded.
                         sqlTran.Commit()
+                        AddRSLVersion8 = True
 
                     Catch ex As Exception
                         Me.mstrError = ex.Message
@@ -603,11 +602,9 @@ Partial Public Class clsSQLDatabase
                 End Using
 
                 sqlTran.Dispose()
-                cmdCustomer.Dispose()
-                cmdCustomer = Nothing
+                cmdSQL.Dispose()
+                cmdSQL = Nothing
             End Using
-
-            AddRSLVersion8 = True
 
         Catch ex As Exception
             Me.mstrError = ex.Message
