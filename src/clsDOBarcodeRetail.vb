@@ -112,7 +112,9 @@ Public Class clsDOBarcodeRetail
                     ' stop the remaining fields. The second overload has no such guard and returns
                     ' "F" instead.
                     Try
-                        ppdf.DrawImage(New Bitmap(strCurFilename), newRec)
+                        Using objBmp As New Bitmap(strCurFilename)
+                            ppdf.DrawImage(objBmp, newRec)
+                        End Using
 
                     Catch ex As Exception
                     End Try
@@ -244,7 +246,9 @@ Public Class clsDOBarcodeRetail
                         Dim newRec As New RectangleF(inteCurX, inteCurY, inteW, inteH)
                         ' Without an inner Try, a barcode file that cannot be opened ends the loop
                         ' and the call returns "F".
-                        ppdf.DrawImage(New Bitmap(strCurFilename), newRec)
+                        Using objBmp As New Bitmap(strCurFilename)
+                            ppdf.DrawImage(objBmp, newRec)
+                        End Using
 
                     Else
                         Select Case objRow("colFontColor")
@@ -377,7 +381,9 @@ Public Class clsDOBarcodeRetail
                     inteCurX = Val(objRow("PosX"))
                     inteCurY = Val(objRow("PosY"))
 
-                    graph.DrawImage(New Bitmap(strCurFilename), inteCurX, inteCurY, inteW, inteH)
+                    Using objBCBmp As New Bitmap(strCurFilename)
+                        graph.DrawImage(objBCBmp, inteCurX, inteCurY, inteW, inteH)
+                    End Using
                 Else
                     Select Case objRow("FontColor")
                         Case "Red"
@@ -466,8 +472,6 @@ Public Class clsDOBarcodeRetail
                 inteStartX, inteStartY, inteWidth, inteHeight)
 
             Dim pen As New Pen(Color.Black, 1)
-
-            pobj("BarcodeType") = "MSI"
 
             If pobj("BarcodeType") = "EAN8" Then
                 CreateEAN8barcode(pobjSheet, pobj, graph)

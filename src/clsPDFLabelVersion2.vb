@@ -202,7 +202,9 @@ Public Class clsPDFLabelVersion2
                         strBCFile = CreateEAN8BarcodeFile(strBCFile, strBarCodeVal, intBarcodeWidth, intBarcodeHeight)
                         ' The barcode bitmap is made at the row's Width and Height and drawn into
                         ' a rectangle of that same size, so its 1-pixel bars are not rescaled.
-                        objGraphic.DrawImage(New Bitmap(strBCFile), rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        Using objBmp As New Bitmap(strBCFile)
+                            objGraphic.DrawImage(objBmp, rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        End Using
 
                     Case "Item#-3OF9"
                         ' Unlike the other barcodes, the raw item number is used both for the file
@@ -212,7 +214,9 @@ Public Class clsPDFLabelVersion2
                         intBarcodeHeight = rowData("Height")
 
                         strBCFile = Create3OF9BarcodeFile(strBCFile, strBC, intBarcodeWidth, intBarcodeHeight)
-                        objGraphic.DrawImage(New Bitmap(strBCFile), rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        Using objBmp As New Bitmap(strBCFile)
+                            objGraphic.DrawImage(objBmp, rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        End Using
 
                     Case "Item#-MSIPlessey"
                         strBarCodeVal = ConvertToMSIBarcode(strBC)
@@ -221,7 +225,9 @@ Public Class clsPDFLabelVersion2
                         intBarcodeHeight = rowData("Height")
 
                         strBCFile = CreateMSIBarcodeFile(strBCFile, strBarCodeVal, intBarcodeWidth, intBarcodeHeight)
-                        objGraphic.DrawImage(New Bitmap(strBCFile), rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        Using objBmp As New Bitmap(strBCFile)
+                            objGraphic.DrawImage(objBmp, rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        End Using
 
                     Case "UPC#-UPCA"
                         strText = DetermineRetailUPCNumber(1, pdrRetailData)
@@ -230,10 +236,13 @@ Public Class clsPDFLabelVersion2
                         intBarcodeHeight = rowData("Height")
 
                         strBCFile = CreateUPCABarcodeFile(strBCFile, strText, intBarcodeWidth, intBarcodeHeight)
-                        objGraphic.DrawImage(New Bitmap(strBCFile), rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        Using objBmp As New Bitmap(strBCFile)
+                            objGraphic.DrawImage(objBmp, rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        End Using
 
                     Case "UPC#-SSU-UPCA"
                         'Added 16 March 2012 for Enhanced Retail Labels project
+                        strText = ""
                         If mintUPCUnitIndex > 0 Then
                             ' Values 1 to 4 pick UPC1 to UPC4. Any other value gives an empty
                             ' string, so the unit-0 lookup below is used.
@@ -249,7 +258,9 @@ Public Class clsPDFLabelVersion2
                         intBarcodeHeight = rowData("Height")
 
                         strBCFile = CreateUPCABarcodeFile(strBCFile, strText, intBarcodeWidth, intBarcodeHeight)
-                        objGraphic.DrawImage(New Bitmap(strBCFile), rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        Using objBmp As New Bitmap(strBCFile)
+                            objGraphic.DrawImage(objBmp, rowData("XPos"), rowData("YPos"), rowData("Width"), rowData("Height"))
+                        End Using
 
 
                     Case Else
@@ -487,8 +498,8 @@ Public Class clsPDFLabelVersion2
             Select Case pintUnit
                 Case 0
                     ' Unit 0 takes the unit number from the stdsell column and calls this function
-                    ' again with it.
-                    DetermineRetailUPCNumber = DetermineRetailUPCNumber(pdr("stdsell").ToString.Trim, pdr)
+                    ' again with it. A stdsell of 0 names no unit and gives no UPC.
+                    If Val(pdr("stdsell").ToString) <> 0 Then DetermineRetailUPCNumber = DetermineRetailUPCNumber(pdr("stdsell").ToString.Trim, pdr)
                 Case 1 : DetermineRetailUPCNumber = pdr.Item("UPC1").ToString.Trim
                 Case 2 : DetermineRetailUPCNumber = pdr.Item("UPC2").ToString.Trim
                 Case 3 : DetermineRetailUPCNumber = pdr.Item("UPC3").ToString.Trim
@@ -545,7 +556,7 @@ Public Class clsPDFLabelVersion2
         Try
             Select Case pintUnit
                 Case 0
-                    DetermineRetailUPCNumber = DetermineRetailUPCNumber(pdr("StdSell").ToString.Trim, pdr)
+                    If Val(pdr("StdSell").ToString) <> 0 Then DetermineRetailUPCNumber = DetermineRetailUPCNumber(pdr("StdSell").ToString.Trim, pdr)
                 Case 1 : DetermineRetailUPCNumber = pdr.Item("UPC1").ToString.Trim
                 Case 2 : DetermineRetailUPCNumber = pdr.Item("UPC2").ToString.Trim
                 Case 3 : DetermineRetailUPCNumber = pdr.Item("UPC3").ToString.Trim

@@ -180,15 +180,41 @@ Public Class LabelTests
         End Using
     End Sub
 
+    ''' The retail labels with the label data loaded and the named version's layout read.
+    Private Shared Function LoadVersion(ByVal pstrName As String) As clsPDFRetailLabels2
+        LoadLabelData()
+        Dim cls As New clsPDFRetailLabels2
+        Assert.True(cls.objLabelVersions.InitLabelSheetsAndVersions())
+        Dim intVersion = CInt(DbScalar("SELECT VersionID FROM LabelVersions WHERE Name = '" & pstrName & "'"))
+        Assert.True(cls.objLabelVersions.LoadVersionFromDB(intVersion) AndAlso cls.objLabelVersions.LoadVersionDataFromDB(intVersion))
+        Return cls
+    End Function
+
+    ''' The standard selling unit's UPC row draws the stdsell unit's UPC when no unit is chosen, also
+    ''' after a unit 1 UPC row.
+    <Fact>
+    Public Sub LabelsPreviewDrawsTheStandardSellingUnitsUpc()
+        Dim cls = LoadVersion("Avery 5160- 3x10- UPCA v1")
+        Dim dt = cls.objLabelVersions.dtVersionData
+        Dim drUPCA = dt.NewRow
+        drUPCA.ItemArray = dt.Select("Field = 'UPC#-SSU-UPCA'").Single.ItemArray
+        drUPCA("Field") = "UPC#-UPCA"
+        dt.Rows.InsertAt(drUPCA, 0)
+        Assert.True(cls.objLabelVersions.ImportRetailItemsFromDB("204308", "001003", True))
+        Dim drItem = cls.objLabelVersions.dtRetailData.Rows(0)
+        Directory.CreateDirectory(objSettings.strRetailLabelsPath)
+        Dim Render = Function(intUnit As Integer)
+                         cls.objLabelVersions.objLabelVersion.intUPCUnitIndex = intUnit
+                         Return File.ReadAllBytes(cls.objLabelVersions.objLabelVersion.ShowRetailLabel(cls.objLabelVersions.objLabelSheet, dt, drItem))
+                     End Function
+        Assert.Equal(Render(2), Render(0))
+    End Sub
+
     ''' The fields of the standard selling unit and the calculated fields print from the item's
     ''' retail data.
     <Fact>
     Public Sub LabelsPrintStandardSellingUnitAndCalculatedFields()
-        LoadLabelData()
-        Dim cls As New clsPDFRetailLabels2
-        Assert.True(cls.objLabelVersions.InitLabelSheetsAndVersions())
-        Dim intVersion = CInt(DbScalar("SELECT VersionID FROM LabelVersions WHERE Name = 'RSL Version 1'"))
-        Assert.True(cls.objLabelVersions.LoadVersionFromDB(intVersion) AndAlso cls.objLabelVersions.LoadVersionDataFromDB(intVersion))
+        Dim cls = LoadVersion("RSL Version 1")
         Dim dt = cls.objLabelVersions.dtVersionData
         Dim drField = dt.Rows(0).ItemArray
         dt.Rows.Clear()
