@@ -170,14 +170,10 @@ Public Class clsDOLabel
             msngLabWidth = value
         End Set
     End Property
-    ''' <summary>
-    ''' This uses 12.138 per inch, a different scale from the height. The default 1.8125 in gives
-    ''' about 22.0.
-    ''' </summary>
     Public ReadOnly Property sngLabWidthPixels() As Single
         Get
-            'NOTE: There are 12.138 pixels/dots in an inch
-            Return sngLabWidth * 12.138
+            'NOTE: There are 72.89 pixels/dots in an inch
+            Return sngLabWidth * 72.89
         End Get
     End Property
 
@@ -343,7 +339,7 @@ Public Class clsDOLabel
 
     End Function
 
-    Private Function LoadLabelFromXML(ByVal pstrPathFilename As String) As Boolean
+    Private Function LoadLabelFromXML(ByRef pstrPathFilename As String) As Boolean
         'Loads object from XML created my Labelmatrix Print Designer ... do not want to lock in this format
 
         Dim ns As XNamespace = ""

@@ -495,23 +495,22 @@ Public Class clsPDFLabel2
                 mstrPathFile = tagInfo.Elements(captureSheetID).Value
                 mstrDescription = tagInfo.Elements(captureDescription).Value
 
-                ' The element text is converted by Visual Basic string conversion. If the text is
-                ' not numeric, this throws and Load returns False. Fields assigned earlier in this
-                ' pass keep their new values, so the object can be left half loaded. Save writes
-                ' numbers in XML form such as 0.0625; reading them here goes through
-                ' current-culture conversion.
-                msngPgHeight = tagInfo.Elements(capturePgHeight).Value
-                msngPgWidth = tagInfo.Elements(capturePgWidth).Value
+                ' If the text is not numeric, this throws and Load returns False. Fields assigned
+                ' earlier in this pass keep their new values, so the object can be left half
+                ' loaded. Save writes numbers in XML form such as 0.0625, so the sizes are read in
+                ' that same form, whatever the current culture.
+                msngPgHeight = Xml.XmlConvert.ToSingle(tagInfo.Elements(capturePgHeight).Value)
+                msngPgWidth = Xml.XmlConvert.ToSingle(tagInfo.Elements(capturePgWidth).Value)
                 mintRows = tagInfo.Elements(captureRows).Value
                 mintCols = tagInfo.Elements(captureCols).Value
-                msngRowSpace = tagInfo.Elements(captureRowSpace).Value
-                msngColSpace = tagInfo.Elements(captureColSpace).Value
-                msngLabHeight = tagInfo.Elements(captureLabHeight).Value
-                msngLabWidth = tagInfo.Elements(captureLabWidth).Value
-                msngMarTop = tagInfo.Elements(captureMarTop).Value
-                msngMarBottom = tagInfo.Elements(captureMarBottom).Value
-                msngMarLeft = tagInfo.Elements(captureMarLeft).Value
-                msngMarRight = tagInfo.Elements(captureMarRight).Value
+                msngRowSpace = Xml.XmlConvert.ToSingle(tagInfo.Elements(captureRowSpace).Value)
+                msngColSpace = Xml.XmlConvert.ToSingle(tagInfo.Elements(captureColSpace).Value)
+                msngLabHeight = Xml.XmlConvert.ToSingle(tagInfo.Elements(captureLabHeight).Value)
+                msngLabWidth = Xml.XmlConvert.ToSingle(tagInfo.Elements(captureLabWidth).Value)
+                msngMarTop = Xml.XmlConvert.ToSingle(tagInfo.Elements(captureMarTop).Value)
+                msngMarBottom = Xml.XmlConvert.ToSingle(tagInfo.Elements(captureMarBottom).Value)
+                msngMarLeft = Xml.XmlConvert.ToSingle(tagInfo.Elements(captureMarLeft).Value)
+                msngMarRight = Xml.XmlConvert.ToSingle(tagInfo.Elements(captureMarRight).Value)
                 mblnPrintLabelMargin = tagInfo.Elements(captureBlnPrintLabelMargin).Value
                 mblnPrintPageMargin = tagInfo.Elements(captureBlnPrintPageMargin).Value
 
