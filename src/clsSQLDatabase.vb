@@ -355,12 +355,14 @@ Partial Public Class clsSQLDatabase
                 tobjCmd.CommandText += " , case L.Unit when 0 then (case I.StdSell when 1 then P.U1Price when 2 then P.U2Price when 3 then P.U3Price when 4 then P.U4Price else '0.00' end)"
                 ' QM columns are stored as text and SQLite converts them for arithmetic. A QM of 0
                 ' makes the division yield NULL rather than an error, so that line shows no price.
-                tobjCmd.CommandText += " when 1 then (case I.StdSell when 1 then P.U1Price when 2 then (P.U2Price / I.QM2) when 3 then (P.U3Price / (I.QM2*I.QM3)) when 4 then (P.U4Price / (I.QM2*I.QM3*I.QM4)) else '0.00' end)"
-                tobjCmd.CommandText += " when 2 then (case I.StdSell when 1 then (P.U1Price * I.QM2) when 2 then P.U2Price when 3 then (P.U3Price / I.QM3) when 4 then (P.U4Price / (I.QM3*I.QM4)) else '0.00' end)"
-                tobjCmd.CommandText += " when 3 then (case I.StdSell when 1 then (P.U1Price * I.QM2 * I.QM3) when 2 then (P.U2Price * I.QM3) when 3 then P.U3Price when 4 then (P.U4Price / I.QM4) else '0.00' end)"
+                ' A whole price is stored as an integer, so it is multiplied by 1.0 before a
+                ' division to keep the fraction.
+                tobjCmd.CommandText += " when 1 then (case I.StdSell when 1 then P.U1Price when 2 then (P.U2Price * 1.0 / I.QM2) when 3 then (P.U3Price * 1.0 / (I.QM2*I.QM3)) when 4 then (P.U4Price * 1.0 / (I.QM2*I.QM3*I.QM4)) else '0.00' end)"
+                tobjCmd.CommandText += " when 2 then (case I.StdSell when 1 then (P.U1Price * I.QM2) when 2 then P.U2Price when 3 then (P.U3Price * 1.0 / I.QM3) when 4 then (P.U4Price * 1.0 / (I.QM3*I.QM4)) else '0.00' end)"
+                tobjCmd.CommandText += " when 3 then (case I.StdSell when 1 then (P.U1Price * I.QM2 * I.QM3) when 2 then (P.U2Price * I.QM3) when 3 then P.U3Price when 4 then (P.U4Price * 1.0 / I.QM4) else '0.00' end)"
                 ' The outer CASE has no ELSE, so a line Unit outside 0 to 4 gives a NULL price. A
                 ' missing item or price row falls to the inner '0.00'.
-                tobjCmd.CommandText += " when 4 then (case I.StdSell when 1 then (P.U1Price * I.QM2 * I.QM3 * I.QM4) when 2 then (P.U2Price * I.QM3 * I.QM4) when 3 then (P.U3Price / I.QM4) when 4 then P.U4Price else '0.00' end) end as Price"
+                tobjCmd.CommandText += " when 4 then (case I.StdSell when 1 then (P.U1Price * I.QM2 * I.QM3 * I.QM4) when 2 then (P.U2Price * I.QM3 * I.QM4) when 3 then (P.U3Price * I.QM4) when 4 then P.U4Price else '0.00' end) end as Price"
                 ' Only an empty-string CR takes the order's DefaultCR. A NULL CR does not match ''
                 ' and stays NULL.
                 tobjCmd.CommandText += " , case L.CR when '' then O.DefaultCR else L.CR end as CR, L.Price as Override, 0.11 as Extended"

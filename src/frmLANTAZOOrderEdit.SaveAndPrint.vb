@@ -392,8 +392,7 @@ Partial Public Class frmLANTAZOOrderEdit
     End Sub
 
     Private Function FormatFixedLenStringZF(pstr As String, pintMaxLen As Integer) As String
-        ' Max capacity equals pintMaxLen, so appending more than pintMaxLen characters throws; the
-        ' inner Catch swallows it and an empty string is returned, e.g. ("1234567", 6) gives "".
+        ' Text longer than pintMaxLen is cut to it, e.g. ("1234567", 6) gives "123456".
         Dim objSB As New System.Text.StringBuilder(pintMaxLen, pintMaxLen)
         Dim intRemLen As Integer
         Dim strBlank As String
@@ -403,13 +402,12 @@ Partial Public Class frmLANTAZOOrderEdit
             pstr = Trim(pstr)
             ''get the length of the str without spaces
             intRemLen = pintMaxLen - Len(pstr)
-            ' A negative remainder means the text is already too long; no padding is added.
+            ' A negative remainder means the text is too long; it is cut to pintMaxLen and no
+            ' padding is added.
             If intRemLen < 0 Then
-                intRemLen = 0
-            ElseIf intRemLen > pintMaxLen Then
                 ''str is too long, truncate it
-                pstr = Mid(pstr, 0, pintMaxLen)
-                intRemLen = pintMaxLen
+                pstr = Mid(pstr, 1, pintMaxLen)
+                intRemLen = 0
             End If
             ''create a string of remaining zeros
             strBlank = New String("0"c, intRemLen)
@@ -434,8 +432,7 @@ Partial Public Class frmLANTAZOOrderEdit
     End Function
 
     Private Function FormatFixedLenString(pstr As String, pintMaxLen As Integer) As String
-        ' As with the zero-filled version, text longer than pintMaxLen overflows the builder and
-        ' the outer Catch returns "".
+        ' As with the zero-filled version, text longer than pintMaxLen is cut to it.
         Dim objSB As New System.Text.StringBuilder(pintMaxLen, pintMaxLen)
         Dim intRemLen As Integer
         Dim strBlank As String
@@ -446,11 +443,9 @@ Partial Public Class frmLANTAZOOrderEdit
             ''get the length of the str without spaces
             intRemLen = pintMaxLen - Len(pstr)
             If intRemLen < 0 Then
-                intRemLen = 0
-            ElseIf intRemLen > pintMaxLen Then
                 ''str is too long, truncate it
-                pstr = Mid(pstr, 0, pintMaxLen)
-                intRemLen = pintMaxLen
+                pstr = Mid(pstr, 1, pintMaxLen)
+                intRemLen = 0
             End If
             ''create a string of remaining spaces
             strBlank = New String(" "c, intRemLen)
@@ -480,11 +475,9 @@ Partial Public Class frmLANTAZOOrderEdit
             ''get the length of the str
             intRemLen = pintMaxLen - Len(str)
             If intRemLen < 0 Then
-                intRemLen = 0
-            ElseIf intRemLen > pintMaxLen Then
                 ''str is too long, truncate it
-                str = Mid(str, 0, pintMaxLen)
-                intRemLen = pintMaxLen
+                str = Mid(str, 1, pintMaxLen)
+                intRemLen = 0
             End If
             ''create a string of remaining spaces
             strBlank = New String(" "c, intRemLen)
@@ -657,8 +650,8 @@ Partial Public Class frmLANTAZOOrderEdit
                     strXPrice = FormatFixedLenString("* 0.00", intXPriceLen)
                 End Try
 
-                ' The total is rebuilt from the printed text with commas stripped; "* 0.00" and an
-                ' empty string both give 0 from Val, so unpriced or overflowing lines add nothing.
+                ' The total is rebuilt from the printed text with commas stripped; "* 0.00" gives 0
+                ' from Val, so unpriced lines add nothing.
                 sngLineTot = CType(sngLineTot + Val(Replace(strXPrice, ",", "")), Single)
 
                 ''print row to page

@@ -50,7 +50,7 @@ Public Class OrderEditTests
         "blnAllowAutoLabels", "blnLabelPrinting", "blnAllowUnit1", "blnAllowUnit2", "blnAllowUnit3", "blnAllowUnit4",
         "blnAllowPriceChg", "strHostFTPSite", "blnHostUseInternal", "strHostFTPPort", "strHostUsername", "strHostPassword", "blnHostUsePassive", "strHostDACFolder",
         "strDACOfficePath", "blnDACOffice", "blnCompanyWeb", "strCompanySite", "blnCompanyEmail", "strCompanyEmail", "blnDACConnect", "strDCSite",
-        "strDCUser", "blnInfobate", "strInfobateSite"}
+        "strDCUser", "blnInfobate", "strInfobateSite", "blnQtyEntry"}
 
     ''' Opens a new order as the main screen's Create New does, after pSet has changed settings,
     ''' and runs pAct while the screen is shown (it is modal); the screen is closed afterwards if
@@ -487,6 +487,24 @@ Public Class OrderEditTests
                            Next
                        Next
                    End Sub, Sub() gstrDistributorName = "Distributor Name")
+    End Sub
+
+    ''' A line in a smaller unit is priced at its share of the standard selling unit's price, with
+    ''' the fraction kept (a whole 12345 a case of 12 gives 1028.75 each), and the report cuts a
+    ''' price too wide for its column to the column.
+    <Fact>
+    Public Sub SmallerUnitPriceKeepsItsFractionAndFitsTheReport()
+        OnNewOrder(Sub(frm)
+                       frm.cboCustomer.SelectedIndex = frm.cboCustomer.FindString("ACME")
+                       frm.chkQtyEntry.Checked = True
+                       EnterItem(frm, "100001", "12", 1)
+                       Assert.Equal("12,345.00", frm.lblOrdTot.Text)
+                       frm.cboPrintFormat.SelectedIndex = 0
+                       Using New ModalAnswerer(DialogResult.OK)
+                           frm.btnPrint.PerformClick()
+                       End Using
+                       Assert.Contains("1,028.", PdfText(objSettings.strPDFOrder))
+                   End Sub, Sub() DbScalar("UPDATE PRICE SET U2Price = 12345 WHERE ItemNum = '100001'"))
     End Sub
 
     ''' Print saves a retail inventory order as type 4, and an order report that cannot be written is
