@@ -541,7 +541,7 @@ Public Class clsLANTAZOClasses
 
     End Function
 
-    Private Function IsExcludedCat(ByVal pstrList As String, ByVal pstrCatNum As String) As Boolean
+    Friend Shared Function IsExcludedCat(ByVal pstrList As String, ByVal pstrCatNum As String) As Boolean
         For Each strEntry As String In pstrList.Split(","c)
             If strEntry.Trim <> "" AndAlso strEntry.Trim = pstrCatNum.Trim Then Return True
         Next

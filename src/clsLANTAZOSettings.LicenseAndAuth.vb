@@ -65,10 +65,14 @@ Partial Public Class clsLANTAZOSettings
         Try
             mstrMessage = ""
             Dim intLoop As Integer
+            Dim intDistType As Integer = intDistTypeIndex
             pcbo.Items.Clear()
+            ' strDistType names the type at intDistTypeIndex, so each index is named in turn.
             For intLoop = 0 To enumDistType.inteCount - 1
+                intDistTypeIndex = intLoop
                 pcbo.Items.Add(strDistType)
             Next
+            intDistTypeIndex = intDistType
             mstrMessage = ("CBO loaded.")
             Return (True)
 

@@ -358,7 +358,7 @@ Partial Public Class clsSQLDatabase
                                 If strClassType = "IC" Then
                                     strClassNum = strDataField.Trim
                                     'IF Cat is in excludes then do not add it to the DB
-                                    If objSettings.strCatsToExclude.IndexOf(strClassNum) >= 0 Then
+                                    If clsLANTAZOClasses.IsExcludedCat(objSettings.strCatsToExclude, strClassNum) Then
                                         Continue Do
                                     End If
                                 End If
@@ -595,7 +595,7 @@ Partial Public Class clsSQLDatabase
                                         If strClassType = "IC" Then
                                             strClassNum = strDataField.Trim
                                             'IF Cat is in excludes then do not add it to the DB
-                                            If objSettings.strCatsToExclude.IndexOf(strClassNum) >= 0 Then
+                                            If clsLANTAZOClasses.IsExcludedCat(objSettings.strCatsToExclude, strClassNum) Then
                                                 Continue Do
                                             End If
                                         End If

@@ -236,7 +236,7 @@ Partial Public Class clsSQLDatabase
                                 Case 29
                                     strSQL = strSQL.Replace(":SQ", strColumnValue.Trim())
                                 Case 30
-                                    If Not objSettings.strCatsToExclude.IndexOf(strColumnValue.Trim) >= 0 Then
+                                    If Not clsLANTAZOClasses.IsExcludedCat(objSettings.strCatsToExclude, strColumnValue) Then
                                         strSQL = strSQL.Replace(":CN", strColumnValue.Trim())
                                     Else
                                         Continue Do
@@ -523,11 +523,11 @@ Partial Public Class clsSQLDatabase
                                         Case 29
                                             strSQL = strSQL.Replace(":SQ", strColumnValue.Trim())
                                         Case 30
-                                            ' A category found by IndexOf in the exclusion setting
-                                            ' skips the rest of this record. The row is not
+                                            ' A category listed in the comma-separated exclusion
+                                            ' setting skips the rest of this record. The row is not
                                             ' inserted and is counted neither as loaded nor as a
                                             ' problem.
-                                            If Not objSettings.strCatsToExclude.IndexOf(strColumnValue.Trim) >= 0 Then
+                                            If Not clsLANTAZOClasses.IsExcludedCat(objSettings.strCatsToExclude, strColumnValue) Then
                                                 strSQL = strSQL.Replace(":CN", strColumnValue.Trim())
                                             Else
                                                 Continue Do

@@ -233,12 +233,14 @@ Public Class HostTests
     End Sub
 
     ''' Update Products downloads CLASSES.DAT (classes on) and ITEMS.DAT and imports both, brand
-    ''' names included.
+    ''' names included, leaving out only the categories listed to exclude.
     <Fact>
     Public Sub UpdateProductsImportsClassesAndItems()
         Dim strDAC As String = UseCustomerHost()
         objSettings.blnDACClasses = True
+        objSettings.strCatsToExclude = "101,205"
         File.WriteAllLines(Path.Combine(strDAC, "OUT", "CLASSES.DAT"), {Fixed(strCatDTColumnLengths, "", "IC", "", "10", "Hardware"),
+                                                                       Fixed(strCatDTColumnLengths, "", "IC", "", "205", "Paint"),
                                                                        Fixed(strBrandDTColumnLengths, "", "BR", "", "ACME", "Acme Tools")})
         File.WriteAllLines(Path.Combine(strDAC, "OUT", "ITEMS.DAT"), {ItemLine("123456", "Snow Shovel"), ItemLine("123457", "Ice Scraper")})
         Using frm As frmDEPmain = NewMain()
@@ -247,6 +249,7 @@ Public Class HostTests
                 Assert.Empty(ans.Texts)
             End Using
             Assert.Equal("Hardware", CStr(DbScalar("SELECT ClsName FROM CLASSES WHERE ClassType = 'IC' AND ClsNum = '10'")))
+            Assert.Equal(0L, Count("SELECT count(*) FROM CLASSES WHERE ClsNum = '205'"))
             Assert.Equal("Acme Tools", CStr(DbScalar("SELECT ClsName FROM CLASSES WHERE ClassType = 'BR' AND ClsNum = 'ACME'")))
             Assert.Equal(2L, Count("SELECT count(*) FROM ITEMS"))
             Assert.Equal("Snow Shovel", CStr(DbScalar("SELECT Item FROM ITEMS WHERE ItemNum = '123456'")))
@@ -432,9 +435,9 @@ Public Class HostTests
 
 #Region "Mode Settings and Host Connection screens"
 
-    ''' Mode Settings opens read-only; Edit asks for the administrator login, Cancel puts back the
-    ''' saved settings, and Save keeps the change (a customer install stays in customer mode) and
-    ''' returns to view.
+    ''' Mode Settings opens read-only, with each distribution type listed; Edit asks for the
+    ''' administrator login, Cancel puts back the saved settings, and Save keeps the change (a
+    ''' customer install stays in customer mode) and returns to view.
     <Fact>
     Public Sub ModeSettingsEditsThroughTheLoginCancelsAndSaves()
         UseCustomerHost()
@@ -445,6 +448,7 @@ Public Class HostTests
             frm.Show()
             Application.DoEvents()
             Assert.Equal("123456", frm.txtCustNo.Text)
+            Assert.Equal({"CALRODOR-CALRODOR User", "SL-SupplyLogic User"}, frm.cboDistType.Items.Cast(Of String))
             Assert.False(frm.btnSave.Enabled)
             Using ans As New ModalAnswerer(Function(f)
                                                Dim fLogin = TryCast(f, frmLANTAZOLogin)
