@@ -357,6 +357,7 @@ Public Class frmLANTAZOTelxonImport
             End If
 
          Next
+         objSettings.SaveDACordSettings()
 
          Me.DialogResult = System.Windows.Forms.DialogResult.OK
          Close()
@@ -442,7 +443,9 @@ Public Class frmLANTAZOTelxonImport
          End If
 
          'NOw to the last order number.. It is 6 characters long as well
-         strData = objSettings.intLastOrderNumber + 1
+         ' Each file takes the next number, so two orders of one customer get two names.
+         objSettings.intLastOrderNumber += 1
+         strData = objSettings.intLastOrderNumber
          If strData.Trim.Length = 6 Then
             fName &= strData
          Else

@@ -323,7 +323,8 @@ Public Class ScannerTests
     End Sub
 
     ''' Job 4: opening the screen reads the device's text into the header and line grids, and
-    ''' Import writes each order's file, with only its own lines, into the export folder.
+    ''' Import writes each order's file, with only its own lines, into the export folder under the
+    ''' next order number, so a customer's second order gets a file of its own.
     <Fact>
     Public Sub TelxonImportWritesOrderFile()
         objSettings.strColDevPort = "2"
@@ -332,20 +333,20 @@ Public Class ScannerTests
         For Each strOld As String In Directory.GetFiles(strExport, "H*.ORD")
             File.Delete(strOld)
         Next
-        Dim strFile As String = "H000345" & CStr(objSettings.intLastOrderNumber + 1).PadLeft(6, "0"c) & "O99999999.ORD"
-        Dim strFile2 As String = "H000678" & strFile.Substring(7)
-        clsTelxon.LoadData("Connected^#V1&S000012&C000345&R01&MRUSH&I000123&Q5&I456789&Q12&C000678&MNEXT&I000777&Q3&!^")
+        Dim Name = Function(strCust As String, intNext As Integer) "H000" & strCust & CStr(objSettings.intLastOrderNumber + intNext).PadLeft(6, "0"c) & "O99999999.ORD"
+        Dim strFile As String = Name("345", 1), strFile2 As String = Name("678", 2), strFile3 As String = Name("345", 3)
+        clsTelxon.LoadData("Connected^#V1&S000012&C000345&R01&MRUSH&I000123&Q5&I456789&Q12&C000678&MNEXT&I000777&Q3&C000345&MLATE&I000888&Q1&!^")
         Using ans As New ModalAnswerer(DialogResult.OK), frm As New frmLANTAZOTelxonImport
             frm.Show()
             Application.DoEvents()
             frm.TabControl1.SelectedTab = frm.TabPage2
             Application.DoEvents()
-            Assert.Equal(2, frm.dgOrdHdr.Rows.Count)
-            Assert.Equal(3, frm.dgOrdLines.Rows.Count)
+            Assert.Equal(3, frm.dgOrdHdr.Rows.Count)
+            Assert.Equal(4, frm.dgOrdLines.Rows.Count)
             frm.OK_Button.PerformClick()
             Assert.Empty(ans.Texts)
         End Using
-        Assert.Equal({strFile, strFile2}, Directory.GetFiles(strExport, "H*.ORD").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+        Assert.Equal({strFile, strFile3, strFile2}, Directory.GetFiles(strExport, "H*.ORD").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
         Assert.Equal({"W" & objSettings.strDefaultWarehouse,
                       "H00001200000345  " & "RUSH".PadRight(23) & Space(6) & "01".PadRight(6) & Space(22) & "D",
                       "I000123       0005 0000000  ",
@@ -353,5 +354,6 @@ Public Class ScannerTests
         Assert.Equal({"W" & objSettings.strDefaultWarehouse,
                       "H00001200000678  " & "NEXT".PadRight(23) & Space(6) & "01".PadRight(6) & Space(22) & "D",
                       "I000777       0003 0000000  "}, File.ReadAllLines(Path.Combine(strExport, strFile2)))
+        Assert.Equal("I000888       0001 0000000  ", File.ReadAllLines(Path.Combine(strExport, strFile3)).Last)
     End Sub
 End Class
