@@ -108,7 +108,7 @@ Public Class frmLANTAZODeviceHistory
             ' Same skip-empty stepping as btnNext, moving backwards.
             Do
                 intX = frmParent.cboCategories.SelectedIndex - 1
-                If intX <= 0 Then
+                If intX < 0 Then
                     Exit Do
                 End If
                 frmParent.cboCategories.SelectedIndex -= 1

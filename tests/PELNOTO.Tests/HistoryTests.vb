@@ -228,12 +228,13 @@ Public Class HistoryTests
     ''' The device history shows the customer's sent orders per entry date for the chosen
     ''' category; clicking that date's header copies its quantities into the order and sorts by
     ''' them, and a Qty click then adds one to the row clicked. Min, Max and Avg fill Qty from each
-    ''' item's lowest, highest and average quantity over the dates.
+    ''' item's lowest, highest and average quantity over the dates. Prev on the second category
+    ''' shows the first.
     <Fact>
     Public Sub DeviceHistoryCopiesADateOrTheAverageIntoTheOrder()
         Dim restore = ImportData()
         Dim blnHistory As Boolean, strDate As String = "", strItems As String = "", strApples As String = "", strPears As String = ""
-        Dim strStats As String = "", strAvg As String = ""
+        Dim strStats As String = "", strAvg As String = "", strPrev As String = ""
         Dim lstTexts As List(Of String)
         Try
             ' Two sent orders, the first moved a day back: added, made ready and moved to history
@@ -279,6 +280,15 @@ Public Class HistoryTests
                                 frmH.btnAvg.PerformClick()
                                 strAvg = OrderLine("000101") & "," & OrderLine("000102")
                             End Sub)
+            WithOrderScreen(Sub(frm)
+                                frm.btnShowCat.PerformClick()
+                                frm.cboCategories.SelectedIndex = frm.cboCategories.FindString("20:")
+                                frm.btnHistory.PerformClick()
+                            End Sub,
+                            Sub(frmH As frmLANTAZODeviceHistory)
+                                frmH.btnPrev.PerformClick()
+                                strPrev = frmH.lblFilter.Text & "|" & String.Join(",", frmH.dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ItemNum").Value))
+                            End Sub)
         Finally
             restore()
         End Try
@@ -290,6 +300,8 @@ Public Class HistoryTests
         Assert.Equal("2/0", strPears)
         Assert.Equal("2|6|4", strStats)
         Assert.Equal("3/0,4/0", strAvg)
+        Assert.StartsWith("10", strPrev)
+        Assert.EndsWith("|000101,000102", strPrev)
     End Sub
 
     ''' The hot list shows the imported list's items for the order's warehouse; a Qty click adds a
