@@ -394,7 +394,8 @@ Public Class clsLANTAZOSelItem
                         Return clsPriceLine.sngU1Price
                     Else
                         ' Calculate from Simple Substitution Unit
-                        Dim objItem As New clsLANTAZOItem
+                        Dim objItem As New clsSQLItem
+                        objItem.LoadItem(mstrItemNumber)
                         ' If there is no unit 1 price, it is derived from the substitution unit's
                         ' price divided by the unit multipliers. For example, a unit 2 price of
                         ' 12.00 with a multiplier of 12 gives 1.00.

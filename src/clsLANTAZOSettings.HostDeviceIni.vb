@@ -292,7 +292,7 @@ Partial Public Class clsLANTAZOSettings
                     If Me.SetRegistryValueWithEncryption("ScanType", strCmdValue, mstrError) = False Then
                         Throw New Exception(mstrError)
                     End If
-                    objSettings.strColDevPort = strCmdValue
+                    objSettings.intScanType = strCmdValue
 
                 Case Else
                     ' Unknown device names join the same mstrMessage list as unknown host names.

@@ -444,11 +444,12 @@ Public Class clsPDFDOLabelVersions2
                         lintRet = cmd.ExecuteNonQuery()
 
                         ' Commit is reached only when all three statements succeed. On an
-                        ' exception the message goes to strError and the transaction is disposed
-                        ' uncommitted, which rolls it back.
+                        ' exception the message goes to strError, False is returned and the
+                        ' transaction is disposed uncommitted, which rolls it back.
                         tran.Commit()
                     Catch ex As Exception
                         strError = ex.Message
+                        Return False
                     End Try
                 End Using
                 tran.Dispose()

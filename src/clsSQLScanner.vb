@@ -111,7 +111,7 @@ Public Class clsSQLScanner
 
                 Dim cmd As SQLiteCommand = cn.CreateCommand
                 sql = "Select * from Scanner S left Join orderlines L on (L.OrderID = " & objSettings.objSelOrder.intOrderID.ToString & _
-                " and L.ItemNum =S.ItemNum) Where I.Whse = @Whse "
+                " and L.ItemNum =S.ItemNum) left Join Items I on (I.ItemNum =S.ItemNum) Where I.Whse = @Whse "
 
                 If pstrFilter.Trim.Length > 0 Then
                     sql &= " and " & pstrFilter
