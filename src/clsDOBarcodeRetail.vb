@@ -137,9 +137,9 @@ Public Class clsDOBarcodeRetail
 
                     Try
                         If objRow("DataName") = "BC-Item#-1st" Then
-                            ' strUPC still holds the unpadded example unless a BC-Item#-2nd row
-                            ' came earlier in the table, so these four characters come from
-                            ' whichever value it holds at this point.
+                            ' The first half of the same 8-digit value, e.g. "00123402" shows
+                            ' "0012".
+                            CalculateCheckDigitEAN8(strExample, strUPC)
                             objRow("Example") = Mid(strUPC, 1, 4)
                         ElseIf objRow("DataName") = "BC-Item#-2nd" Then
                             ' The 8-digit value with its check digit stays in strUPC. Characters 5
@@ -267,6 +267,7 @@ Public Class clsDOBarcodeRetail
 
                         Try
                             If objRow("colName") = "BC-Item#-1st" Then
+                                CalculateCheckDigitEAN8(strExample, strUPC)
                                 objRow("colExample") = Mid(strUPC, 1, 4)
                             ElseIf objRow("colName") = "BC-Item#-2nd" Then
                                 CalculateCheckDigitEAN8(strExample, strUPC)
@@ -398,6 +399,7 @@ Public Class clsDOBarcodeRetail
                     If objRow("Example").Length = 0 Then objRow("Example") = objRow("DataName").ToString
 
                     If objRow("DataName") = "BC-Item#-1st" Then
+                        CalculateCheckDigitEAN8(strExample, strUPC)
                         objRow("Example") = Mid(strUPC, 1, 4)
                     ElseIf objRow("DataName") = "BC-Item#-2nd" Then
                         CalculateCheckDigitEAN8(strExample, strUPC)

@@ -327,11 +327,11 @@ Public Class clsDOLabel
                 'If file loaded then save to DB
                 If SaveLabelToDB() Then
                     File.Delete(pstrPathFile)
+                    Return True
                 End If
             End If
-            ' Returns True even when the XML could not be read or the database save failed.
-            ' Callers must check strError to see whether anything happened.
-            Return True
+            ' The XML could not be read or the database save failed; strError says which.
+            Return False
         Catch ex As Exception
             mstrError = ex.Message
             Return False

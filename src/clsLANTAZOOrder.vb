@@ -167,11 +167,19 @@ Public Class clsLANTAZOOrder
 
     Public Function SaveOrder(ByVal pstrFilename As String, ByRef pobjLines As clsLANTAZOOrderLines) As Boolean
 
-        'This routine has been taken over to accomodate the Navigator's selected items list.
+        ' Saves the header loaded into this order and pobjLines as a new order, as the other
+        ' overload does for a selected items list. pstrFilename is not read.
 
         Try
+            objSettings.objSelOrder = New clsSQLOrder
+            objSettings.objSelOrder.strCustNum = mstrCustNumber
+            objSettings.objSelOrder.strSlsrep = mstrSlsmnNo
+            objSettings.objSelOrder.strMessage = mstrMessage
             If objSettings.objSelOrder.SaveOrder = True Then
                 AddToLog("saved order")
+                For i As Integer = 1 To pobjLines.Count
+                    objSettings.objSelOrder.objLines.AddItem(pobjLines.Item(i).mstrItemNo, Val(pobjLines.Item(i).mstrQty), pobjLines.Item(i).mstrUnit)
+                Next
             Else
                 AddToLog("couldn't save order")
             End If
@@ -612,8 +620,6 @@ Public Class clsLANTAZOOrder
                             mstrOrderItemCnt = "00000"
                             mstrOrderPieceCnt = "00000"
                             strNewFilename = CreateNewOrderFilename()
-                            ' This overload saves objSettings.objSelOrder; the filename and lines
-                            ' passed in are not read inside it.
                             SaveOrder(strNewFilename, Me.objLines)
                             'initiate lines class
                             objLines = Nothing

@@ -857,7 +857,8 @@ Public Class clsLANTAZOSelItems
     ''' </summary>
     Private Function getUM(ByVal pstrItem As String, ByVal pstrUnit As String) As String
         Try
-            Dim objItem As New clsLANTAZOItem
+            Dim objItem As New clsSQLItem
+            objItem.LoadItem(pstrItem)
             If Val(pstrUnit) = 1 Then
                 getUM = objItem.strUM1
             ElseIf Val(pstrUnit) = 2 Then
@@ -906,7 +907,8 @@ Public Class clsLANTAZOSelItems
                 If Not objPriceLine.sngU1Price = 0 Then
                     Return objPriceLine.sngU1Price
                 Else
-                    Dim objItem As New clsLANTAZOItem
+                    Dim objItem As New clsSQLItem
+                    objItem.LoadItem(pstrCustItem.Split(","c)(1))
                     Select Case objPriceLine.intSSUnit
                         Case 1
                             Return objPriceLine.sngU1Price

@@ -295,8 +295,6 @@ Public Class clsSQLCustomer
         Try
             ResetDT()
 
-            MsgBox("Connection: " & objSettings.objDatabase.objConn.State.ToString)
-
             Using conn As SQLiteConnection = New SQLiteConnection(objSettings.objDatabase.strConn)
                 Dim sqlReader As SQLiteDataReader
                 conn.Open()

@@ -192,10 +192,9 @@ Partial Public Class clsSQLDatabase
             Catch ex As Exception
                 mstrError = "***: " + ex.Message
                 AddToLog(mstrError)
+                Return False
             End Try
-            ' Reached even when creating or loading the database failed. Those failures surface
-            ' only through strError and the log, and the InternalCreateDirectories result is not
-            ' checked.
+            ' The InternalCreateDirectories result is not checked.
             blnResult = True
         Catch ex As Exception
             mstrError = "*** : InitDatabase :" + ex.Message
